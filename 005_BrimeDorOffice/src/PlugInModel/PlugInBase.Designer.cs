@@ -1,0 +1,29 @@
+namespace BrimeDor.Office.PlugInModel
+{
+    partial class PlugInBase
+    {
+        private System.ComponentModel.IContainer components = null;
+
+        protected override void Dispose( bool disposing )
+        {
+            if( disposing && components != null )
+            {
+                components.Dispose();
+            }
+            base.Dispose( disposing );
+        }
+
+        #region Component Designer generated code
+
+        private void InitializeComponent()
+        {
+            this.SuspendLayout();
+            this.AutoScaleDimensions = new System.Drawing.SizeF( 6F, 13F );
+            this.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font;
+            this.Name = "PlugInBase";
+            this.ResumeLayout( false );
+        }
+
+        #endregion
+    }
+}
