@@ -99,7 +99,7 @@ Public Class Main
     End Sub
 
     Private Shared Sub CheckVersion()
-        If LocalMSIVersion.Replace(".", "") < ServerMSIVersion.Replace(".", "") Then
+        If New Version(LocalMSIVersion) < New Version(ServerMSIVersion) Then
             Dim nw As NativeWindow = Nothing
             Dim text As String = "There is an update available. Do you want to download the latest version?"
             Dim caption As String = "Synergy Office Integration"

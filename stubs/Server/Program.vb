@@ -1,0 +1,147 @@
+' Stand-in for the document server: a small working replacement that serves the pages and
+' services the add-ins call, from the data folder it is given. Not the real server.
+Imports System.Net
+Imports System.Text
+Imports System.Threading
+
+Public Class Program
+
+    ''' <summary>mono Server.exe --port N --data DIR</summary>
+    Public Shared Sub Main(ByVal args As String())
+        Dim port As Integer = 8080
+        Dim dataDir As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data")
+        For i As Integer = 0 To args.Length - 2
+            Select Case args(i).TrimStart("-"c).ToLowerInvariant()
+                Case "port" : port = CInt(args(i + 1))
+                Case "data" : dataDir = args(i + 1)
+            End Select
+        Next
+        Dim server As New DocumentServer(port, dataDir)
+        server.Start()
+        Console.WriteLine("Document server stand-in on {0}, data in {1}", server.BaseUrl, server.DataDirectory)
+        Thread.Sleep(Timeout.Infinite)
+    End Sub
+
+End Class
+
+''' <summary>Serves the docs/*.aspx pages over HTTP on 127.0.0.1, signed in with Basic authentication.</summary>
+Public Class DocumentServer
+
+    Private ReadOnly _listener As New HttpListener()
+    Public ReadOnly Property Port As Integer
+    Public ReadOnly Property DataDirectory As String
+
+    Public Sub New(ByVal port As Integer, ByVal dataDirectory As String)
+        Me.Port = port
+        Me.DataDirectory = Path.GetFullPath(dataDirectory)
+    End Sub
+
+    Public ReadOnly Property BaseUrl As String
+        Get
+            Return "http://127.0.0.1:" & Port & "/"
+        End Get
+    End Property
+
+    Public Sub Start()
+        SeedData()
+        _listener.Prefixes.Add(BaseUrl & "docs/")
+        _listener.AuthenticationSchemes = AuthenticationSchemes.Basic
+        _listener.Start()
+        Dim worker As New Thread(AddressOf Listen) With {.IsBackground = True}
+        worker.Start()
+    End Sub
+
+    Public Sub [Stop]()
+        _listener.Close()
+    End Sub
+
+    ''' <summary>Copies the seed data set next to the program into an empty data folder.</summary>
+    Private Sub SeedData()
+        Dim seed As String = Path.Combine(Path.GetDirectoryName(GetType(DocumentServer).Assembly.Location), "Seed")
+        If Directory.Exists(DataDirectory) AndAlso Directory.EnumerateFileSystemEntries(DataDirectory).Any() Then Return
+        For Each source As String In Directory.GetFiles(seed, "*", SearchOption.AllDirectories)
+            Dim target As String = Path.Combine(DataDirectory, source.Substring(seed.Length + 1))
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            File.Copy(source, target)
+        Next
+    End Sub
+
+    Private Sub Listen()
+        While _listener.IsListening
+            Dim context As HttpListenerContext
+            Try
+                context = _listener.GetContext()
+            Catch ex As Exception
+                Return
+            End Try
+            ThreadPool.QueueUserWorkItem(Sub() Answer(context))
+        End While
+    End Sub
+
+    Private Sub Answer(ByVal context As HttpListenerContext)
+        Dim response As HttpListenerResponse = context.Response
+        Try
+            Dim identity = TryCast(context.User?.Identity, HttpListenerBasicIdentity)
+            Dim user As XElement = If(identity Is Nothing, Nothing, Users.Find(identity.Name, identity.Password))
+            If user Is Nothing Then
+                response.StatusCode = 401
+                response.AddHeader("WWW-Authenticate", "Basic realm=""docs""")
+                Write(response, "text/plain", "Unauthorized")
+                Return
+            End If
+            Dim page As String = context.Request.Url.AbsolutePath.Substring("/docs/".Length)
+            Dim reply As PageReply = Pages.Answer(Me, page, context.Request, user)
+            If reply Is Nothing Then
+                response.StatusCode = 404
+                Write(response, "text/plain", "Unknown page " & page)
+            Else
+                Write(response, reply.ContentType, reply.Text)
+            End If
+        Catch ex As Exception
+            response.StatusCode = 500
+            Write(response, "text/plain", ex.Message)
+        End Try
+    End Sub
+
+    Private Shared Sub Write(ByVal response As HttpListenerResponse, ByVal contentType As String, ByVal text As String)
+        Dim body As Byte() = Encoding.UTF8.GetBytes(text)
+        response.ContentType = contentType & "; charset=utf-8"
+        response.ContentLength64 = body.Length
+        response.OutputStream.Write(body, 0, body.Length)
+        response.Close()
+    End Sub
+
+    Public Function DataFile(ByVal name As String) As String
+        Return Path.Combine(DataDirectory, name)
+    End Function
+
+    Public ReadOnly Property Users As UserStore
+        Get
+            Return New UserStore(DataFile("users.xml"))
+        End Get
+    End Property
+
+End Class
+
+''' <summary>The users in the data folder's users.xml that may sign in.</summary>
+Public Class UserStore
+    Private ReadOnly _document As XDocument
+
+    Public Sub New(ByVal fileName As String)
+        _document = XDocument.Load(fileName)
+    End Sub
+
+    ''' <summary>Finds the user by "name" or "domain\name" with this password; Nothing when none matches.</summary>
+    Public Function Find(ByVal login As String, ByVal password As String) As XElement
+        Dim domain As String = ""
+        Dim name As String = login
+        If login.Contains("\") Then
+            domain = login.Substring(0, login.LastIndexOf("\"c))
+            name = login.Substring(login.LastIndexOf("\"c) + 1)
+        End If
+        Return _document.Root.Elements("user").FirstOrDefault(
+            Function(u) String.Equals(CStr(u.@name), name, StringComparison.OrdinalIgnoreCase) AndAlso
+                        CStr(u.@password) = password AndAlso
+                        (domain = "" OrElse String.Equals(CStr(u.@domain), domain, StringComparison.OrdinalIgnoreCase)))
+    End Function
+End Class

@@ -1,0 +1,86 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Windows.Forms
+Imports BrimeDor.Office.Server
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' What every test shares: a private home for the per-user data folders, and one server
+''' stand-in on a free port with its own data folder.
+''' </summary>
+Public Module StandIns
+
+    Public ReadOnly Home As String = MakeHome()
+    Private _server As DocumentServer
+
+    Private Function MakeHome() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "brimedor-tests-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(folder, "local"))
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(folder, "config"))
+        Return folder
+    End Function
+
+    Public ReadOnly Property Server As DocumentServer
+        Get
+            If _server Is Nothing Then
+                _server = New DocumentServer(FreePort(), Path.Combine(Home, "server"))
+                _server.Start()
+            End If
+            Return _server
+        End Get
+    End Property
+
+    Public Function FreePort() As Integer
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        Return port
+    End Function
+
+    ''' <summary>The client's data folder, as 001, 006 and 008 name it.</summary>
+    Public ReadOnly Property ClientDataFolder As String
+        Get
+            Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Calvetro Synergy Enterprise", "Client")
+            Directory.CreateDirectory(folder)
+            Return folder
+        End Get
+    End Property
+
+    ''' <summary>Writes BrimeDor.Office.Settings.xml in the client's data folder.</summary>
+    Public Sub WriteSettings(ByVal ParamArray settings As String())
+        Dim xml As New Text.StringBuilder("<sdc xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xmlns:xsd=""http://www.w3.org/2001/XMLSchema"">")
+        For i As Integer = 0 To settings.Length - 1 Step 2
+            xml.AppendFormat("<sd n=""{0}""><v xsi:type=""xsd:string"">{1}</v></sd>", settings(i), Global.System.Security.SecurityElement.Escape(settings(i + 1)))
+        Next
+        File.WriteAllText(Path.Combine(ClientDataFolder, "BrimeDor.Office.Settings.xml"), xml.Append("</sdc>").ToString())
+    End Sub
+
+    ''' <summary>
+    ''' Runs action; every dialog that it shows is recorded by caption and answered with answer.
+    ''' </summary>
+    Public Function AnswerDialogs(ByVal action As Action, ByVal answer As DialogResult) As List(Of String)
+        Dim captions As New List(Of String)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If form.Modal Then
+                        captions.Add(form.Text)
+                        form.DialogResult = answer
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            action()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+        Return captions
+    End Function
+
+End Module
