@@ -1,4 +1,5 @@
 Imports System.Net
+Imports System.Xml.Linq
 Imports System.Net.Sockets
 Imports System.Windows.Forms
 Imports BrimeDor.Office.Server
@@ -49,13 +50,25 @@ Public Module StandIns
         End Get
     End Property
 
-    ''' <summary>Writes BrimeDor.Office.Settings.xml in the client's data folder.</summary>
+    ''' <summary>
+    ''' Writes BrimeDor.Office.Settings.xml in the client's data folder: the shipped default file,
+    ''' pointed at the server stand-in, with the given name/value pairs set.
+    ''' </summary>
     Public Sub WriteSettings(ByVal ParamArray settings As String())
-        Dim xml As New Text.StringBuilder("<sdc xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xmlns:xsd=""http://www.w3.org/2001/XMLSchema"">")
-        For i As Integer = 0 To settings.Length - 1 Step 2
-            xml.AppendFormat("<sd n=""{0}""><v xsi:type=""xsd:string"">{1}</v></sd>", settings(i), Global.System.Security.SecurityElement.Escape(settings(i + 1)))
+        Dim doc = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BrimeDor.Office.Settings.xml"))
+        Dim values As New List(Of String) From {"OA_DefaultWebSite", Server.BaseUrl}
+        values.AddRange(settings)
+        For i As Integer = 0 To values.Count - 1 Step 2
+            Dim name As String = values(i)
+            Dim setting = doc.Root.Elements("sd").FirstOrDefault(Function(sd) sd.@n = name)
+            If setting Is Nothing Then
+                setting = New XElement(doc.Root.Elements("sd").First())
+                setting.@n = name
+                doc.Root.Add(setting)
+            End If
+            setting.Element("v").Value = values(i + 1)
         Next
-        File.WriteAllText(Path.Combine(ClientDataFolder, "BrimeDor.Office.Settings.xml"), xml.Append("</sdc>").ToString())
+        doc.Save(Path.Combine(ClientDataFolder, "BrimeDor.Office.Settings.xml"))
     End Sub
 
     ''' <summary>

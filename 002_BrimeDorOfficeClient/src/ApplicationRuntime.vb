@@ -63,7 +63,7 @@ Public Class ApplicationRuntime
     Public Shared ReadOnly Property SharedApplicationDataDirectory() As String
         Get
             Dim commonDataDirectory As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
-            Return System.IO.Path.Combine(commonDataDirectory, "Northwind Suite\Client")
+            Return System.IO.Path.Combine(commonDataDirectory, "Calvetro Synergy Enterprise\Client")
         End Get
     End Property
 
@@ -113,7 +113,7 @@ Public Class ApplicationRuntime
         ' Uses the folder under the base directory when there is no local application data
         ' folder.
         If Not String.IsNullOrEmpty(dataDir) Then
-            _applicationDataDirectory = Path.Combine(dataDir, "Northwind Suite\Client")
+            _applicationDataDirectory = Path.Combine(dataDir, "Calvetro Synergy Enterprise\Client")
         Else
             _applicationDataDirectory = Path.Combine(_baseDirectory, "AppData")
         End If

@@ -49,7 +49,7 @@ Namespace Services.DocumentAttachmentService
         
         <System.ServiceModel.OperationContractAttribute(Action:="http://www.erpvendor.example/services/entities/DocumentAttachment/RetrieveSet", ReplyAction:="http://www.erpvendor.example/services/entities/DocumentAttachment/RetrieveSetResponse"),  _
          System.ServiceModel.FaultContractAttribute(GetType(EntityFault), Action:="http://www.erpvendor.example/services/entities/DocumentAttachment/RetrieveSetEntityFaultFault", Name:="EntityFault", [Namespace]:="http://www.erpvendor.example/schemas/faults/")>  _
-        Function RetrieveSet(ByVal data As RetrieveCriteria) As System.Data.DataSet
+        Function RetrieveSet(ByVal data As RetrieveCriteria) As DataSet
     End Interface
     
 End Namespace

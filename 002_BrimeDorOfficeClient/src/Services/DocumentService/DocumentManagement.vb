@@ -71,7 +71,7 @@ Namespace Services.DocumentService
         <System.ServiceModel.OperationContractAttribute(Action:="http://www.mimelor.com/services/entities/DocumentManagement/RetrieveSet", ReplyAction:="http://www.mimelor.com/services/entities/DocumentManagement/RetrieveSetResponse"),  _
          System.ServiceModel.FaultContractAttribute(GetType(BrimeDor.Office.Client.Services.DocumentService.EntityFault), Action:="http://www.mimelor.com/services/entities/DocumentManagement/RetrieveSetEntityFault"& _ 
             "Fault", Name:="EntityFault", Namespace:="http://www.mimelor.com/schemas/faults/")>  _
-        Function RetrieveSet(ByVal data As BrimeDor.Office.Client.Services.DocumentService.RetrieveCriteria) As System.Data.DataSet
+        Function RetrieveSet(ByVal data As BrimeDor.Office.Client.Services.DocumentService.RetrieveCriteria) As BrimeDor.Office.Client.Services.DocumentService.DataSet
     End Interface
     
 End Namespace

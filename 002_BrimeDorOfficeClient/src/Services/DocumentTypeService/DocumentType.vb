@@ -70,7 +70,7 @@ Namespace Services.DocumentTypeService
         <System.ServiceModel.OperationContractAttribute(Action:="http://www.mimelor.com/services/entities/DocumentType/RetrieveSet", ReplyAction:="http://www.mimelor.com/services/entities/DocumentType/RetrieveSetResponse"),  _
          System.ServiceModel.FaultContractAttribute(GetType(BrimeDor.Office.Client.Services.DocumentTypeService.EntityFault), Action:="http://www.mimelor.com/services/entities/DocumentType/RetrieveSetEntityFault"& _ 
             "Fault", Name:="EntityFault", Namespace:="http://www.mimelor.com/schemas/faults/")>  _
-        Function RetrieveSet(ByVal data As BrimeDor.Office.Client.Services.DocumentTypeService.RetrieveCriteria) As System.Data.DataSet
+        Function RetrieveSet(ByVal data As BrimeDor.Office.Client.Services.DocumentTypeService.RetrieveCriteria) As BrimeDor.Office.Client.Services.DocumentTypeService.DataSet
     End Interface
     
 End Namespace

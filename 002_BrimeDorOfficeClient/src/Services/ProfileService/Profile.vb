@@ -69,7 +69,7 @@ Namespace Services.ProfileService
         <System.ServiceModel.OperationContractAttribute(Action:="http://www.mimelor.com/services/entities/Profile/RetrieveSet", ReplyAction:="http://www.mimelor.com/services/entities/Profile/RetrieveSetResponse"),  _
          System.ServiceModel.FaultContractAttribute(GetType(BrimeDor.Office.Client.Services.ProfileService.EntityFault), Action:="http://www.mimelor.com/services/entities/Profile/RetrieveSetEntityFaultFa"& _ 
             "ult", Name:="EntityFault", Namespace:="http://www.mimelor.com/schemas/faults/")>  _
-        Function RetrieveSet(ByVal data As BrimeDor.Office.Client.Services.ProfileService.RetrieveCriteria) As System.Data.DataSet
+        Function RetrieveSet(ByVal data As BrimeDor.Office.Client.Services.ProfileService.RetrieveCriteria) As BrimeDor.Office.Client.Services.ProfileService.DataSet
     End Interface
     
 End Namespace

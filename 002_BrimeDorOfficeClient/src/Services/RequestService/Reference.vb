@@ -626,7 +626,7 @@ Namespace Services.RequestService
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.Runtime.Serialization.KnownTypeAttribute(GetType(GALNENIX.Office.Client.Services.RequestService.EntityFault)),  _
+     System.Runtime.Serialization.KnownTypeAttribute(GetType(BrimeDor.Office.Client.Services.RequestService.EntityFault)),  _
      System.Runtime.Serialization.DataContractAttribute(Name:="WelriVelBaseFault", [Namespace]:="http://www.vendor.example/schemas/faults/")>  _
     Partial Public Class WelriVelBaseFault
         Inherits Object
@@ -686,7 +686,7 @@ Namespace Services.RequestService
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.Runtime.Serialization.DataContractAttribute(Name:="EntityFault", [Namespace]:="http://www.vendor.example/schemas/faults/")>  _
     Partial Public Class EntityFault
-        Inherits GALNENIX.Office.Client.Services.RequestService.WelriVelBaseFault
+        Inherits BrimeDor.Office.Client.Services.RequestService.WelriVelBaseFault
         
         ''' <summary>
         ''' The base member Message is written first, then these in alphabetical order: DateTime,
@@ -697,7 +697,7 @@ Namespace Services.RequestService
         Private DateTimeField As Date
         
         <System.Runtime.Serialization.OptionalFieldAttribute()>  _
-        Private ExceptionsField() As GALNENIX.Office.Client.Services.RequestService.WSExceptionInfo
+        Private ExceptionsField() As BrimeDor.Office.Client.Services.RequestService.WSExceptionInfo
         
         <System.Runtime.Serialization.OptionalFieldAttribute()>  _
         Private SourceField As String
@@ -724,7 +724,7 @@ Namespace Services.RequestService
         End Property
         
         <System.Runtime.Serialization.DataMemberAttribute()>  _
-        Public Property Exceptions() As GALNENIX.Office.Client.Services.RequestService.WSExceptionInfo()
+        Public Property Exceptions() As BrimeDor.Office.Client.Services.RequestService.WSExceptionInfo()
             Get
                 Return Me.ExceptionsField
             End Get
