@@ -3,6 +3,9 @@
 Imports System.Net
 Imports System.Text
 Imports System.Threading
+Imports System.ServiceModel
+Imports BrimeDor.Office.Client.Services
+Imports BrimeDor.Office.Client.Utils
 
 Public Class Program
 
@@ -24,10 +27,14 @@ Public Class Program
 
 End Class
 
-''' <summary>Serves the docs/*.aspx pages over HTTP on 127.0.0.1, signed in with Basic authentication.</summary>
+''' <summary>
+''' Serves the docs/*.aspx pages over HTTP on 127.0.0.1, signed in with Basic authentication,
+''' and 002's WCF services under services/.
+''' </summary>
 Public Class DocumentServer
 
     Private ReadOnly _listener As New HttpListener()
+    Private ReadOnly _hosts As New List(Of ServiceHost)
     Public ReadOnly Property Port As Integer
     Public ReadOnly Property DataDirectory As String
 
@@ -49,10 +56,29 @@ Public Class DocumentServer
         _listener.Start()
         Dim worker As New Thread(AddressOf Listen) With {.IsBackground = True}
         worker.Start()
+        Dim binaries As New BinaryServiceHost(Me)
+        Host(Of DocumentService.DocumentManagement)(New DocumentManagementService(Me), DocumentServiceUtil.ServicePath)
+        Host(Of BinaryService.Binary)(binaries, BinaryServiceUtil.ServicePath)
+        Host(Of DocumentAttachmentService.DocumentAttachment)(New DocumentAttachmentServiceHost(Me, binaries), DocumentAttachmentServiceUtil.ServicePath)
+        Host(Of Global.BrimeDor.Office.Client.Services.DocumentTypeService.DocumentType)(New DocumentTypeService(Me), DocumentTypeServiceUtil.ServicePath)
+        Host(Of MetadataService.entities)(New Metadata(Me), MetadataServiceUtil.ServicePath)
+        Host(Of ProfileService.Profile)(New ProfileServiceHost(Me), ProfileServiceUtil.ServicePath)
+        Host(Of RequestService.Request)(New RequestServiceHost(Me), RequestServiceUtil.ServicePath)
+    End Sub
+
+    ''' <summary>Serves one of 002's service contracts at its path, with 002's binding.</summary>
+    Private Sub Host(Of TContract)(ByVal service As Object, ByVal servicePath As String)
+        Dim serviceHost As New ServiceHost(service)
+        Dim binding = ServiceUtil.CreateBinding()
+        binding.HostNameComparisonMode = HostNameComparisonMode.Exact
+        serviceHost.AddServiceEndpoint(GetType(TContract), binding, BaseUrl & servicePath)
+        serviceHost.Open()
+        _hosts.Add(serviceHost)
     End Sub
 
     Public Sub [Stop]()
         _listener.Close()
+        _hosts.ForEach(Sub(h) h.Close())
     End Sub
 
     ''' <summary>Copies the seed data set next to the program into an empty data folder.</summary>

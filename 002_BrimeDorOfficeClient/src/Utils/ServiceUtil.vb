@@ -8,7 +8,8 @@ Namespace Utils
 
   ''' <summary>
   ''' Makes the WCF proxies in code: there is no configuration file. Each service lives under the
-  ''' signed-in server's address (ApplicationContext.Current.ServerUrl) at its own path.
+  ''' signed-in server's address (ApplicationContext.Current.ServerUrl) at its own path, and
+  ''' each call carries the signed-in user's credential.
   ''' </summary>
   Public NotInheritable Class ServiceUtil
 
@@ -31,7 +32,17 @@ Namespace Utils
       Dim address As New EndpointAddress(serverUrl & If(serverUrl.EndsWith("/"), "", "/") & servicePath)
       Dim client As TClient = DirectCast(Activator.CreateInstance(GetType(TClient), CreateBinding(), address), TClient)
       Try
-        Dim result As TResult = operation(client)
+        Dim result As TResult
+        Dim channel As IContextChannel = DirectCast(client.GetType().GetProperty("InnerChannel").GetValue(client, Nothing), IContextChannel)
+        Using New OperationContextScope(channel)
+          Dim user As Security.User = ApplicationContext.Current.User
+          If user IsNot Nothing AndAlso ApplicationContext.Current.AuthenticationMode = AuthenticationType.Basic Then
+            Dim signIn As New Channels.HttpRequestMessageProperty()
+            signIn.Headers(Net.HttpRequestHeader.Authorization) = WebUtil.BasicAuthorization(user)
+            OperationContext.Current.OutgoingMessageProperties(Channels.HttpRequestMessageProperty.Name) = signIn
+          End If
+          result = operation(client)
+        End Using
         client.Close()
         Return result
       Catch

@@ -72,16 +72,22 @@ Namespace Utils
     Friend Shared Function CreateRequest(ByVal url As String, ByVal user As User, ByVal mode As AuthenticationType) As HttpWebRequest
       Dim request As HttpWebRequest = DirectCast(WebRequest.Create(url), HttpWebRequest)
       If user IsNot Nothing Then
-        Dim credential As NetworkCredential = user.Credential
         If mode = AuthenticationType.Basic Then
-          Dim login As String = If(String.IsNullOrEmpty(credential.Domain), "", credential.Domain & "\") & credential.UserName
-          request.Headers(HttpRequestHeader.Authorization) = "Basic " & Convert.ToBase64String(Encoding.UTF8.GetBytes(login & ":" & credential.Password))
+          request.Headers(HttpRequestHeader.Authorization) = BasicAuthorization(user)
         Else
-          request.Credentials = credential
+          request.Credentials = user.Credential
         End If
       End If
       Return request
     End Function
+
+    ''' <summary>The Authorization header value that signs the user in with Basic authentication.</summary>
+    Friend Shared Function BasicAuthorization(ByVal user As User) As String
+      Dim credential As NetworkCredential = user.Credential
+      Dim login As String = If(String.IsNullOrEmpty(credential.Domain), "", credential.Domain & "\") & credential.UserName
+      Return "Basic " & Convert.ToBase64String(Encoding.UTF8.GetBytes(login & ":" & credential.Password))
+    End Function
+
 
   End Class
 
