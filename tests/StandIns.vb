@@ -20,6 +20,7 @@ Public Module StandIns
         Directory.CreateDirectory(folder)
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(folder, "local"))
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(folder, "config"))
+        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
         Return folder
     End Function
 

@@ -17,6 +17,17 @@ Public Class BrowserRemotingProxy
     Private _IE As Object
 
     ''' <summary>
+    ''' Answers the browser's requests for credentials with the signed-in user's, so pages of the
+    ''' server open without a sign-in prompt.
+    ''' </summary>
+    Public Sub New(ByVal browserControl As WebBrowser)
+        _browserControl = browserControl
+        IID_IAuthenticate = GetType(IAuthenticate).GUID
+        IID_IProfferService = GetType(IProfferService).GUID
+        SID_SProfferService = IID_IProfferService
+    End Sub
+
+    ''' <summary>
     ''' IAuthenticate is returned only when both the service and interface ids match. Any other
     ''' request gets IntPtr.Zero, so the caller receives no interface.
     ''' </summary>

@@ -168,7 +168,7 @@ Public Class DateFieldControl
             DataBindings("Text").WriteValue()
         End If
     End Sub
-    Private Sub DateFieldLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateFieldLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Calendar.Leave
         ShowFieldMandatory()
     End Sub
 

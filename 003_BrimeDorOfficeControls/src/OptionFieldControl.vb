@@ -120,6 +120,20 @@ Public Class OptionFieldControl
         Next
     End Sub
 
+    ''' <summary>
+    ''' Horizontal options dock to the left, each GapBetweenControls from the next; vertical
+    ''' options dock to the top, GapBetweenControls apart.
+    ''' </summary>
+    Private Sub SetOrientationParameters()
+        If _setHorizontal Then
+            _dockStyle = DockStyle.Left
+            _padding = New Padding(0, 0, _gapBetweenControls, 0)
+        Else
+            _dockStyle = DockStyle.Top
+            _padding = New Padding(0, 0, 0, _gapBetweenControls)
+        End If
+    End Sub
+
     Private Sub ResizeRadioButtonsPanel()
         If pnlRadioButtons.Controls.Count = 0 Then Return
     End Sub

@@ -8,7 +8,7 @@ Partial Public Class RightsControl
     '' <summary>
     ''   The Rights DropDown control.
     '' <summary>
-    Public ReadOnly Property c() As DropDownFieldControl
+    Public ReadOnly Property RightsControl() As DropDownFieldControl
         Get
             Return Me.dropDownRights
         End Get

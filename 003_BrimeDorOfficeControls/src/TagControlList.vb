@@ -109,7 +109,7 @@ Public Class TagControlList
     ''' </summary>
     Public ReadOnly Property GetTagsList() As String
         Get
-            Dim bld As New Text.StringBuilder
+            Dim bld As New System.Text.StringBuilder
             For Each strTag As String In _tags
                 bld.Append(strTag)
                 bld.Append(",")

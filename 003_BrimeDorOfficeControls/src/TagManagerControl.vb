@@ -358,7 +358,7 @@ Public Class TagManagerControl
         Get
             ' Values come in tag order, and tags without a value are skipped. Example: tags a,b,c
             ' with values 1 and 3 for a and c give "1,3", so positions need not match GetTagsList.
-            Dim bld As New Text.StringBuilder
+            Dim bld As New System.Text.StringBuilder
             Dim strTags() As String
             strTags = GetTagsList.Split(","c)
             For Each tagName As String In strTags

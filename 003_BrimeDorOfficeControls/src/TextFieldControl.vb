@@ -68,7 +68,7 @@ Public Class TextFieldControl
 			End If
 		End Set
 	End Property
-	Private _Text As String
+	Private _Text As String = String.Empty
 
 
 	' <summary>
@@ -235,7 +235,7 @@ Public Class TextFieldControl
 		Me.ShowFieldMandatory(Nothing, "")
 	End Sub
 
-	Private Sub TextFieldLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox.TextChanged
+	Private Sub TextFieldLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox.Leave
 		Me.ShowFieldMandatory(Nothing, "")
 	End Sub
 
