@@ -43,7 +43,7 @@ Public Class AddAttachments
 
             .NoClear = False
 
-            .Browse(url.ToString, BrimeDor.Office.Controls.StandardBrowser.FileSelection, Common.Constants.MSOUTLOOK)
+            .Browse(url.ToString, BrimeDor.Office.Controls.StandardBrowser.Attachments, Common.Constants.MSOUTLOOK)
 
             If (.IsCanceled = False) Then
                 ' Value is set only when the browse was not canceled; on cancel it keeps whatever

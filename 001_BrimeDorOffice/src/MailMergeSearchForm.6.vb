@@ -350,19 +350,19 @@ L1:
     ''' </summary>
     Private Sub bfAcctManager_Load(sender As Object, e As EventArgs) Handles bfAcctManager.Load
         bfAcctManager.Caption = TermManager.GetString(29906, "Manager")
-        bfAcctManager.Entity = StandardBrowser.UserBrowser
+        bfAcctManager.Entity = StandardBrowser.AccountManager
         bfAcctManager.BrowseUrl = sBrowseUrl
     End Sub
 
     Private Sub bfClassification_Load(sender As Object, e As EventArgs) Handles bfClassification.Load
         bfClassification.Caption = TermManager.GetString(440, "Classification")
-        bfClassification.Entity = StandardBrowser.AccountClassificationBrowser
+        bfClassification.Entity = StandardBrowser.Classification
         bfClassification.BrowseUrl = sBrowseUrl
     End Sub
 
     Private Sub bfCountry_Load(sender As Object, e As EventArgs) Handles bfCountry.Load
         bfCountry.Caption = TermManager.GetString(2356, "Country")
-        bfCountry.Entity = StandardBrowser.CountryBrowser
+        bfCountry.Entity = StandardBrowser.Country
         bfCountry.BrowseUrl = sBrowseUrl
     End Sub
 
@@ -371,22 +371,22 @@ L1:
         ' The code browser is chosen once, at load. A nonzero division makes it a division lookup,
         ' otherwise an account lookup. A division changed later does not switch it.
         If bfDivision.Text <> 0 Then
-            bfCRMID.Entity = StandardBrowser.DivisionBrowser
+            bfCRMID.Entity = StandardBrowser.Division
         Else
-            bfCRMID.Entity = StandardBrowser.AccountBrowser
+            bfCRMID.Entity = StandardBrowser.Account
         End If
         bfCRMID.BrowseUrl = sBrowseUrl
     End Sub
 
     Private Sub bfHRMID_Load(sender As Object, e As EventArgs) Handles bfHRMID.Load
         bfHRMID.Caption = TermManager.GetString(31212, "ID")
-        bfHRMID.Entity = StandardBrowser.HRMResourceBrowser
+        bfHRMID.Entity = StandardBrowser.Resource
         bfHRMID.BrowseUrl = sBrowseUrl
     End Sub
 
     Private Sub bfDivision_Load(sender As Object, e As EventArgs) Handles bfDivision.Load
         bfDivision.Caption = TermManager.GetString(64, "Division")
-        bfDivision.Entity = StandardBrowser.DivisionSelectionBrowser
+        bfDivision.Entity = StandardBrowser.Division
         bfDivision.BrowseUrl = sBrowseUrl
     End Sub
 
@@ -398,19 +398,19 @@ L1:
 
     Private Sub bfState_Load(sender As Object, e As EventArgs) Handles bfState.Load
         bfState.Caption = TermManager.GetString(23733, "State")
-        bfState.Entity = StandardBrowser.CountryStateBrowser
+        bfState.Entity = StandardBrowser.State
         bfState.BrowseUrl = sBrowseUrl
     End Sub
 
     Private Sub bfReseller_Load(sender As Object, e As EventArgs) Handles bfReseller.Load
         bfReseller.Caption = TermManager.GetString(24870, "Reseller")
-        bfReseller.Entity = StandardBrowser.ResellerBrowser
+        bfReseller.Entity = StandardBrowser.Reseller
         bfReseller.BrowseUrl = sBrowseUrl
     End Sub
 
     Private Sub bfProject_Load(sender As Object, e As EventArgs) Handles bfProject.Load
         bfProject.Caption = TermManager.GetString(8657, "Project")
-        bfProject.Entity = StandardBrowser.ProjectBrowser
+        bfProject.Entity = StandardBrowser.Project
         bfProject.BrowseUrl = sBrowseUrl
     End Sub
 

@@ -38,7 +38,7 @@ Partial Public Class MailMergeSearchForm
   Private Sub bfSector_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles bfSector.Load
     With Me.bfSector
       .Caption = TermManager.GetString(5809, "Sector")
-      .Entity = StandardBrowser.Sectors
+      .Entity = StandardBrowser.Sector
       .BrowseUrl = sBrowseUrl
     End With
   End Sub
@@ -54,7 +54,7 @@ Partial Public Class MailMergeSearchForm
   Private Sub bfSubsector_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles bfSubsector.Load
     With Me.bfSubsector
       .Caption = TermManager.GetString(254, "Subsector")
-      .Entity = StandardBrowser.Subsector
+      .Entity = StandardBrowser.SubSector
       .BrowseUrl = sBrowseUrl
     End With
   End Sub
@@ -70,7 +70,7 @@ Partial Public Class MailMergeSearchForm
   Private Sub bfHRMProjectName_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles bfHRMProjectName.Load
     With Me.bfHRMProjectName
       .Caption = TermManager.GetString(8657, "Project")
-      .Entity = StandardBrowser.HRMProject
+      .Entity = StandardBrowser.Project
       .BrowseUrl = sBrowseUrl
     End With
   End Sub
@@ -86,7 +86,7 @@ Partial Public Class MailMergeSearchForm
   Private Sub bfHRMNationalityName_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles bfHRMNationalityName.Load
     With Me.bfHRMNationalityName
       .Caption = TermManager.GetString(29282, "Nationality")
-      .Entity = StandardBrowser.HRMNationality
+      .Entity = StandardBrowser.Country
       .ParamExtra = "1"
       .BrowseUrl = sBrowseUrl
     End With
@@ -118,7 +118,7 @@ Partial Public Class MailMergeSearchForm
   Private Sub bfHRMDivisionName_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles bfHRMDivisionName.Load
     With Me.bfHRMDivisionName
       .Caption = TermManager.GetString(64, "Division")
-      .Entity = StandardBrowser.HRMDivision
+      .Entity = StandardBrowser.Division
       .BrowseUrl = sBrowseUrl
     End With
   End Sub
@@ -133,7 +133,7 @@ Partial Public Class MailMergeSearchForm
   Private Sub bfHRMCostCenterName_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles bfHRMCostCenterName.Load
     With Me.bfHRMCostCenterName
       .Caption = TermManager.GetString(8494, "Cost Center")
-      .Entity = StandardBrowser.HRMCostCenter
+      .Entity = StandardBrowser.CostCenter
       .BrowseUrl = sBrowseUrl
     End With
   End Sub
@@ -141,7 +141,7 @@ Partial Public Class MailMergeSearchForm
   Private Sub bfTemplate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles bfTemplate.Load
     With Me.bfTemplate
       .Caption = TermManager.GetString(9844, "Template")
-      .Entity = StandardBrowser.ExportTemplate
+      .Entity = StandardBrowser.Template
       ' The template list is limited to HRM or CRM search templates, depending on ShowHRMTemplate.
       .ParamExtra = (IIf(ShowHRMTemplate, "HRMRes", "CRMSrch"))
       .BrowseUrl = sBrowseUrl

@@ -283,7 +283,7 @@ Partial Class MailMergeSearchForm
         Me.bfCRMID.AlwaysShowMandatoryIcon = False
         Me.bfCRMID.AutoSize = True
         Me.bfCRMID.BackColor = System.Drawing.SystemColors.Control
-        Me.bfCRMID.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Standard
+        Me.bfCRMID.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfCRMID.BrowseUrl = Nothing
         Me.bfCRMID.Caption = "Code"
         Me.bfCRMID.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -293,7 +293,7 @@ Partial Class MailMergeSearchForm
         Me.bfCRMID.DataPropertyAndFieldList = CType(resources.GetObject("bfCRMID.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfCRMID.Description = ""
         Me.bfCRMID.DescriptionBoxWidth = 203
-        Me.bfCRMID.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfCRMID.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfCRMID.ExtraCode = Nothing
         Me.bfCRMID.ID = Nothing
         Me.bfCRMID.Location = New System.Drawing.Point(15, 12)
@@ -346,7 +346,7 @@ Partial Class MailMergeSearchForm
         Me.bfLanguage.AlwaysShowMandatoryIcon = False
         Me.bfLanguage.AutoSize = True
         Me.bfLanguage.BackColor = System.Drawing.SystemColors.Control
-        Me.bfLanguage.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Standard
+        Me.bfLanguage.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfLanguage.BrowseUrl = Nothing
         Me.bfLanguage.Caption = "Language"
         Me.bfLanguage.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -356,7 +356,7 @@ Partial Class MailMergeSearchForm
         Me.bfLanguage.DataPropertyAndFieldList = CType(resources.GetObject("bfLanguage.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfLanguage.Description = ""
         Me.bfLanguage.DescriptionBoxWidth = 203
-        Me.bfLanguage.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfLanguage.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfLanguage.ExtraCode = Nothing
         Me.bfLanguage.ID = Nothing
         Me.bfLanguage.Location = New System.Drawing.Point(377, 13)
@@ -640,7 +640,7 @@ Partial Class MailMergeSearchForm
         Me.bfProject.AlwaysShowMandatoryIcon = False
         Me.bfProject.AutoSize = True
         Me.bfProject.BackColor = System.Drawing.SystemColors.Control
-        Me.bfProject.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfProject.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfProject.BrowseUrl = Nothing
         Me.bfProject.Caption = "Project"
         Me.bfProject.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -650,7 +650,7 @@ Partial Class MailMergeSearchForm
         Me.bfProject.DataPropertyAndFieldList = CType(resources.GetObject("bfProject.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfProject.Description = ""
         Me.bfProject.DescriptionBoxWidth = 2940
-        Me.bfProject.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfProject.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfProject.ExtraCode = Nothing
         Me.bfProject.ID = Nothing
         Me.bfProject.Location = New System.Drawing.Point(376, 17)
@@ -678,7 +678,7 @@ Partial Class MailMergeSearchForm
         Me.bfAcctManager.AlwaysShowMandatoryIcon = False
         Me.bfAcctManager.AutoSize = True
         Me.bfAcctManager.BackColor = System.Drawing.SystemColors.Control
-        Me.bfAcctManager.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Standard
+        Me.bfAcctManager.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfAcctManager.BrowseUrl = Nothing
         Me.bfAcctManager.Caption = "Manager"
         Me.bfAcctManager.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -688,7 +688,7 @@ Partial Class MailMergeSearchForm
         Me.bfAcctManager.DataPropertyAndFieldList = CType(resources.GetObject("bfAcctManager.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfAcctManager.Description = ""
         Me.bfAcctManager.DescriptionBoxWidth = 203
-        Me.bfAcctManager.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfAcctManager.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfAcctManager.ExtraCode = Nothing
         Me.bfAcctManager.ID = Nothing
         Me.bfAcctManager.Location = New System.Drawing.Point(376, 67)
@@ -716,7 +716,7 @@ Partial Class MailMergeSearchForm
         Me.bfDivision.AlwaysShowMandatoryIcon = False
         Me.bfDivision.AutoSize = True
         Me.bfDivision.BackColor = System.Drawing.SystemColors.Control
-        Me.bfDivision.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Standard
+        Me.bfDivision.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfDivision.BrowseUrl = Nothing
         Me.bfDivision.Caption = "Division"
         Me.bfDivision.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -726,7 +726,7 @@ Partial Class MailMergeSearchForm
         Me.bfDivision.DataPropertyAndFieldList = CType(resources.GetObject("bfDivision.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfDivision.Description = ""
         Me.bfDivision.DescriptionBoxWidth = 203
-        Me.bfDivision.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfDivision.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfDivision.ExtraCode = Nothing
         Me.bfDivision.ID = Nothing
         Me.bfDivision.Location = New System.Drawing.Point(376, 43)
@@ -763,7 +763,7 @@ Partial Class MailMergeSearchForm
         Me.bfReseller.AlwaysShowMandatoryIcon = False
         Me.bfReseller.AutoSize = True
         Me.bfReseller.BackColor = System.Drawing.SystemColors.Control
-        Me.bfReseller.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfReseller.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfReseller.BrowseUrl = Nothing
         Me.bfReseller.Caption = ""
         Me.bfReseller.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -773,7 +773,7 @@ Partial Class MailMergeSearchForm
         Me.bfReseller.DataPropertyAndFieldList = CType(resources.GetObject("bfReseller.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfReseller.Description = ""
         Me.bfReseller.DescriptionBoxWidth = 5159
-        Me.bfReseller.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfReseller.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfReseller.ExtraCode = Nothing
         Me.bfReseller.ID = Nothing
         Me.bfReseller.Location = New System.Drawing.Point(93, 67)
@@ -853,7 +853,7 @@ Partial Class MailMergeSearchForm
         Me.bfClassification.AlwaysShowMandatoryIcon = False
         Me.bfClassification.AutoSize = True
         Me.bfClassification.BackColor = System.Drawing.SystemColors.Control
-        Me.bfClassification.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Standard
+        Me.bfClassification.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfClassification.BrowseUrl = Nothing
         Me.bfClassification.Caption = "Classification"
         Me.bfClassification.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -863,7 +863,7 @@ Partial Class MailMergeSearchForm
         Me.bfClassification.DataPropertyAndFieldList = CType(resources.GetObject("bfClassification.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfClassification.Description = ""
         Me.bfClassification.DescriptionBoxWidth = 203
-        Me.bfClassification.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfClassification.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfClassification.ExtraCode = Nothing
         Me.bfClassification.ID = Nothing
         Me.bfClassification.Location = New System.Drawing.Point(377, 63)
@@ -891,7 +891,7 @@ Partial Class MailMergeSearchForm
         Me.bfSubsector.AlwaysShowMandatoryIcon = False
         Me.bfSubsector.AutoSize = True
         Me.bfSubsector.BackColor = System.Drawing.SystemColors.Control
-        Me.bfSubsector.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfSubsector.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfSubsector.BrowseUrl = Nothing
         Me.bfSubsector.Caption = "Subsector"
         Me.bfSubsector.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -901,7 +901,7 @@ Partial Class MailMergeSearchForm
         Me.bfSubsector.DataPropertyAndFieldList = CType(resources.GetObject("bfSubsector.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfSubsector.Description = ""
         Me.bfSubsector.DescriptionBoxWidth = 2940
-        Me.bfSubsector.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfSubsector.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfSubsector.ExtraCode = Nothing
         Me.bfSubsector.ID = Nothing
         Me.bfSubsector.Location = New System.Drawing.Point(376, 41)
@@ -929,7 +929,7 @@ Partial Class MailMergeSearchForm
         Me.bfSector.AlwaysShowMandatoryIcon = False
         Me.bfSector.AutoSize = True
         Me.bfSector.BackColor = System.Drawing.SystemColors.Control
-        Me.bfSector.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfSector.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfSector.BrowseUrl = Nothing
         Me.bfSector.Caption = "Sector"
         Me.bfSector.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -939,7 +939,7 @@ Partial Class MailMergeSearchForm
         Me.bfSector.DataPropertyAndFieldList = CType(resources.GetObject("bfSector.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfSector.Description = ""
         Me.bfSector.DescriptionBoxWidth = 2940
-        Me.bfSector.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfSector.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfSector.ExtraCode = Nothing
         Me.bfSector.ID = Nothing
         Me.bfSector.Location = New System.Drawing.Point(376, 18)
@@ -976,7 +976,7 @@ Partial Class MailMergeSearchForm
         Me.bfSource.AlwaysShowMandatoryIcon = False
         Me.bfSource.AutoSize = True
         Me.bfSource.BackColor = System.Drawing.SystemColors.Control
-        Me.bfSource.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfSource.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfSource.BrowseUrl = Nothing
         Me.bfSource.Caption = ""
         Me.bfSource.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -986,7 +986,7 @@ Partial Class MailMergeSearchForm
         Me.bfSource.DataPropertyAndFieldList = CType(resources.GetObject("bfSource.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfSource.Description = ""
         Me.bfSource.DescriptionBoxWidth = 5159
-        Me.bfSource.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfSource.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfSource.ExtraCode = Nothing
         Me.bfSource.ID = Nothing
         Me.bfSource.Location = New System.Drawing.Point(93, 63)
@@ -1023,7 +1023,7 @@ Partial Class MailMergeSearchForm
         Me.bfSize.AlwaysShowMandatoryIcon = False
         Me.bfSize.AutoSize = True
         Me.bfSize.BackColor = System.Drawing.SystemColors.Control
-        Me.bfSize.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfSize.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfSize.BrowseUrl = Nothing
         Me.bfSize.Caption = ""
         Me.bfSize.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1033,7 +1033,7 @@ Partial Class MailMergeSearchForm
         Me.bfSize.DataPropertyAndFieldList = CType(resources.GetObject("bfSize.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfSize.Description = ""
         Me.bfSize.DescriptionBoxWidth = 5159
-        Me.bfSize.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfSize.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfSize.ExtraCode = Nothing
         Me.bfSize.ID = Nothing
         Me.bfSize.Location = New System.Drawing.Point(93, 41)
@@ -1070,7 +1070,7 @@ Partial Class MailMergeSearchForm
         Me.bfRating.AlwaysShowMandatoryIcon = False
         Me.bfRating.AutoSize = True
         Me.bfRating.BackColor = System.Drawing.SystemColors.Control
-        Me.bfRating.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfRating.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfRating.BrowseUrl = Nothing
         Me.bfRating.Caption = ""
         Me.bfRating.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1080,7 +1080,7 @@ Partial Class MailMergeSearchForm
         Me.bfRating.DataPropertyAndFieldList = CType(resources.GetObject("bfRating.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfRating.Description = ""
         Me.bfRating.DescriptionBoxWidth = 5159
-        Me.bfRating.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfRating.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfRating.ExtraCode = Nothing
         Me.bfRating.ID = Nothing
         Me.bfRating.Location = New System.Drawing.Point(93, 18)
@@ -1123,7 +1123,7 @@ Partial Class MailMergeSearchForm
         Me.bfState.AlwaysShowMandatoryIcon = False
         Me.bfState.AutoSize = True
         Me.bfState.BackColor = System.Drawing.SystemColors.Control
-        Me.bfState.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Standard
+        Me.bfState.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfState.BrowseUrl = Nothing
         Me.bfState.Caption = "State"
         Me.bfState.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1133,7 +1133,7 @@ Partial Class MailMergeSearchForm
         Me.bfState.DataPropertyAndFieldList = CType(resources.GetObject("bfState.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfState.Description = ""
         Me.bfState.DescriptionBoxWidth = 203
-        Me.bfState.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfState.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfState.ExtraCode = Nothing
         Me.bfState.ID = Nothing
         Me.bfState.Location = New System.Drawing.Point(376, 42)
@@ -1161,7 +1161,7 @@ Partial Class MailMergeSearchForm
         Me.bfCountry.AlwaysShowMandatoryIcon = False
         Me.bfCountry.AutoSize = True
         Me.bfCountry.BackColor = System.Drawing.SystemColors.Control
-        Me.bfCountry.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Standard
+        Me.bfCountry.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfCountry.BrowseUrl = Nothing
         Me.bfCountry.Caption = "Country"
         Me.bfCountry.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1171,7 +1171,7 @@ Partial Class MailMergeSearchForm
         Me.bfCountry.DataPropertyAndFieldList = CType(resources.GetObject("bfCountry.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfCountry.Description = ""
         Me.bfCountry.DescriptionBoxWidth = 203
-        Me.bfCountry.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfCountry.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfCountry.ExtraCode = Nothing
         Me.bfCountry.ID = Nothing
         Me.bfCountry.Location = New System.Drawing.Point(376, 19)
@@ -1257,7 +1257,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMID.AlwaysShowMandatoryIcon = False
         Me.bfHRMID.AutoSize = True
         Me.bfHRMID.BackColor = System.Drawing.SystemColors.Control
-        Me.bfHRMID.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Standard
+        Me.bfHRMID.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfHRMID.BrowseUrl = Nothing
         Me.bfHRMID.Caption = "ID"
         Me.bfHRMID.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1267,7 +1267,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMID.DataPropertyAndFieldList = CType(resources.GetObject("bfHRMID.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfHRMID.Description = ""
         Me.bfHRMID.DescriptionBoxWidth = 203
-        Me.bfHRMID.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfHRMID.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfHRMID.ExtraCode = Nothing
         Me.bfHRMID.ID = Nothing
         Me.bfHRMID.Location = New System.Drawing.Point(21, 15)
@@ -1516,7 +1516,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMNationalityName.AlwaysShowMandatoryIcon = False
         Me.bfHRMNationalityName.AutoSize = True
         Me.bfHRMNationalityName.BackColor = System.Drawing.SystemColors.Control
-        Me.bfHRMNationalityName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfHRMNationalityName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfHRMNationalityName.BrowseUrl = Nothing
         Me.bfHRMNationalityName.Caption = ""
         Me.bfHRMNationalityName.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1526,7 +1526,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMNationalityName.DataPropertyAndFieldList = CType(resources.GetObject("bfHRMNationalityName.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfHRMNationalityName.Description = ""
         Me.bfHRMNationalityName.DescriptionBoxWidth = 2531
-        Me.bfHRMNationalityName.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfHRMNationalityName.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfHRMNationalityName.ExtraCode = Nothing
         Me.bfHRMNationalityName.ID = Nothing
         Me.bfHRMNationalityName.Location = New System.Drawing.Point(504, 65)
@@ -1635,7 +1635,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMLanguageName.AlwaysShowMandatoryIcon = False
         Me.bfHRMLanguageName.AutoSize = True
         Me.bfHRMLanguageName.BackColor = System.Drawing.SystemColors.Control
-        Me.bfHRMLanguageName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfHRMLanguageName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfHRMLanguageName.BrowseUrl = Nothing
         Me.bfHRMLanguageName.Caption = ""
         Me.bfHRMLanguageName.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1645,7 +1645,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMLanguageName.DataPropertyAndFieldList = CType(resources.GetObject("bfHRMLanguageName.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfHRMLanguageName.Description = ""
         Me.bfHRMLanguageName.DescriptionBoxWidth = 2531
-        Me.bfHRMLanguageName.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfHRMLanguageName.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfHRMLanguageName.ExtraCode = Nothing
         Me.bfHRMLanguageName.ID = Nothing
         Me.bfHRMLanguageName.Location = New System.Drawing.Point(102, 65)
@@ -1767,7 +1767,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMProjectName.AlwaysShowMandatoryIcon = False
         Me.bfHRMProjectName.AutoSize = True
         Me.bfHRMProjectName.BackColor = System.Drawing.SystemColors.Control
-        Me.bfHRMProjectName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfHRMProjectName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfHRMProjectName.BrowseUrl = Nothing
         Me.bfHRMProjectName.Caption = ""
         Me.bfHRMProjectName.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1777,7 +1777,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMProjectName.DataPropertyAndFieldList = CType(resources.GetObject("bfHRMProjectName.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfHRMProjectName.Description = ""
         Me.bfHRMProjectName.DescriptionBoxWidth = 2531
-        Me.bfHRMProjectName.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfHRMProjectName.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfHRMProjectName.ExtraCode = Nothing
         Me.bfHRMProjectName.ID = Nothing
         Me.bfHRMProjectName.Location = New System.Drawing.Point(102, 41)
@@ -1913,7 +1913,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMCostCenterName.AlwaysShowMandatoryIcon = False
         Me.bfHRMCostCenterName.AutoSize = True
         Me.bfHRMCostCenterName.BackColor = System.Drawing.SystemColors.Control
-        Me.bfHRMCostCenterName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfHRMCostCenterName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfHRMCostCenterName.BrowseUrl = Nothing
         Me.bfHRMCostCenterName.Caption = ""
         Me.bfHRMCostCenterName.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1923,7 +1923,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMCostCenterName.DataPropertyAndFieldList = CType(resources.GetObject("bfHRMCostCenterName.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfHRMCostCenterName.Description = ""
         Me.bfHRMCostCenterName.DescriptionBoxWidth = 2531
-        Me.bfHRMCostCenterName.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfHRMCostCenterName.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfHRMCostCenterName.ExtraCode = Nothing
         Me.bfHRMCostCenterName.ID = Nothing
         Me.bfHRMCostCenterName.Location = New System.Drawing.Point(504, 66)
@@ -1960,7 +1960,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMDivisionName.AlwaysShowMandatoryIcon = False
         Me.bfHRMDivisionName.AutoSize = True
         Me.bfHRMDivisionName.BackColor = System.Drawing.SystemColors.Control
-        Me.bfHRMDivisionName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfHRMDivisionName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfHRMDivisionName.BrowseUrl = Nothing
         Me.bfHRMDivisionName.Caption = ""
         Me.bfHRMDivisionName.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1970,7 +1970,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMDivisionName.DataPropertyAndFieldList = CType(resources.GetObject("bfHRMDivisionName.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfHRMDivisionName.Description = ""
         Me.bfHRMDivisionName.DescriptionBoxWidth = 2531
-        Me.bfHRMDivisionName.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfHRMDivisionName.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfHRMDivisionName.ExtraCode = Nothing
         Me.bfHRMDivisionName.ID = Nothing
         Me.bfHRMDivisionName.Location = New System.Drawing.Point(504, 42)
@@ -2580,7 +2580,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMStateName.AlwaysShowMandatoryIcon = False
         Me.bfHRMStateName.AutoSize = True
         Me.bfHRMStateName.BackColor = System.Drawing.SystemColors.Control
-        Me.bfHRMStateName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfHRMStateName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfHRMStateName.BrowseUrl = Nothing
         Me.bfHRMStateName.Caption = ""
         Me.bfHRMStateName.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2590,7 +2590,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMStateName.DataPropertyAndFieldList = CType(resources.GetObject("bfHRMStateName.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfHRMStateName.Description = ""
         Me.bfHRMStateName.DescriptionBoxWidth = 2531
-        Me.bfHRMStateName.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfHRMStateName.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfHRMStateName.ExtraCode = Nothing
         Me.bfHRMStateName.ID = Nothing
         Me.bfHRMStateName.Location = New System.Drawing.Point(102, 41)
@@ -2627,7 +2627,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMCountryName.AlwaysShowMandatoryIcon = False
         Me.bfHRMCountryName.AutoSize = True
         Me.bfHRMCountryName.BackColor = System.Drawing.SystemColors.Control
-        Me.bfHRMCountryName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfHRMCountryName.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfHRMCountryName.BrowseUrl = Nothing
         Me.bfHRMCountryName.Caption = ""
         Me.bfHRMCountryName.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2637,7 +2637,7 @@ Partial Class MailMergeSearchForm
         Me.bfHRMCountryName.DataPropertyAndFieldList = CType(resources.GetObject("bfHRMCountryName.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfHRMCountryName.Description = ""
         Me.bfHRMCountryName.DescriptionBoxWidth = 2531
-        Me.bfHRMCountryName.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfHRMCountryName.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfHRMCountryName.ExtraCode = Nothing
         Me.bfHRMCountryName.ID = Nothing
         Me.bfHRMCountryName.Location = New System.Drawing.Point(102, 18)
@@ -2929,7 +2929,7 @@ Partial Class MailMergeSearchForm
         Me.bfTemplate.AlwaysShowMandatoryIcon = False
         Me.bfTemplate.AutoSize = True
         Me.bfTemplate.BackColor = System.Drawing.SystemColors.Control
-        Me.bfTemplate.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Compact
+        Me.bfTemplate.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.DescriptionButton
         Me.bfTemplate.BrowseUrl = Nothing
         Me.bfTemplate.Caption = "Template"
         Me.bfTemplate.CaptionAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2939,7 +2939,7 @@ Partial Class MailMergeSearchForm
         Me.bfTemplate.DataPropertyAndFieldList = CType(resources.GetObject("bfTemplate.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfTemplate.Description = ""
         Me.bfTemplate.DescriptionBoxWidth = 1036
-        Me.bfTemplate.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.bfTemplate.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.bfTemplate.ExtraCode = Nothing
         Me.bfTemplate.ID = Nothing
         Me.bfTemplate.Location = New System.Drawing.Point(6, 19)

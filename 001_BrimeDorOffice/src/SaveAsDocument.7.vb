@@ -192,7 +192,7 @@ Partial Public Class SaveAsDocument
                 ' Convert.ToInt32 throws FormatException if BrowserFieldLayout is not numeric.
                 .BrowserFieldLayout = Convert.ToInt32(XmlUtil.GetAttributeValue("BrowserFieldLayout", xmlNode, Nothing))
             Else
-                .BrowserFieldLayout = BrowserFieldLayout.Default
+                .BrowserFieldLayout = BrowserFieldLayout.TextBoxButtonDescription
             End If
 
         End With

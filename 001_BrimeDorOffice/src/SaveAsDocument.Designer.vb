@@ -167,7 +167,7 @@ Partial Class SaveAsDocument
         Me.browseFieldDocumentType.AlwaysShowMandatoryIcon = False
         Me.browseFieldDocumentType.AutoSize = True
         Me.browseFieldDocumentType.BackColor = System.Drawing.Color.Transparent
-        Me.browseFieldDocumentType.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Vertical
+        Me.browseFieldDocumentType.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.browseFieldDocumentType.BrowseUrl = Nothing
         Me.browseFieldDocumentType.Caption = "Type"
         Me.browseFieldDocumentType.CaptionAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -177,7 +177,7 @@ Partial Class SaveAsDocument
         Me.browseFieldDocumentType.DataPropertyAndFieldList = CType(resources.GetObject("browseFieldDocumentType.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.browseFieldDocumentType.Description = ""
         Me.browseFieldDocumentType.DescriptionBoxWidth = 309
-        Me.browseFieldDocumentType.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.browseFieldDocumentType.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.browseFieldDocumentType.ExtraCode = Nothing
         Me.browseFieldDocumentType.ForeColor = System.Drawing.SystemColors.ControlText
         Me.browseFieldDocumentType.ID = Nothing
@@ -240,7 +240,7 @@ Partial Class SaveAsDocument
         Me.textFieldSubject.TabIndex = 1
         Me.textFieldSubject.TextFieldMaxLength = 255
         Me.textFieldSubject.UseAlternateMandatoryProvider = False
-        Me.textFieldSubject.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.Ignore
+        Me.textFieldSubject.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.Text
         '
         'pnlGrayLineSeparator1
         '
@@ -737,7 +737,7 @@ Partial Class SaveAsDocument
         Me.textFieldSummary.TabIndex = 5
         Me.textFieldSummary.TextFieldMaxLength = 200
         Me.textFieldSummary.UseAlternateMandatoryProvider = False
-        Me.textFieldSummary.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.Ignore
+        Me.textFieldSummary.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.Text
         '
         'optFieldPublish
         '
@@ -769,7 +769,7 @@ Partial Class SaveAsDocument
         Me.browseFieldParent.AlwaysShowMandatoryIcon = False
         Me.browseFieldParent.AutoSize = True
         Me.browseFieldParent.BackColor = System.Drawing.Color.Transparent
-        Me.browseFieldParent.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.Vertical
+        Me.browseFieldParent.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.browseFieldParent.BrowseUrl = Nothing
         Me.browseFieldParent.Caption = "Parent"
         Me.browseFieldParent.CaptionAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -780,7 +780,7 @@ Partial Class SaveAsDocument
         Me.browseFieldParent.Description = ""
         Me.browseFieldParent.DescriptionBoxWidth = 309
         Me.browseFieldParent.Dock = System.Windows.Forms.DockStyle.Top
-        Me.browseFieldParent.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.browseFieldParent.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.browseFieldParent.ExtraCode = Nothing
         Me.browseFieldParent.Font = New System.Drawing.Font("Segoe UI", 8.25!)
         Me.browseFieldParent.ForeColor = System.Drawing.SystemColors.ControlText
@@ -1024,7 +1024,7 @@ Partial Class SaveAsDocument
         Me.textFieldVersionToUse.TabIndex = 1
         Me.textFieldVersionToUse.TextFieldMaxLength = 32767
         Me.textFieldVersionToUse.UseAlternateMandatoryProvider = False
-        Me.textFieldVersionToUse.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.Ignore
+        Me.textFieldVersionToUse.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.Text
         '
         'optFieldSaveAs
         '
@@ -1090,7 +1090,7 @@ Partial Class SaveAsDocument
         Me.browseFieldAccount.DataPropertyAndFieldList = CType(resources.GetObject("browseFieldAccount.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.browseFieldAccount.Description = Nothing
         Me.browseFieldAccount.DescriptionBoxWidth = 190
-        Me.browseFieldAccount.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.browseFieldAccount.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.browseFieldAccount.ExtraCode = Nothing
         Me.browseFieldAccount.ID = Nothing
         Me.browseFieldAccount.Location = New System.Drawing.Point(0, 0)
@@ -1124,7 +1124,7 @@ Partial Class SaveAsDocument
         Me.browseFieldOpportunity.DataPropertyAndFieldList = CType(resources.GetObject("browseFieldOpportunity.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.browseFieldOpportunity.Description = Nothing
         Me.browseFieldOpportunity.DescriptionBoxWidth = 190
-        Me.browseFieldOpportunity.Entity = BrimeDor.Office.Controls.StandardBrowser.None
+        Me.browseFieldOpportunity.Entity = BrimeDor.Office.Controls.StandardBrowser.Empty
         Me.browseFieldOpportunity.ExtraCode = Nothing
         Me.browseFieldOpportunity.ID = Nothing
         Me.browseFieldOpportunity.Location = New System.Drawing.Point(0, 0)

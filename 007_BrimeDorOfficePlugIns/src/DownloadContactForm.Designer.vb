@@ -181,7 +181,7 @@ Partial Class DownloadContactForm
         Me.brwResource.AlwaysShowMandatoryIcon = False
         Me.brwResource.AutoSize = True
         Me.brwResource.BackColor = System.Drawing.SystemColors.Control
-        Me.brwResource.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.FillWidthLevel1
+        Me.brwResource.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.brwResource.BrowseUrl = ""
         Me.brwResource.Caption = "Resource"
         Me.brwResource.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
@@ -189,7 +189,7 @@ Partial Class DownloadContactForm
         Me.brwResource.DataPropertyAndFieldList = CType(resources.GetObject("brwResource.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.brwResource.Description = Nothing
         Me.brwResource.DescriptionBoxWidth = 194
-        Me.brwResource.Entity = BrimeDor.Office.Controls.StandardBrowser.Employees
+        Me.brwResource.Entity = BrimeDor.Office.Controls.StandardBrowser.Resource
         Me.brwResource.ExtraCode = Nothing
         Me.brwResource.ID = Nothing
         Me.brwResource.Location = New System.Drawing.Point(6, 327)
@@ -215,7 +215,7 @@ Partial Class DownloadContactForm
         Me.brwAccount.AlwaysShowMandatoryIcon = False
         Me.brwAccount.AutoSize = True
         Me.brwAccount.BackColor = System.Drawing.SystemColors.Control
-        Me.brwAccount.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.FillWidthLevel1
+        Me.brwAccount.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.brwAccount.BrowseUrl = ""
         Me.brwAccount.Caption = "Account"
         Me.brwAccount.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
@@ -223,7 +223,7 @@ Partial Class DownloadContactForm
         Me.brwAccount.DataPropertyAndFieldList = CType(resources.GetObject("brwAccount.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.brwAccount.Description = Nothing
         Me.brwAccount.DescriptionBoxWidth = 194
-        Me.brwAccount.Entity = BrimeDor.Office.Controls.StandardBrowser.CRMAccount
+        Me.brwAccount.Entity = BrimeDor.Office.Controls.StandardBrowser.Account
         Me.brwAccount.ExtraCode = Nothing
         Me.brwAccount.ID = Nothing
         Me.brwAccount.Location = New System.Drawing.Point(7, 295)
@@ -249,7 +249,7 @@ Partial Class DownloadContactForm
         Me.brwManager.AlwaysShowMandatoryIcon = False
         Me.brwManager.AutoSize = True
         Me.brwManager.BackColor = System.Drawing.SystemColors.Control
-        Me.brwManager.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.FillWidthLevel1
+        Me.brwManager.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.brwManager.BrowseUrl = ""
         Me.brwManager.Caption = "Manager"
         Me.brwManager.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
@@ -257,7 +257,7 @@ Partial Class DownloadContactForm
         Me.brwManager.DataPropertyAndFieldList = CType(resources.GetObject("brwManager.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.brwManager.Description = Nothing
         Me.brwManager.DescriptionBoxWidth = 194
-        Me.brwManager.Entity = BrimeDor.Office.Controls.StandardBrowser.Employees
+        Me.brwManager.Entity = BrimeDor.Office.Controls.StandardBrowser.Resource
         Me.brwManager.ExtraCode = Nothing
         Me.brwManager.ID = Nothing
         Me.brwManager.Location = New System.Drawing.Point(7, 263)

@@ -177,9 +177,9 @@ Public Class DownloadContactForm
         End If
 
         If optResources.Checked Then
-            brwResource.Entity = StandardBrowser.Employees
+            brwResource.Entity = StandardBrowser.Resource
         Else
-            brwResource.Entity = StandardBrowser.BusinessPartner
+            brwResource.Entity = StandardBrowser.Account
         End If
 
     End Sub

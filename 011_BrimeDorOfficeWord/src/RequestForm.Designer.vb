@@ -95,7 +95,7 @@ Partial Class RequestForm
         Me.bfProject.AlwaysShowMandatoryIcon = False
         Me.bfProject.AutoSize = True
         Me.bfProject.BackColor = System.Drawing.SystemColors.Control
-        Me.bfProject.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.AlwaysCaptionAbove
+        Me.bfProject.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfProject.BrowseUrl = Nothing
         Me.bfProject.Caption = "Project"
         Me.bfProject.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -103,7 +103,7 @@ Partial Class RequestForm
         Me.bfProject.DataPropertyAndFieldList = CType(resources.GetObject("bfProject.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfProject.Description = Nothing
         Me.bfProject.DescriptionBoxWidth = 194
-        Me.bfProject.Entity = BrimeDor.Office.Controls.StandardBrowser.Projects
+        Me.bfProject.Entity = BrimeDor.Office.Controls.StandardBrowser.Project
         Me.bfProject.ExtraCode = Nothing
         Me.bfProject.ID = "BrowseProject"
         Me.bfProject.Location = New System.Drawing.Point(12, 299)
@@ -129,7 +129,7 @@ Partial Class RequestForm
         Me.bfDocument.AlwaysShowMandatoryIcon = False
         Me.bfDocument.AutoSize = True
         Me.bfDocument.BackColor = System.Drawing.SystemColors.Control
-        Me.bfDocument.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.AlwaysCaptionAbove
+        Me.bfDocument.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfDocument.BrowseUrl = Nothing
         Me.bfDocument.Caption = "Document"
         Me.bfDocument.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -137,7 +137,7 @@ Partial Class RequestForm
         Me.bfDocument.DataPropertyAndFieldList = CType(resources.GetObject("bfDocument.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfDocument.Description = Nothing
         Me.bfDocument.DescriptionBoxWidth = 194
-        Me.bfDocument.Entity = BrimeDor.Office.Controls.StandardBrowser.Documents
+        Me.bfDocument.Entity = BrimeDor.Office.Controls.StandardBrowser.Document
         Me.bfDocument.ExtraCode = Nothing
         Me.bfDocument.ID = "BrowseDocument"
         Me.bfDocument.Location = New System.Drawing.Point(12, 267)
@@ -163,7 +163,7 @@ Partial Class RequestForm
         Me.bfAccount.AlwaysShowMandatoryIcon = False
         Me.bfAccount.AutoSize = True
         Me.bfAccount.BackColor = System.Drawing.SystemColors.Control
-        Me.bfAccount.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.AlwaysCaptionAbove
+        Me.bfAccount.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfAccount.BrowseUrl = Nothing
         Me.bfAccount.Caption = "Account"
         Me.bfAccount.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -171,7 +171,7 @@ Partial Class RequestForm
         Me.bfAccount.DataPropertyAndFieldList = CType(resources.GetObject("bfAccount.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfAccount.Description = Nothing
         Me.bfAccount.DescriptionBoxWidth = 194
-        Me.bfAccount.Entity = BrimeDor.Office.Controls.StandardBrowser.Accounts
+        Me.bfAccount.Entity = BrimeDor.Office.Controls.StandardBrowser.Account
         Me.bfAccount.ExtraCode = Nothing
         Me.bfAccount.ID = "BrowseAccount"
         Me.bfAccount.Location = New System.Drawing.Point(12, 235)
@@ -197,7 +197,7 @@ Partial Class RequestForm
         Me.bfItem.AlwaysShowMandatoryIcon = False
         Me.bfItem.AutoSize = True
         Me.bfItem.BackColor = System.Drawing.SystemColors.Control
-        Me.bfItem.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.AlwaysCaptionAbove
+        Me.bfItem.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfItem.BrowseUrl = Nothing
         Me.bfItem.Caption = "Item"
         Me.bfItem.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -205,7 +205,7 @@ Partial Class RequestForm
         Me.bfItem.DataPropertyAndFieldList = CType(resources.GetObject("bfItem.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfItem.Description = Nothing
         Me.bfItem.DescriptionBoxWidth = 194
-        Me.bfItem.Entity = BrimeDor.Office.Controls.StandardBrowser.Items
+        Me.bfItem.Entity = BrimeDor.Office.Controls.StandardBrowser.Item
         Me.bfItem.ExtraCode = Nothing
         Me.bfItem.ID = "BrowseItem"
         Me.bfItem.Location = New System.Drawing.Point(12, 203)
@@ -335,7 +335,7 @@ Partial Class RequestForm
         Me.bfResource.AlwaysShowMandatoryIcon = False
         Me.bfResource.AutoSize = True
         Me.bfResource.BackColor = System.Drawing.SystemColors.Control
-        Me.bfResource.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.AlwaysCaptionAbove
+        Me.bfResource.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfResource.BrowseUrl = Nothing
         Me.bfResource.Caption = "Resource"
         Me.bfResource.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -343,7 +343,7 @@ Partial Class RequestForm
         Me.bfResource.DataPropertyAndFieldList = CType(resources.GetObject("bfResource.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfResource.Description = Nothing
         Me.bfResource.DescriptionBoxWidth = 194
-        Me.bfResource.Entity = BrimeDor.Office.Controls.StandardBrowser.Hrms_employees
+        Me.bfResource.Entity = BrimeDor.Office.Controls.StandardBrowser.Resource
         Me.bfResource.ExtraCode = Nothing
         Me.bfResource.ID = "BrowseResource"
         Me.bfResource.Location = New System.Drawing.Point(12, 44)
@@ -369,7 +369,7 @@ Partial Class RequestForm
         Me.bfType.AlwaysShowMandatoryIcon = False
         Me.bfType.AutoSize = True
         Me.bfType.BackColor = System.Drawing.SystemColors.Control
-        Me.bfType.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.AlwaysCaptionAbove
+        Me.bfType.BrowserFieldLayout = BrimeDor.Office.Controls.BrowserFieldLayout.TextBoxButtonDescription
         Me.bfType.BrowseUrl = Nothing
         Me.bfType.Caption = "Type"
         Me.bfType.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -377,7 +377,7 @@ Partial Class RequestForm
         Me.bfType.DataPropertyAndFieldList = CType(resources.GetObject("bfType.DataPropertyAndFieldList"), System.Collections.Generic.Dictionary(Of String, String))
         Me.bfType.Description = Nothing
         Me.bfType.DescriptionBoxWidth = 194
-        Me.bfType.Entity = BrimeDor.Office.Controls.StandardBrowser.WflRequest
+        Me.bfType.Entity = BrimeDor.Office.Controls.StandardBrowser.RequestType
         Me.bfType.ExtraCode = Nothing
         Me.bfType.ID = "BrowseType"
         Me.bfType.Location = New System.Drawing.Point(12, 12)

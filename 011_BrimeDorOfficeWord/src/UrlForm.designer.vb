@@ -135,7 +135,7 @@ Partial Class UrlForm
         Me.txtURL.Size = New System.Drawing.Size(443, 29)
         Me.txtURL.TabIndex = 15
         Me.txtURL.TextFieldMaxLength = 32767
-        Me.txtURL.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.All
+        Me.txtURL.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.Text
         '
         'txtLink
         '
@@ -162,7 +162,7 @@ Partial Class UrlForm
         Me.txtLink.Size = New System.Drawing.Size(443, 29)
         Me.txtLink.TabIndex = 14
         Me.txtLink.TextFieldMaxLength = 32767
-        Me.txtLink.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.All
+        Me.txtLink.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.Text
         '
         'UrlForm
         '

@@ -1146,15 +1146,15 @@ Namespace OfficeModel.DocumentModel
 
                 Dim openDocumentDialog As OpenDocument
                 If docID > 0 Then
-                    openDocumentDialog = New OpenDocument(StandardBrowser.MasterDocumentBrowser, "MSWORD", docID, DomainURL, docGUID)
+                    openDocumentDialog = New OpenDocument(StandardBrowser.DocumentAttachmentCountForWord, "MSWORD", docID, DomainURL, docGUID)
                 Else
                     Select Case uiHelper.OfficeApplicationType
                         Case OfficeApplicationType.Word
-                            openDocumentDialog = New OpenDocument(StandardBrowser.MasterDocumentBrowser, "MSWORD", -1, Nothing, Nothing)
+                            openDocumentDialog = New OpenDocument(StandardBrowser.DocumentAttachmentCountForWord, "MSWORD", -1, Nothing, Nothing)
                         Case OfficeApplicationType.Excel
-                            openDocumentDialog = New OpenDocument(StandardBrowser.MasterWorkbookBrowser, "MSEXCEL", -1, Nothing, Nothing)
+                            openDocumentDialog = New OpenDocument(StandardBrowser.DocumentAttachmentCountForExcel, "MSEXCEL", -1, Nothing, Nothing)
                         Case OfficeApplicationType.PowerPoint
-                            openDocumentDialog = New OpenDocument(StandardBrowser.MasterPresentationBrowser, "MSPOWERPOINT", -1, Nothing, Nothing)
+                            openDocumentDialog = New OpenDocument(StandardBrowser.DocumentAttachmentCountForPPoint, "MSPOWERPOINT", -1, Nothing, Nothing)
                         Case Else
                             Throw New ArgumentOutOfRangeException("uiHelper", "Function only caters to MSWORD, MSEXCEL and MSPOWERPOINT")
                     End Select
