@@ -90,9 +90,9 @@ namespace BrimeDor.Office
             get
             {
                 bool bIsSaved = _officeApplication.ActivePresentation.Saved == MsoTriState.msoTrue;
-                // True only when PowerPoint reports the presentation as saved and its name still
-                // matches the default pattern.
-                return bIsSaved && _pDefaultDocumentName.IsMatch(_officeApplication.ActivePresentation.Name);
+                // True only when PowerPoint reports the presentation as saved and its name no
+                // longer matches the default pattern of a presentation never given a file name.
+                return bIsSaved && !_pDefaultDocumentName.IsMatch(_officeApplication.ActivePresentation.Name);
             }
         }
 

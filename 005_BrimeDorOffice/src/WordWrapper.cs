@@ -73,10 +73,10 @@ namespace BrimeDor.Office
         {
             get
             {
-                // True only when Word reports the document as saved and its name still matches the
-                // default pattern.
+                // True only when Word reports the document as saved and its name no longer matches
+                // the default pattern of a document never given a file name.
                 return _officeApplication.ActiveDocument.Saved &&
-                    _pDefaultDocumentName.IsMatch(_officeApplication.ActiveDocument.Name);
+                    !_pDefaultDocumentName.IsMatch(_officeApplication.ActiveDocument.Name);
             }
         }
 

@@ -4,7 +4,7 @@ using System.Windows.Forms;
 using System.Reflection;
 using EXO = Microsoft.Office.Interop.Excel;
 using OFF = Microsoft.Office.Core;
-using CALVETRO.Office;
+using BrimeDor.Office;
 using System.Collections;
 
 namespace BrimeDor.Office.PlugInModel

@@ -79,9 +79,9 @@ namespace BrimeDor.Office.PlugInModel
 					// Creates a new instance on every call; OneInstanceOnly is not consulted here.
 					ePlugIn = (IPlugIn) AppDomain.CurrentDomain.CreateInstanceAndUnwrap(oInfo.Assembly, oInfo.ClassName);
 					ePlugIn.OfficeWrapper = _officeWrapper;
-					// Resets the names using the key passed in, so PlugInName becomes the long key
-					// rather than the bare configured name.
-					oInfo.SetAssemblyPlugInNames(name, oInfo.Assembly);
+					// Resets the names from the configured plug-in name, so PlugInName stays the bare
+					// name and the long name stays "Assembly.Name".
+					oInfo.SetAssemblyPlugInNames(oInfo.AssemblyPlugInName, oInfo.Assembly);
 					ePlugIn.PlugInInfo = oInfo;
 					return ePlugIn;
 				}
@@ -190,19 +190,19 @@ namespace BrimeDor.Office.PlugInModel
 			bool bSupportedOfficeApp = false;
             // Checks are tested in this order and the first match wins; any overlap between the
             // wrapper's flags and the supported bits is enough.
-            if (_officeWrapper.IsWord && ((supportedOfficeApplication & OfficeApplication.MicrosoftWord) > 0))
+            if (_officeWrapper.IsWord && ((supportedOfficeApplication & OfficeApplication.Word) > 0))
             {
                 bSupportedOfficeApp = true;
             }
-            else if (_officeWrapper.IsOutlook && ((supportedOfficeApplication & OfficeApplication.MicrosoftOutlook) > 0))
+            else if (_officeWrapper.IsOutlook && ((supportedOfficeApplication & OfficeApplication.Outlook) > 0))
             {
                 bSupportedOfficeApp = true;
             }
-            else if (_officeWrapper.IsExcel && ((supportedOfficeApplication & OfficeApplication.MicrosoftExcel) > 0))
+            else if (_officeWrapper.IsExcel && ((supportedOfficeApplication & OfficeApplication.Excel) > 0))
             {
                 bSupportedOfficeApp = true;
             }
-			else if (_officeWrapper.IsPowerPoint && ((supportedOfficeApplication & OfficeApplication.MicrosoftPowerPoint) > 0))
+			else if (_officeWrapper.IsPowerPoint && ((supportedOfficeApplication & OfficeApplication.PowerPoint) > 0))
 			{
 				bSupportedOfficeApp = true;
 			}

@@ -1,0 +1,639 @@
+// Stand-in for Office (not Office itself): Outlook's object model, with an in-memory
+// application: a store of folders holding mail, contact, task and appointment items, an
+// explorer over a folder and an inspector per open item.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Runtime.InteropServices;
+using System.Text.RegularExpressions;
+
+namespace Microsoft.Office.Interop.Outlook
+{
+    public enum OlItemType { olMailItem = 0, olAppointmentItem = 1, olContactItem = 2, olTaskItem = 3, olJournalItem = 4, olNoteItem = 5, olPostItem = 6, olDistributionListItem = 7 }
+    public enum OlObjectClass { olApplication = 0, olNamespace = 1, olFolder = 2, olRecipient = 4, olAttachment = 5, olAppointment = 26, olContact = 40, olMail = 43, olTask = 48, olExplorer = 34, olInspector = 35, olMeetingRequest = 53 }
+    public enum OlBodyFormat { olFormatUnspecified = 0, olFormatPlain = 1, olFormatHTML = 2, olFormatRichText = 3 }
+    public enum OlImportance { olImportanceLow = 0, olImportanceNormal = 1, olImportanceHigh = 2 }
+    public enum OlFlagIcon { olNoFlagIcon = 0, olPurpleFlagIcon = 1, olOrangeFlagIcon = 2, olGreenFlagIcon = 3, olYellowFlagIcon = 4, olBlueFlagIcon = 5, olRedFlagIcon = 6 }
+    public enum OlPane { olOutlookBar = 1, olFolderList = 2, olPreview = 3, olNavigationPane = 4 }
+    public enum OlDefaultFolders { olFolderDeletedItems = 3, olFolderOutbox = 4, olFolderSentMail = 5, olFolderInbox = 6, olFolderCalendar = 9, olFolderContacts = 10, olFolderJournal = 11, olFolderNotes = 12, olFolderTasks = 13, olFolderDrafts = 16, olFolderJunk = 23 }
+    public enum OlTaskStatus { olTaskNotStarted = 0, olTaskInProgress = 1, olTaskComplete = 2, olTaskWaiting = 3, olTaskDeferred = 4 }
+    public enum OlMailRecipientType { olOriginator = 0, olTo = 1, olCC = 2, olBCC = 3 }
+    public enum OlMeetingRecipientType { olOrganizer = 0, olRequired = 1, olOptional = 2, olResource = 3 }
+    public enum OlAttachmentType { olByValue = 1, olByReference = 4, olEmbeddeditem = 5, olOLE = 6 }
+
+    [ComImport, Guid("00063001-0000-0000-C000-000000000046"), CoClass(typeof(ApplicationClass))]
+    public interface Application
+    {
+        NameSpace Session { get; }
+        string Version { get; }
+        NameSpace GetNamespace(string Type);
+        Inspector ActiveInspector();
+        Explorer ActiveExplorer();
+        object ActiveWindow();
+        dynamic CreateItem(OlItemType ItemType);
+        void Quit();
+    }
+
+    public interface NameSpace
+    {
+        Recipient CurrentUser { get; }
+        Folders Folders { get; }
+        MAPIFolder GetDefaultFolder(OlDefaultFolders FolderType);
+        dynamic GetItemFromID(string EntryIDItem, [Optional] object EntryIDStore);
+    }
+
+    public interface MAPIFolder
+    {
+        string Name { get; }
+        string EntryID { get; }
+        string FolderPath { get; }
+        Items Items { get; }
+        Folders Folders { get; }
+        OlItemType DefaultItemType { get; }
+    }
+
+    public interface Folder : MAPIFolder { }
+
+    public interface Folders : IEnumerable
+    {
+        int Count { get; }
+        Folder this[object Index] { get; }
+        Folder Add(string Name, [Optional] object Type);
+    }
+
+    public interface Items : IEnumerable
+    {
+        int Count { get; }
+        dynamic this[object Index] { get; }
+        Items Restrict(string Filter);
+        dynamic Find(string Filter);
+        dynamic FindNext();
+        dynamic Add([Optional] object Type);
+    }
+
+    public interface Explorer
+    {
+        NameSpace Session { get; }
+        Selection Selection { get; }
+        MAPIFolder CurrentFolder { get; set; }
+        bool IsPaneVisible(OlPane Pane);
+        void Activate();
+    }
+
+    public interface Inspector
+    {
+        object CurrentItem { get; }
+        object WordEditor { get; }
+        void Activate();
+        void Close(object SaveMode);
+    }
+
+    public interface Selection : IEnumerable
+    {
+        int Count { get; }
+        dynamic this[object Index] { get; }
+    }
+
+    public interface Attachments : IEnumerable
+    {
+        int Count { get; }
+        Attachment this[object Index] { get; }
+        Attachment Add(object Source, [Optional] object Type, [Optional] object Position, [Optional] object DisplayName);
+    }
+
+    public interface Attachment
+    {
+        string FileName { get; }
+        string DisplayName { get; set; }
+        void SaveAsFile(string Path);
+        void Delete();
+    }
+
+    public interface Recipients : IEnumerable
+    {
+        int Count { get; }
+        Recipient this[object Index] { get; }
+        Recipient Add(string Name);
+    }
+
+    public interface Recipient
+    {
+        string Name { get; }
+        string Address { get; }
+        int Type { get; set; }
+        bool Resolved { get; }
+        bool Resolve();
+    }
+
+    /// <summary>What every kind of item has.</summary>
+    public interface OutlookItemBase
+    {
+        OlObjectClass Class { get; }
+        string EntryID { get; }
+        string MessageClass { get; set; }
+        string Subject { get; set; }
+        string Body { get; set; }
+        string Categories { get; set; }
+        bool Saved { get; }
+        Attachments Attachments { get; }
+        Inspector GetInspector { get; }
+        void Save();
+        void Display([Optional] object Modal);
+        void Delete();
+        object Move(MAPIFolder DestFldr);
+    }
+
+    public interface MailItem : OutlookItemBase
+    {
+        string To { get; set; }
+        string CC { get; set; }
+        string BCC { get; set; }
+        string HTMLBody { get; set; }
+        OlBodyFormat BodyFormat { get; set; }
+        OlImportance Importance { get; set; }
+        OlFlagIcon FlagIcon { get; set; }
+        bool UnRead { get; set; }
+        bool Sent { get; }
+        string SenderName { get; }
+        string SenderEmailAddress { get; }
+        DateTime ReceivedTime { get; }
+        DateTime SentOn { get; }
+        string ConversationIndex { get; }
+        Recipients Recipients { get; }
+        MailItem Reply();
+        void Send();
+    }
+
+    public interface ContactItem : OutlookItemBase
+    {
+        string FirstName { get; set; }
+        string LastName { get; set; }
+        string FullName { get; }
+        string CompanyName { get; set; }
+        string JobTitle { get; set; }
+        string Email1Address { get; set; }
+        string Email2Address { get; set; }
+        string Email3Address { get; set; }
+        string CustomerID { get; set; }
+        string PrimaryTelephoneNumber { get; set; }
+        string BusinessTelephoneNumber { get; set; }
+        string MobileTelephoneNumber { get; set; }
+        string MailingAddressStreet { get; set; }
+        string MailingAddressCity { get; set; }
+        string MailingAddressState { get; set; }
+        string MailingAddressPostalCode { get; set; }
+        string MailingAddressCountry { get; set; }
+    }
+
+    public interface TaskItem : OutlookItemBase
+    {
+        string Owner { get; set; }
+        int PercentComplete { get; set; }
+        OlTaskStatus Status { get; set; }
+        DateTime DueDate { get; set; }
+    }
+
+    public interface AppointmentItem : OutlookItemBase
+    {
+        DateTime Start { get; set; }
+        DateTime End { get; set; }
+        string Location { get; set; }
+        Recipients Recipients { get; }
+    }
+}
+
+namespace Microsoft.Office.Interop.Outlook
+{
+    /// <summary>The in-memory Outlook; "Outlook.Application" for CreateObject and New Application.</summary>
+    [ProgId("Outlook.Application")]
+    public class ApplicationClass : Application, NameSpace
+    {
+        internal readonly FolderClass Root;
+        internal readonly StandIn.Explorer Explorer;
+        internal readonly List<InspectorClass> Inspectors = new List<InspectorClass>();
+        private readonly Dictionary<OlDefaultFolders, FolderClass> _defaults = new Dictionary<OlDefaultFolders, FolderClass>();
+
+        public ApplicationClass()
+        {
+            Root = new FolderClass(this, null, "Personal Folders", OlItemType.olMailItem);
+            AddDefault(OlDefaultFolders.olFolderInbox, "Inbox", OlItemType.olMailItem);
+            AddDefault(OlDefaultFolders.olFolderOutbox, "Outbox", OlItemType.olMailItem);
+            AddDefault(OlDefaultFolders.olFolderSentMail, "Sent Items", OlItemType.olMailItem);
+            AddDefault(OlDefaultFolders.olFolderDeletedItems, "Deleted Items", OlItemType.olMailItem);
+            AddDefault(OlDefaultFolders.olFolderDrafts, "Drafts", OlItemType.olMailItem);
+            AddDefault(OlDefaultFolders.olFolderJunk, "Junk E-mail", OlItemType.olMailItem);
+            AddDefault(OlDefaultFolders.olFolderCalendar, "Calendar", OlItemType.olAppointmentItem);
+            AddDefault(OlDefaultFolders.olFolderContacts, "Contacts", OlItemType.olContactItem);
+            AddDefault(OlDefaultFolders.olFolderTasks, "Tasks", OlItemType.olTaskItem);
+            AddDefault(OlDefaultFolders.olFolderNotes, "Notes", OlItemType.olNoteItem);
+            AddDefault(OlDefaultFolders.olFolderJournal, "Journal", OlItemType.olJournalItem);
+            Explorer = new StandIn.Explorer(this) { CurrentFolder = _defaults[OlDefaultFolders.olFolderInbox] };
+        }
+
+        private void AddDefault(OlDefaultFolders kind, string name, OlItemType itemType)
+        {
+            var folder = new FolderClass(this, Root, name, itemType);
+            Root.Children.Add(folder);
+            _defaults[kind] = folder;
+        }
+
+        /// <summary>The signed-in user of the stand-in's mailbox.</summary>
+        public Recipient CurrentUser { get; set; } = new RecipientClass("Stand-in User", "user@localhost");
+        public NameSpace Session => this;
+        public string Version => "16.0";
+        public Folders Folders => Root;
+        public NameSpace GetNamespace(string Type) => this;
+        public MAPIFolder GetDefaultFolder(OlDefaultFolders FolderType) => _defaults[FolderType];
+        public Inspector ActiveInspector() => Inspectors.LastOrDefault();
+        public Explorer ActiveExplorer() => Explorer;
+        public object ActiveWindow() => (object)ActiveInspector() ?? Explorer;
+        public void Quit() => Inspectors.Clear();
+
+        public dynamic GetItemFromID(string EntryIDItem, [Optional] object EntryIDStore)
+        {
+            var item = Root.AllItems().FirstOrDefault(i => i.EntryID == EntryIDItem);
+            if (item == null) throw new COMException("The item does not exist.");
+            return item;
+        }
+
+        /// <summary>A new unsaved item; saving puts it in the default folder of its kind.</summary>
+        public dynamic CreateItem(OlItemType ItemType)
+        {
+            switch (ItemType)
+            {
+                case OlItemType.olMailItem: return new MailItemClass(this, _defaults[OlDefaultFolders.olFolderDrafts]);
+                case OlItemType.olContactItem: return new ContactItemClass(this, _defaults[OlDefaultFolders.olFolderContacts]);
+                case OlItemType.olTaskItem: return new TaskItemClass(this, _defaults[OlDefaultFolders.olFolderTasks]);
+                case OlItemType.olAppointmentItem: return new AppointmentItemClass(this, _defaults[OlDefaultFolders.olFolderCalendar]);
+                default: throw new NotSupportedException("The stand-in makes mail, contact, task and appointment items.");
+            }
+        }
+
+        /// <summary>Opens an inspector on the item, which becomes the active window.</summary>
+        internal InspectorClass Open(ItemClass item)
+        {
+            var inspector = Inspectors.FirstOrDefault(i => i.CurrentItem == item) ?? new InspectorClass(this, item);
+            Inspectors.Remove(inspector);
+            Inspectors.Add(inspector);
+            return inspector;
+        }
+    }
+
+    public class FolderClass : Folder, Folders
+    {
+        private readonly ApplicationClass _application;
+        private readonly FolderClass _parent;
+        internal readonly List<FolderClass> Children = new List<FolderClass>();
+        internal readonly List<ItemClass> Contents = new List<ItemClass>();
+
+        internal FolderClass(ApplicationClass application, FolderClass parent, string name, OlItemType itemType)
+        {
+            _application = application;
+            _parent = parent;
+            Name = name;
+            DefaultItemType = itemType;
+        }
+
+        public string Name { get; }
+        public string EntryID { get; } = Guid.NewGuid().ToString("N");
+        public string FolderPath => (_parent == null ? "\\" : _parent.FolderPath + "\\") + Name;
+        public OlItemType DefaultItemType { get; }
+        public Items Items => new ItemsClass(this, Contents);
+        public Folders Folders => this;
+
+        internal IEnumerable<ItemClass> AllItems() => Contents.Concat(Children.SelectMany(c => c.AllItems()));
+
+        public int Count => Children.Count;
+        public Folder this[object Index] => Index is int i ? Children[i - 1] : Children.First(c => string.Equals(c.Name, (string)Index, StringComparison.OrdinalIgnoreCase));
+        public IEnumerator GetEnumerator() => Children.ToList().GetEnumerator();
+
+        public Folder Add(string Name, [Optional] object Type)
+        {
+            var folder = new FolderClass(_application, this, Name, Type is OlItemType t ? t : DefaultItemType);
+            Children.Add(folder);
+            return folder;
+        }
+
+        internal object NewItem() => _application.CreateItem(DefaultItemType);
+    }
+
+    /// <summary>A folder's items, or a filtered view of them ("[Name] = 'value' AND [Other] = true").</summary>
+    public class ItemsClass : Items
+    {
+        private readonly FolderClass _folder;
+        private readonly List<ItemClass> _items;
+        private int _found = -1;
+        private string _filter;
+
+        internal ItemsClass(FolderClass folder, IEnumerable<ItemClass> items)
+        {
+            _folder = folder;
+            _items = items.ToList();
+        }
+
+        public int Count => _items.Count;
+        public dynamic this[object Index] => _items[(int)Index - 1];
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+        public Items Restrict(string Filter) => new ItemsClass(_folder, _items.Where(i => Matches(i, Filter)));
+
+        public dynamic Find(string Filter)
+        {
+            _filter = Filter;
+            _found = -1;
+            return FindNext();
+        }
+
+        public dynamic FindNext()
+        {
+            for (_found++; _found < _items.Count; _found++)
+                if (Matches(_items[_found], _filter)) return _items[_found];
+            return null;
+        }
+
+        public dynamic Add([Optional] object Type)
+        {
+            var item = (ItemClass)_folder.NewItem();
+            item.Folder = _folder;
+            return item;
+        }
+
+        internal static bool Matches(object item, string filter)
+        {
+            foreach (string condition in Regex.Split(filter, @"\s+and\s+", RegexOptions.IgnoreCase))
+            {
+                var m = Regex.Match(condition.Trim(), @"^\[(?<name>[^\]]+)\]\s*(?<op>=|<>)\s*'?(?<value>.*?)'?$");
+                if (!m.Success) throw new ArgumentException("The stand-in cannot read the filter " + filter);
+                var property = item.GetType().GetProperty(m.Groups["name"].Value == "Unread" ? "UnRead" : m.Groups["name"].Value);
+                string actual = Convert.ToString(property?.GetValue(item, null));
+                string expected = m.Groups["value"].Value.Replace("''", "'");
+                bool equal = string.Equals(actual, expected, StringComparison.OrdinalIgnoreCase);
+                if (equal != (m.Groups["op"].Value == "=")) return false;
+            }
+            return true;
+        }
+    }
+
+    public class InspectorClass : Inspector
+    {
+        private readonly ApplicationClass _application;
+        private readonly ItemClass _item;
+        internal InspectorClass(ApplicationClass application, ItemClass item) { _application = application; _item = item; }
+        public object CurrentItem => _item;
+
+        /// <summary>The item's body as a Word document, edited in place.</summary>
+        public object WordEditor => _item.Editor;
+        public void Activate() => _application.Open(_item);
+        public void Close(object SaveMode)
+        {
+            if (SaveMode is int mode && mode == 0) _item.Save();
+            _application.Inspectors.Remove(this);
+        }
+    }
+
+    public class SelectionClass : Selection
+    {
+        internal readonly List<object> Items = new List<object>();
+        public int Count => Items.Count;
+        public dynamic this[object Index] => Items[(int)Index - 1];
+        public IEnumerator GetEnumerator() => Items.ToList().GetEnumerator();
+    }
+
+    public class AttachmentClass : Attachment
+    {
+        internal readonly AttachmentsClass Owner;
+        internal byte[] Content;
+        internal AttachmentClass(AttachmentsClass owner, string fileName, byte[] content) { Owner = owner; FileName = fileName; DisplayName = fileName; Content = content; }
+        public string FileName { get; }
+        public string DisplayName { get; set; }
+        public void SaveAsFile(string Path) => File.WriteAllBytes(Path, Content);
+        public void Delete() => Owner.List.Remove(this);
+    }
+
+    public class AttachmentsClass : Attachments
+    {
+        internal readonly List<AttachmentClass> List = new List<AttachmentClass>();
+        public int Count => List.Count;
+        public Attachment this[object Index] => List[(int)Index - 1];
+        public IEnumerator GetEnumerator() => List.ToList().GetEnumerator();
+
+        /// <summary>Attaches a copy of the file (or of another item's attachment).</summary>
+        public Attachment Add(object Source, [Optional] object Type, [Optional] object Position, [Optional] object DisplayName)
+        {
+            AttachmentClass attachment = Source is AttachmentClass other
+                ? new AttachmentClass(this, other.FileName, other.Content)
+                : new AttachmentClass(this, Path.GetFileName((string)Source), File.ReadAllBytes((string)Source));
+            if (DisplayName is string name) attachment.DisplayName = name;
+            List.Add(attachment);
+            return attachment;
+        }
+    }
+
+    public class RecipientClass : Recipient
+    {
+        internal RecipientClass(string name, string address) { Name = name; Address = address; Type = (int)OlMailRecipientType.olTo; }
+        public string Name { get; }
+        public string Address { get; }
+        public int Type { get; set; }
+        public bool Resolved { get; private set; }
+        public bool Resolve() => Resolved = Address.Contains("@");
+    }
+
+    public class RecipientsClass : Recipients
+    {
+        internal readonly List<RecipientClass> List = new List<RecipientClass>();
+        public int Count => List.Count;
+        public Recipient this[object Index] => List[(int)Index - 1];
+        public IEnumerator GetEnumerator() => List.ToList().GetEnumerator();
+        public Recipient Add(string Name)
+        {
+            var recipient = new RecipientClass(Name, Name);
+            List.Add(recipient);
+            return recipient;
+        }
+        internal string Of(OlMailRecipientType type) => string.Join("; ", List.Where(r => r.Type == (int)type).Select(r => r.Address));
+        internal void Set(OlMailRecipientType type, string addresses)
+        {
+            List.RemoveAll(r => r.Type == (int)type);
+            foreach (string address in (addresses ?? "").Split(new[] { ';', ',' }, StringSplitOptions.RemoveEmptyEntries))
+                List.Add(new RecipientClass(address.Trim(), address.Trim()) { Type = (int)type });
+        }
+    }
+
+    /// <summary>What every stand-in item keeps: where it is, its text, attachments and body editor.</summary>
+    public abstract class ItemClass : OutlookItemBase
+    {
+        protected readonly ApplicationClass Application;
+        internal FolderClass Folder;
+        private readonly AttachmentsClass _attachments = new AttachmentsClass();
+        private Word.DocumentClass _editor;
+        private string _body = "";
+
+        protected ItemClass(ApplicationClass application, FolderClass folder)
+        {
+            Application = application;
+            Folder = folder;
+        }
+
+        public abstract OlObjectClass Class { get; }
+        public string EntryID { get; private set; }
+        public string MessageClass { get; set; }
+        public string Subject { get; set; }
+        public string Categories { get; set; }
+        public bool Saved { get; protected set; }
+        public Attachments Attachments => _attachments;
+        public Inspector GetInspector => Application.Open(this);
+
+        public string Body
+        {
+            get => _editor != null ? _editor.Text : _body;
+            set { _body = value ?? ""; if (_editor != null) _editor.Text = _body; Saved = false; }
+        }
+
+        internal Word.DocumentClass Editor
+        {
+            get
+            {
+                if (_editor == null)
+                {
+                    _editor = new Word.DocumentClass(new Word.ApplicationClass(), Subject ?? "Untitled", null) { Text = _body };
+                    _editor.Owner.Activate(_editor);
+                }
+                return _editor;
+            }
+        }
+
+        public void Save()
+        {
+            if (EntryID == null) EntryID = Guid.NewGuid().ToString("N");
+            if (!Folder.Contents.Contains(this)) Folder.Contents.Add(this);
+            Saved = true;
+        }
+
+        public void Display([Optional] object Modal) => Application.Open(this);
+
+        public void Delete()
+        {
+            Folder.Contents.Remove(this);
+            Application.Inspectors.RemoveAll(i => i.CurrentItem == this);
+        }
+
+        public object Move(MAPIFolder DestFldr)
+        {
+            Folder.Contents.Remove(this);
+            Folder = (FolderClass)DestFldr;
+            Save();
+            return this;
+        }
+    }
+
+    public class MailItemClass : ItemClass, MailItem
+    {
+        private readonly RecipientsClass _recipients = new RecipientsClass();
+
+        internal MailItemClass(ApplicationClass application, FolderClass folder) : base(application, folder)
+        {
+            MessageClass = "IPM.Note";
+            BodyFormat = OlBodyFormat.olFormatPlain;
+            Importance = OlImportance.olImportanceNormal;
+            SenderName = application.CurrentUser.Name;
+            SenderEmailAddress = application.CurrentUser.Address;
+        }
+
+        public override OlObjectClass Class => OlObjectClass.olMail;
+        public string To { get => _recipients.Of(OlMailRecipientType.olTo); set => _recipients.Set(OlMailRecipientType.olTo, value); }
+        public string CC { get => _recipients.Of(OlMailRecipientType.olCC); set => _recipients.Set(OlMailRecipientType.olCC, value); }
+        public string BCC { get => _recipients.Of(OlMailRecipientType.olBCC); set => _recipients.Set(OlMailRecipientType.olBCC, value); }
+        public string HTMLBody { get => "<html><body>" + System.Net.WebUtility.HtmlEncode(Body) + "</body></html>"; set { Body = Regex.Replace(value ?? "", "<[^>]*>", ""); BodyFormat = OlBodyFormat.olFormatHTML; } }
+        public OlBodyFormat BodyFormat { get; set; }
+        public OlImportance Importance { get; set; }
+        public OlFlagIcon FlagIcon { get; set; }
+        public bool UnRead { get; set; }
+        public bool Sent { get; private set; }
+        public string SenderName { get; internal set; }
+        public string SenderEmailAddress { get; internal set; }
+        public DateTime ReceivedTime { get; internal set; }
+        public DateTime SentOn { get; private set; }
+        public string ConversationIndex { get; } = Guid.NewGuid().ToString("N").ToUpperInvariant();
+        public Recipients Recipients => _recipients;
+
+        public MailItem Reply()
+        {
+            var reply = new MailItemClass(Application, Folder) { Subject = "RE: " + Subject, Body = "\r\n\r\n" + Body };
+            reply.To = SenderEmailAddress;
+            return reply;
+        }
+
+        /// <summary>Sends the mail: it goes to Sent Items, and into the Inbox when addressed to the current user.</summary>
+        public void Send()
+        {
+            if (_recipients.Count == 0) throw new InvalidOperationException("The mail has no recipients.");
+            Sent = true;
+            SentOn = DateTime.Now;
+            Move(Application.GetDefaultFolder(OlDefaultFolders.olFolderSentMail));
+            Application.Inspectors.RemoveAll(i => i.CurrentItem == this);
+        }
+    }
+
+    public class ContactItemClass : ItemClass, ContactItem
+    {
+        internal ContactItemClass(ApplicationClass application, FolderClass folder) : base(application, folder) { MessageClass = "IPM.Contact"; }
+        public override OlObjectClass Class => OlObjectClass.olContact;
+        public string FirstName { get; set; }
+        public string LastName { get; set; }
+        public string FullName => ((FirstName ?? "") + " " + (LastName ?? "")).Trim();
+        public string CompanyName { get; set; }
+        public string JobTitle { get; set; }
+        public string Email1Address { get; set; }
+        public string Email2Address { get; set; }
+        public string Email3Address { get; set; }
+        public string CustomerID { get; set; }
+        public string PrimaryTelephoneNumber { get; set; }
+        public string BusinessTelephoneNumber { get; set; }
+        public string MobileTelephoneNumber { get; set; }
+        public string MailingAddressStreet { get; set; }
+        public string MailingAddressCity { get; set; }
+        public string MailingAddressState { get; set; }
+        public string MailingAddressPostalCode { get; set; }
+        public string MailingAddressCountry { get; set; }
+    }
+
+    public class TaskItemClass : ItemClass, TaskItem
+    {
+        internal TaskItemClass(ApplicationClass application, FolderClass folder) : base(application, folder) { MessageClass = "IPM.Task"; }
+        public override OlObjectClass Class => OlObjectClass.olTask;
+        public string Owner { get; set; }
+        public int PercentComplete { get; set; }
+        public OlTaskStatus Status { get; set; }
+        public DateTime DueDate { get; set; } = DateTime.Today;
+    }
+
+    public class AppointmentItemClass : ItemClass, AppointmentItem
+    {
+        private readonly RecipientsClass _recipients = new RecipientsClass();
+        internal AppointmentItemClass(ApplicationClass application, FolderClass folder) : base(application, folder) { MessageClass = "IPM.Appointment"; }
+        public override OlObjectClass Class => OlObjectClass.olAppointment;
+        public DateTime Start { get; set; } = DateTime.Now;
+        public DateTime End { get; set; } = DateTime.Now.AddHours(1);
+        public string Location { get; set; }
+        public Recipients Recipients => _recipients;
+    }
+}
+
+namespace Microsoft.Office.Interop.Outlook.StandIn
+{
+    /// <summary>The stand-in's main window over one folder; its class name is "Explorer", as Outlook's.</summary>
+    public class Explorer : Outlook.Explorer
+    {
+        private readonly ApplicationClass _application;
+        internal Explorer(ApplicationClass application) { _application = application; }
+        public NameSpace Session => _application;
+        public MAPIFolder CurrentFolder { get; set; }
+        public SelectionClass SelectionItems { get; } = new SelectionClass();
+        public Outlook.Selection Selection => SelectionItems;
+        public bool IsPaneVisible(OlPane Pane) => Pane == OlPane.olPreview || Pane == OlPane.olNavigationPane;
+        public void Activate() => _application.Inspectors.Clear();
+    }
+}

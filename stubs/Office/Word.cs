@@ -1,0 +1,412 @@
+// Stand-in for Office (not Office itself): Word's object model, with an in-memory application
+// whose documents are text that opens from and saves to files (StandInFile).
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Runtime.InteropServices;
+using System.Text.RegularExpressions;
+using System.Xml.Linq;
+using Microsoft.Office.Core;
+using Microsoft.Office.StandIn;
+
+namespace Microsoft.Office.Interop.Word
+{
+    public enum WdCollapseDirection { wdCollapseEnd = 0, wdCollapseStart = 1 }
+    public enum WdColorIndex { wdAuto = 0, wdBlack = 1, wdBlue = 2, wdYellow = 7, wdNoHighlight = 0 }
+    public enum WdSelectionType { wdNoSelection = 0, wdSelectionIP = 1, wdSelectionNormal = 2 }
+    public enum WdSaveFormat { wdFormatDocument = 0, wdFormatTemplate = 1, wdFormatText = 2, wdFormatXMLDocument = 12, wdFormatXMLTemplate = 14, wdFormatDocumentDefault = 16 }
+    public enum WdSaveOptions { wdDoNotSaveChanges = 0, wdPromptToSaveChanges = -2, wdSaveChanges = -1 }
+
+    [ComImport, Guid("00020970-0000-0000-C000-000000000046"), CoClass(typeof(ApplicationClass))]
+    public interface Application
+    {
+        Document ActiveDocument { get; }
+        Documents Documents { get; }
+        Selection Selection { get; }
+        Options Options { get; }
+        bool Visible { get; set; }
+        string Version { get; }
+        void Quit([Optional] ref object SaveChanges, [Optional] ref object OriginalFormat, [Optional] ref object RouteDocument);
+    }
+
+    public interface Documents : IEnumerable
+    {
+        int Count { get; }
+        Document this[object index] { get; }
+        Document Add([Optional] ref object Template, [Optional] ref object NewTemplate, [Optional] ref object DocumentType, [Optional] ref object Visible);
+        Document Open(ref object FileName, [Optional] ref object ConfirmConversions, [Optional] ref object ReadOnly, [Optional] ref object AddToRecentFiles,
+            [Optional] ref object PasswordDocument, [Optional] ref object PasswordTemplate, [Optional] ref object Revert, [Optional] ref object WritePasswordDocument,
+            [Optional] ref object WritePasswordTemplate, [Optional] ref object Format, [Optional] ref object Encoding, [Optional] ref object Visible,
+            [Optional] ref object OpenAndRepair, [Optional] ref object DocumentDirection, [Optional] ref object NoEncodingDialog, [Optional] ref object XMLTransform);
+    }
+
+    public interface Document
+    {
+        Application Application { get; }
+        string Name { get; }
+        string Path { get; }
+        string FullName { get; }
+        bool Saved { get; set; }
+        bool ReadOnly { get; }
+        Range Content { get; }
+        Window ActiveWindow { get; }
+        InlineShapes InlineShapes { get; }
+        Hyperlinks Hyperlinks { get; }
+        RangeList Words { get; }
+        RangeList Sentences { get; }
+        RangeList Characters { get; }
+        object CustomDocumentProperties { get; }
+        Range Range([Optional] ref object Start, [Optional] ref object End);
+        void Activate();
+        void Save();
+        void SaveAs([Optional] ref object FileName, [Optional] ref object FileFormat, [Optional] ref object LockComments, [Optional] ref object Password,
+            [Optional] ref object AddToRecentFiles, [Optional] ref object WritePassword, [Optional] ref object ReadOnlyRecommended, [Optional] ref object EmbedTrueTypeFonts,
+            [Optional] ref object SaveNativePictureFormat, [Optional] ref object SaveFormsData, [Optional] ref object SaveAsAOCELetter, [Optional] ref object Encoding,
+            [Optional] ref object InsertLineBreaks, [Optional] ref object AllowSubstitutions, [Optional] ref object LineEnding, [Optional] ref object AddBiDiMarks);
+        void Close([Optional] ref object SaveChanges, [Optional] ref object OriginalFormat, [Optional] ref object RouteDocument);
+    }
+
+    public interface Range
+    {
+        int Start { get; set; }
+        int End { get; set; }
+        string Text { get; set; }
+        WdColorIndex HighlightColorIndex { get; set; }
+        InlineShapes InlineShapes { get; }
+        Hyperlinks Hyperlinks { get; }
+        void InsertAfter(string Text);
+        void InsertBefore(string Text);
+        void Collapse([Optional] ref object Direction);
+        object Delete([Optional] ref object Unit, [Optional] ref object Count);
+        void Select();
+    }
+
+    public interface RangeList : IEnumerable
+    {
+        int Count { get; }
+        Range this[int index] { get; }
+    }
+
+    public interface Selection
+    {
+        Range Range { get; }
+        WdSelectionType Type { get; }
+        string Text { get; }
+        void TypeText(string Text);
+        void TypeParagraph();
+        void Collapse([Optional] ref object Direction);
+    }
+
+    public interface Options
+    {
+        bool Overtype { get; set; }
+        bool ReplaceSelection { get; set; }
+    }
+
+    public interface Window
+    {
+        void SetFocus();
+        void Activate();
+    }
+
+    public interface InlineShapes : IEnumerable
+    {
+        int Count { get; }
+        InlineShape AddPicture(string FileName, [Optional] ref object LinkToFile, [Optional] ref object SaveWithDocument, [Optional] ref object Range);
+    }
+
+    public interface InlineShape
+    {
+        string FileName { get; }
+        Range Range { get; }
+    }
+
+    public interface Hyperlinks : IEnumerable
+    {
+        int Count { get; }
+        Hyperlink Add(object Anchor, [Optional] ref object Address, [Optional] ref object SubAddress, [Optional] ref object ScreenTip, [Optional] ref object TextToDisplay, [Optional] ref object Target);
+    }
+
+    public interface Hyperlink
+    {
+        string Address { get; }
+        string TextToDisplay { get; }
+    }
+
+    /// <summary>The in-memory Word; "Word.Application" for CreateObject.</summary>
+    [ProgId("Word.Application"), Guid("000209FF-0000-0000-C000-000000000046")]
+    public class ApplicationClass : Application, Documents, Options
+    {
+        internal readonly List<DocumentClass> OpenDocuments = new List<DocumentClass>();
+        internal DocumentClass Active;
+        internal RangeClass SelectionRange;
+        private int _newCount;
+
+        public Document ActiveDocument => Active;
+        public Documents Documents => this;
+        public Selection Selection => Active == null ? null : new SelectionClass(this);
+        public Options Options => this;
+        public bool Visible { get; set; }
+        public string Version => "16.0";
+        public bool Overtype { get; set; }
+        public bool ReplaceSelection { get; set; } = true;
+
+        public void Quit([Optional] ref object SaveChanges, [Optional] ref object OriginalFormat, [Optional] ref object RouteDocument)
+        {
+            foreach (var document in OpenDocuments.ToList()) document.Close(ref SaveChanges, ref OriginalFormat, ref RouteDocument);
+        }
+
+        public int Count => OpenDocuments.Count;
+        public Document this[object index] => index is int i ? OpenDocuments[i - 1] : OpenDocuments.First(d => d.Name == (string)index || d.FullName == (string)index);
+        public IEnumerator GetEnumerator() => OpenDocuments.ToList().GetEnumerator();
+
+        public Document Add([Optional] ref object Template, [Optional] ref object NewTemplate, [Optional] ref object DocumentType, [Optional] ref object Visible)
+        {
+            var document = new DocumentClass(this, "Document" + ++_newCount, null);
+            if (Template is string template && File.Exists(template)) document.LoadFrom(template);
+            return Activate(document);
+        }
+
+        public Document Open(ref object FileName, [Optional] ref object ConfirmConversions, [Optional] ref object ReadOnly, [Optional] ref object AddToRecentFiles,
+            [Optional] ref object PasswordDocument, [Optional] ref object PasswordTemplate, [Optional] ref object Revert, [Optional] ref object WritePasswordDocument,
+            [Optional] ref object WritePasswordTemplate, [Optional] ref object Format, [Optional] ref object Encoding, [Optional] ref object Visible,
+            [Optional] ref object OpenAndRepair, [Optional] ref object DocumentDirection, [Optional] ref object NoEncodingDialog, [Optional] ref object XMLTransform)
+        {
+            string path = System.IO.Path.GetFullPath((string)FileName);
+            var document = OpenDocuments.FirstOrDefault(d => d.FullName == path);
+            if (document == null)
+            {
+                document = new DocumentClass(this, System.IO.Path.GetFileName(path), path) { ReadOnly = ReadOnly is bool b && b };
+                document.LoadFrom(path);
+            }
+            return Activate(document);
+        }
+
+        internal Document Activate(DocumentClass document)
+        {
+            if (!OpenDocuments.Contains(document)) OpenDocuments.Add(document);
+            Active = document;
+            SelectionRange = new RangeClass(document, document.Text.Length, document.Text.Length);
+            return document;
+        }
+    }
+
+    /// <summary>A document: its text, pictures, hyperlinks and custom properties.</summary>
+    public class DocumentClass : Document, Window
+    {
+        internal readonly ApplicationClass Owner;
+        internal string Text = "";
+        internal readonly List<InlineShapeClass> Pictures = new List<InlineShapeClass>();
+        internal readonly List<HyperlinkClass> Links = new List<HyperlinkClass>();
+        internal Dictionary<string, object> Properties = new Dictionary<string, object>();
+
+        internal DocumentClass(ApplicationClass application, string name, string fullName)
+        {
+            Owner = application;
+            Name = name;
+            FullName = fullName ?? name;
+            Saved = fullName != null;
+        }
+
+        internal void LoadFrom(string path)
+        {
+            var file = StandInFile.Load(path);
+            Properties = file.Properties;
+            Text = string.Join("\r", file.Content.Elements("text").Select(t => t.Value));
+        }
+
+        public string Name { get; private set; }
+        public string FullName { get; private set; }
+        public string Path => FullName == Name ? "" : System.IO.Path.GetDirectoryName(FullName);
+        public bool Saved { get; set; }
+        public bool ReadOnly { get; internal set; }
+        public Range Content => new RangeClass(this, 0, Text.Length);
+        public Window ActiveWindow => this;
+        public InlineShapes InlineShapes => new InlineShapesClass(this, Content);
+        public Hyperlinks Hyperlinks => new HyperlinksClass(this, Content);
+        public RangeList Words => new RangeListClass(this, @"\S+\s*");
+        public RangeList Sentences => new RangeListClass(this, @"[^.!?\r]+[.!?\r]*\s*");
+        public RangeList Characters => new RangeListClass(this, @"(?s).");
+        public object CustomDocumentProperties => new PropertyList(Properties, () => Saved = false);
+
+        public Range Range([Optional] ref object Start, [Optional] ref object End)
+        {
+            int start = Start is int s ? s : 0;
+            int end = End is int e ? e : Text.Length;
+            return new RangeClass(this, start, end);
+        }
+
+        public Application Application => Owner;
+        public void Activate() => Owner.Activate(this);
+        public void SetFocus() => Activate();
+
+        public void Save()
+        {
+            if (FullName == Name) throw new InvalidOperationException("The document has no file yet: use SaveAs.");
+            var file = new StandInFile { Properties = Properties };
+            file.Content.Add(Text.Split('\r').Select(p => new XElement("text", p)));
+            file.Save(FullName);
+            Saved = true;
+        }
+
+        public void SaveAs([Optional] ref object FileName, [Optional] ref object FileFormat, [Optional] ref object LockComments, [Optional] ref object Password,
+            [Optional] ref object AddToRecentFiles, [Optional] ref object WritePassword, [Optional] ref object ReadOnlyRecommended, [Optional] ref object EmbedTrueTypeFonts,
+            [Optional] ref object SaveNativePictureFormat, [Optional] ref object SaveFormsData, [Optional] ref object SaveAsAOCELetter, [Optional] ref object Encoding,
+            [Optional] ref object InsertLineBreaks, [Optional] ref object AllowSubstitutions, [Optional] ref object LineEnding, [Optional] ref object AddBiDiMarks)
+        {
+            if (FileName is string fileName)
+            {
+                FullName = System.IO.Path.GetFullPath(fileName);
+                Name = System.IO.Path.GetFileName(FullName);
+            }
+            ReadOnly = false;
+            Save();
+        }
+
+        public void Close([Optional] ref object SaveChanges, [Optional] ref object OriginalFormat, [Optional] ref object RouteDocument)
+        {
+            if ((SaveChanges is bool save && save) || (SaveChanges is WdSaveOptions option && option == WdSaveOptions.wdSaveChanges)) Save();
+            Owner.OpenDocuments.Remove(this);
+            if (Owner.Active == this)
+            {
+                Owner.Active = null;
+                var next = Owner.OpenDocuments.LastOrDefault();
+                if (next != null) Owner.Activate(next);
+            }
+        }
+
+        /// <summary>Replaces the text between start and end, moving what follows.</summary>
+        internal void Replace(int start, int end, string text)
+        {
+            Text = Text.Substring(0, start) + text + Text.Substring(end);
+            Saved = false;
+        }
+    }
+
+    public class RangeClass : Range
+    {
+        internal readonly DocumentClass Document;
+
+        internal RangeClass(DocumentClass document, int start, int end)
+        {
+            Document = document;
+            Start = Math.Max(0, Math.Min(start, document.Text.Length));
+            End = Math.Max(Start, Math.Min(end, document.Text.Length));
+        }
+
+        public int Start { get; set; }
+        public int End { get; set; }
+        public WdColorIndex HighlightColorIndex { get; set; }
+        public InlineShapes InlineShapes => new InlineShapesClass(Document, this);
+        public Hyperlinks Hyperlinks => new HyperlinksClass(Document, this);
+
+        public string Text
+        {
+            get => Document.Text.Substring(Start, End - Start);
+            set { Document.Replace(Start, End, value ?? ""); End = Start + (value ?? "").Length; }
+        }
+
+        public void InsertAfter(string Text) { Document.Replace(End, End, Text); End += Text.Length; }
+        public void InsertBefore(string Text) { Document.Replace(Start, Start, Text); End += Text.Length; }
+
+        public void Collapse([Optional] ref object Direction)
+        {
+            if (Direction is WdCollapseDirection d && d == WdCollapseDirection.wdCollapseEnd) Start = End; else End = Start;
+        }
+
+        public object Delete([Optional] ref object Unit, [Optional] ref object Count)
+        {
+            int length = End - Start;
+            Document.Replace(Start, End, "");
+            End = Start;
+            return length;
+        }
+
+        public void Select()
+        {
+            Document.Activate();
+            Document.Owner.SelectionRange = this;
+        }
+    }
+
+    internal class RangeListClass : RangeList
+    {
+        private readonly List<Range> _ranges;
+        public RangeListClass(DocumentClass document, string pattern)
+        {
+            _ranges = Regex.Matches(document.Text, pattern).Cast<Match>().Select(m => (Range)new RangeClass(document, m.Index, m.Index + m.Length)).ToList();
+        }
+        public int Count => _ranges.Count;
+        public Range this[int index] => _ranges[index - 1];
+        public IEnumerator GetEnumerator() => _ranges.GetEnumerator();
+    }
+
+    internal class SelectionClass : Selection
+    {
+        private readonly ApplicationClass _application;
+        public SelectionClass(ApplicationClass application) { _application = application; }
+        public Range Range => _application.SelectionRange;
+        public WdSelectionType Type => Range.Start == Range.End ? WdSelectionType.wdSelectionIP : WdSelectionType.wdSelectionNormal;
+        public string Text => Range.Text;
+        public void TypeText(string Text) { Range.Text = Text; Range.Start = Range.End; }
+        public void TypeParagraph() => TypeText("\r");
+        public void Collapse([Optional] ref object Direction) => Range.Collapse(ref Direction);
+    }
+
+    public class InlineShapeClass : InlineShape
+    {
+        public string FileName { get; internal set; }
+        public Range Range { get; internal set; }
+    }
+
+    internal class InlineShapesClass : InlineShapes
+    {
+        private readonly DocumentClass _document;
+        private readonly Range _range;
+        public InlineShapesClass(DocumentClass document, Range range) { _document = document; _range = range; }
+        private IEnumerable<InlineShapeClass> Within => _document.Pictures.Where(p => p.Range.Start >= _range.Start && p.Range.Start <= _range.End);
+        public int Count => Within.Count();
+        public IEnumerator GetEnumerator() => Within.ToList().GetEnumerator();
+
+        /// <summary>Puts the picture at the start of Range (or of this range) as one object character.</summary>
+        public InlineShape AddPicture(string FileName, [Optional] ref object LinkToFile, [Optional] ref object SaveWithDocument, [Optional] ref object Range)
+        {
+            if (!File.Exists(FileName)) throw new FileNotFoundException("The picture file does not exist.", FileName);
+            int at = (Range as Range ?? _range).Start;
+            _document.Replace(at, at, "\u0001");
+            var picture = new InlineShapeClass { FileName = FileName, Range = new RangeClass(_document, at, at + 1) };
+            _document.Pictures.Add(picture);
+            return picture;
+        }
+    }
+
+    public class HyperlinkClass : Hyperlink
+    {
+        public string Address { get; internal set; }
+        public string TextToDisplay { get; internal set; }
+        internal Range Range;
+    }
+
+    internal class HyperlinksClass : Hyperlinks
+    {
+        private readonly DocumentClass _document;
+        private readonly Range _range;
+        public HyperlinksClass(DocumentClass document, Range range) { _document = document; _range = range; }
+        private IEnumerable<HyperlinkClass> Within => _document.Links.Where(l => l.Range.Start >= _range.Start && l.Range.Start <= _range.End);
+        public int Count => Within.Count();
+        public IEnumerator GetEnumerator() => Within.ToList().GetEnumerator();
+
+        /// <summary>Writes the text to display (or the address) over the anchor and links it.</summary>
+        public Hyperlink Add(object Anchor, [Optional] ref object Address, [Optional] ref object SubAddress, [Optional] ref object ScreenTip, [Optional] ref object TextToDisplay, [Optional] ref object Target)
+        {
+            var anchor = (Range)Anchor;
+            string text = TextToDisplay as string ?? Address as string;
+            anchor.Text = text;
+            var link = new HyperlinkClass { Address = Address as string, TextToDisplay = text, Range = anchor };
+            _document.Links.Add(link);
+            return link;
+        }
+    }
+}

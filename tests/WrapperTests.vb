@@ -1,0 +1,108 @@
+Imports BrimeDor.Office
+Imports BrimeDor.Office.PlugInModel
+Imports Word = Microsoft.Office.Interop.Word
+Imports Excel = Microsoft.Office.Interop.Excel
+Imports PowerPoint = Microsoft.Office.Interop.PowerPoint
+Imports Outlook = Microsoft.Office.Interop.Outlook
+
+''' <summary>005: the Office wrappers over each application, and the plug-in manager.</summary>
+Public Class WrapperTests
+
+    Private Shared Function Kinds(ByVal wrapper As OfficeWrapper) As Boolean()
+        Return {wrapper.IsWord, wrapper.IsExcel, wrapper.IsPowerPoint, wrapper.IsOutlook}
+    End Function
+
+    ''' <summary>A new document is not saved; after saving under a file name it is.</summary>
+    Private Shared Sub AssertSavedOnlyAfterSave(ByVal wrapper As OfficeWrapper, ByVal newName As String, ByVal save As Action, ByVal savedName As String)
+        Assert.True(wrapper.HasActiveDocument)
+        Assert.Equal(newName, wrapper.GetName)
+        Assert.False(wrapper.IsSaved)
+        save()
+        Assert.Equal(savedName, wrapper.GetName)
+        Assert.True(wrapper.IsSaved)
+    End Sub
+
+    Private Shared Function TempFile(ByVal name As String) As String
+        Return Path.Combine(Home, "documents", name)
+    End Function
+
+    <Fact>
+    Public Sub WordWrapperFollowsTheActiveDocument()
+        Dim wordApplication As New Word.Application()
+        Dim wrapper As New WordWrapper(wordApplication)
+        Assert.Equal({True, False, False, False}, Kinds(wrapper))
+        Dim document = wordApplication.Documents.Add()
+        AssertSavedOnlyAfterSave(wrapper, "Document1", Sub() document.SaveAs(TempFile("letter.docx")), "letter.docx")
+        document.Saved = False
+        Assert.False(wrapper.IsSaved)
+    End Sub
+
+    <Fact>
+    Public Sub ExcelWrapperFollowsTheActiveWorkbook()
+        Dim excelApplication As New Excel.Application()
+        Dim wrapper As New ExcelWrapper(excelApplication)
+        Assert.Equal({False, True, False, False}, Kinds(wrapper))
+        Dim workbook = excelApplication.Workbooks.Add()
+        AssertSavedOnlyAfterSave(wrapper, "Book1", Sub() workbook.SaveAs(TempFile("budget.xlsx")), "budget.xlsx")
+    End Sub
+
+    <Fact>
+    Public Sub PowerPointWrapperFollowsTheActivePresentation()
+        Dim powerPointApplication As New PowerPoint.Application()
+        Dim wrapper As New PowerPointWrapper(powerPointApplication)
+        Assert.Equal({False, False, True, False}, Kinds(wrapper))
+        Dim presentation = powerPointApplication.Presentations.Add()
+        AssertSavedOnlyAfterSave(wrapper, "Presentation1", Sub() presentation.SaveAs(TempFile("pitch.pptx")), "pitch.pptx")
+    End Sub
+
+    <Fact>
+    Public Sub OutlookWrapperFollowsTheOpenMail()
+        Dim mailApplication As New Outlook.Application()
+        Dim wrapper As New OutlookWrapper(mailApplication)
+        Assert.Equal({False, False, False, True}, Kinds(wrapper))
+        Assert.False(wrapper.HasActiveDocument)
+        Dim mail As Outlook.MailItem = mailApplication.CreateItem(Outlook.OlItemType.olMailItem)
+        mail.Subject = "Quotation"
+        mail.Display(False)
+        AssertSavedOnlyAfterSave(wrapper, "Quotation", Sub() mail.Save(), "Quotation")
+    End Sub
+
+    <Fact>
+    Public Sub DataIsKeptPerDocument()
+        Dim wordApplication As New Word.Application()
+        Dim wrapper As New WordWrapper(wordApplication)
+        Dim first = wordApplication.Documents.Add()
+        wrapper.Data(Nothing)("DocumentNumber") = 17
+        Dim second = wordApplication.Documents.Add()
+        Assert.False(wrapper.Data(Nothing).ContainsKey("DocumentNumber"))
+        Assert.Equal(17, wrapper.Data(first)("DocumentNumber"))
+        Assert.Same(wrapper.Data(second), wrapper.Data(Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub PlugInManagerCreatesThePlugInOfItsApplicationByLongName()
+        File.WriteAllText(Path.Combine(ClientDataFolder, "BrimeDor.Office.Config.xml"),
+            "<plugIns home=""BrimeDor.Office.Tests.Sample"">" &
+            PlugInEntry("Sample", "Word") & PlugInEntry("SheetOnly", "Excel") & "</plugIns>")
+        Dim manager As New PlugInManager(New WordWrapper(New Word.Application()))
+        Assert.Equal(1, manager.Count())
+        Assert.False(manager.Contains("BrimeDor.Office.Tests.SheetOnly"))
+        Dim plugIn As IPlugIn = manager.PlugIn("BrimeDor.Office.Tests.Sample")
+        Assert.IsType(Of SamplePlugIn)(plugIn)
+        Assert.Equal("Sample", plugIn.PlugInInfo.PlugInName)
+        Assert.Equal("BrimeDor.Office.Tests.Sample", plugIn.PlugInInfo.AssemblyPlugInLongName)
+        Assert.Null(manager.PlugIn("BrimeDor.Office.Tests.Missing"))
+    End Sub
+
+    Private Shared Function PlugInEntry(ByVal name As String, ByVal application As String) As String
+        Return String.Format("<plugIn name=""{0}""><assemblyName>BrimeDor.Office.Tests</assemblyName><class>BrimeDor.Office.Tests.SamplePlugIn</class>" &
+            "<supportedOfficeApplication>{1}</supportedOfficeApplication><oneInstanceOnly>true</oneInstanceOnly><version>1.0</version>" &
+            "<description>Sample</description><paramNames></paramNames></plugIn>", name, application)
+    End Function
+
+End Class
+
+''' <summary>A plug-in for the plug-in manager to create.</summary>
+Public Class SamplePlugIn
+    Inherits PlugInBase
+End Class
