@@ -78,7 +78,7 @@ Public Class CalvetroTaskPaneManager
             Me.TSRecentPlugIns.Visible = False
 
             Me.ETPToolStrip.RenderMode = System.Windows.Forms.ToolStripRenderMode.ManagerRenderMode
-            Me.ETPToolStrip.Renderer = New BrimeDor.Office.Controls.NoBorderToolStripRenderer
+            Me.ETPToolStrip.Renderer = New BrimeDor.Office.NoBorderToolStripRenderer
 
             'AutomaticalyRegisterPlugIns must load before PlugInsCollection Instantiation
             Dim plgIns As New PlugInsRegistration(_OfficeWrapper, Me, Me.ETPStatusStripProgressBar)

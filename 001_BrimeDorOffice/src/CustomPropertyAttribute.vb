@@ -11,7 +11,7 @@ Public Class CustomPropertyAttribute
   Private _customPropertyName As String
   Private _customPropertyShowColumnInExplorer As Boolean
 
-  Public Sub New(ByVal Type As CustomPropertyType, ByVal Name As String, ByVal ShowColumnInExplorer As Boolean)
+  Public Sub New(ByVal Type As CustomPropertyType, ByVal Name As String, Optional ByVal ShowColumnInExplorer As Boolean = False)
     _customPropertyType = Type
     _customPropertyName = Name
     _customPropertyShowColumnInExplorer = ShowColumnInExplorer

@@ -74,7 +74,7 @@ Public Class ExListBox
     ''' <remarks>
     ''' Usage: myListBox("keyName")
     ''' </remarks>
-    Default Public ReadOnly Property CalvetroValue(ByVal s As String) As Object
+    Default Public ReadOnly Property Item(ByVal s As String) As Object
         Get
             ' An unknown key returns Nothing, so the result cannot tell a missing key from a
             ' stored Nothing value.

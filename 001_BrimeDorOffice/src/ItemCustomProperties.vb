@@ -39,7 +39,7 @@ Public NotInheritable Class ItemCustomProperties
   ''' A name that does not convert to a DocumentCustomProperties value fails in the conversion
   ''' before any storage is touched.
   ''' </summary>
-  Public Default Property Prop(ByVal Name As String) As Object
+  Public Default Property Item(ByVal Name As String) As Object
     Get
       Return _item.Prop(CType(Name, DocumentCustomProperties))
     End Get
@@ -51,7 +51,7 @@ Public NotInheritable Class ItemCustomProperties
     End Set
   End Property
 
-  Public Default Property Prop(ByVal Name As DocumentCustomProperties) As Object
+  Public Default Property Item(ByVal Name As DocumentCustomProperties) As Object
     Get
       Return _item.Prop(Name)
     End Get

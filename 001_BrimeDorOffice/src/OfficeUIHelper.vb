@@ -7,6 +7,11 @@ Imports BrimeDor.Office.Client
 Imports BrimeDor.Office.Exceptions
 Imports System.Runtime.InteropServices
 Imports BrimeDor.Office.OfficeModel.RequestModel
+''' <summary>How a data slot of an OfficeUIHelper is named.</summary>
+Public Enum By
+    Index
+End Enum
+
 Public Class OfficeUIHelper
     Public Enum MessageType
         [Error]
@@ -363,6 +368,36 @@ Public Class OfficeUIHelper
         End Get
         Set(ByVal value As Object)
 
+        End Set
+    End Property
+
+    ''' <summary>The data slot field of the active item: uiHelper(DataFields.DocumentData).</summary>
+    Default Public Property Item(ByVal field As Integer) As Object
+        Get
+            Return Data(field)
+        End Get
+        Set(ByVal value As Object)
+            Data(field) = value
+        End Set
+    End Property
+
+    ''' <summary>The same slot named by its index: uiHelper(By.Index, 0).</summary>
+    Default Public Property Item(ByVal by As By, ByVal field As Integer) As Object
+        Get
+            Return Data(field)
+        End Get
+        Set(ByVal value As Object)
+            Data(field) = value
+        End Set
+    End Property
+
+    ''' <summary>The named data value of the active item: uiHelper("CheckedOutFromOA").</summary>
+    Default Public Property Item(ByVal field As String) As Object
+        Get
+            Return Data(field)
+        End Get
+        Set(ByVal value As Object)
+            Data(field) = value
         End Set
     End Property
 

@@ -20,6 +20,19 @@ Public Class OpenDocument
     Private _DomainURL As String
     Private _documentVersion As String
 
+    ''' <summary>
+    ''' A picker over the documents that standardBrowser lists for the application; a docID of
+    ''' 1 or more with its site and GUID opens that document without asking.
+    ''' </summary>
+    Public Sub New(ByVal standardBrowser As StandardBrowser, ByVal officeApplicationType As String, ByVal docID As Integer, ByVal domainURL As String, ByVal docGUID As String)
+        InitializeComponent()
+        _standardBrowser = standardBrowser
+        _officeApplicationType = officeApplicationType
+        _documentNumber = docID
+        _DomainURL = domainURL
+        If Not String.IsNullOrEmpty(docGUID) Then _documentId = New Guid(docGUID)
+    End Sub
+
 #Region " F_Loads "
     Private Sub OpenDocument_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' A positive document number takes the direct path, so no site list is set up and the user
@@ -59,6 +72,24 @@ Public Class OpenDocument
 #End Region
 
 #Region " Methods "
+    ''' <summary>
+    ''' Lets the user pick a document of the web site in the list, and closes with OK once one is
+    ''' picked or with Cancel when the picker is left.
+    ''' </summary>
+    Public Sub ShowOpenDocumentForm()
+        _DomainURL = WebSitesComboBox.Text
+        With DocumentBrowseControl
+            .Browse(_DomainURL & If(_DomainURL.EndsWith("/"), "", "/") & "docs/SysBrowserSpawn.aspx", _standardBrowser)
+            If .IsCanceled OrElse .IsClosed Then
+                DialogResult = Windows.Forms.DialogResult.Cancel
+            Else
+                _documentId = New Guid(.Value.ID)
+                _documentNumber = StringUtil.ParseHumanID(.Value.Code)
+                DialogResult = Windows.Forms.DialogResult.OK
+            End If
+        End With
+        Close()
+    End Sub
     ''' <summary>
     ''' Closes with OK after storing the parsed number and the GUID. Closes with Cancel if the
     ''' browse control was canceled. A docID of zero or less, or a parsed number of zero, leaves the

@@ -15,11 +15,6 @@ Partial Public Class SaveAsDocument
 
 #Region "Fields"
 
-    ''' <summary>
-    ''' Shared by the rights controls and the type browse field so their input columns line up.
-    ''' </summary>
-    Private Const DropdownControlWidth As Int32 = 187
-    Private Const BrowseFieldControlWidth As Int32 = 178
 
     Private _isMultiple As Boolean = False
     Private _isEmbeded As Boolean = False

@@ -99,7 +99,7 @@ Partial Public Class SaveAsDocument
             browseFieldAccount.MandatoryMessage = _mandatoryMessage
             ' Any non-zero usage value creates the field. Only the Mandatory value makes it
             ' required and moves it to the mandatory panel.
-            browseFieldAccount.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseAccount = DocumentModel.UsageType.Mandatory
+            browseFieldAccount.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseAccount = DocumentModel.Data.DocumentData.UsageModes.Mandatory
             browseFieldAccount.OriginalMandatoryState = browseFieldAccount.Mandatory
             ' The account field and its auto-map check box are added to a panel only when the
             ' caller asks to show the account control. When hidden, they are created but never
@@ -173,7 +173,7 @@ Partial Public Class SaveAsDocument
             browseFieldOpportunity.AlwaysShowMandatoryIcon = False
             browseFieldOpportunity.MandatoryProvider = _mandatoryProvider
             browseFieldOpportunity.MandatoryMessage = _mandatoryMessage
-            browseFieldOpportunity.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseOpportunity = DocumentModel.UsageType.Mandatory
+            browseFieldOpportunity.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseOpportunity = DocumentModel.Data.DocumentData.UsageModes.Mandatory
             browseFieldOpportunity.OriginalMandatoryState = browseFieldOpportunity.Mandatory
             ' Unlike account and resource, the opportunity field has no visibility switch and is
             ' always placed once the type uses it.
@@ -208,7 +208,7 @@ Partial Public Class SaveAsDocument
             browseFieldPerson1.AlwaysShowMandatoryIcon = False
             browseFieldPerson1.MandatoryProvider = _mandatoryProvider
             browseFieldPerson1.MandatoryMessage = _mandatoryMessage
-            browseFieldPerson1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseResource = DocumentModel.UsageType.Mandatory
+            browseFieldPerson1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseResource = DocumentModel.Data.DocumentData.UsageModes.Mandatory
             browseFieldPerson1.OriginalMandatoryState = browseFieldPerson1.Mandatory
             browseFieldPerson1.Visible = _saveDocumentParams.ShowResourceControl
 
@@ -246,7 +246,7 @@ Partial Public Class SaveAsDocument
             browseFieldProjectNr1.AlwaysShowMandatoryIcon = False
             browseFieldProjectNr1.MandatoryProvider = _mandatoryProvider
             browseFieldProjectNr1.MandatoryMessage = _mandatoryMessage
-            browseFieldProjectNr1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseProject = DocumentModel.UsageType.Mandatory
+            browseFieldProjectNr1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseProject = DocumentModel.Data.DocumentData.UsageModes.Mandatory
             browseFieldProjectNr1.OriginalMandatoryState = browseFieldProjectNr1.Mandatory
 
             'Add the control to the panel
@@ -277,7 +277,7 @@ Partial Public Class SaveAsDocument
             browseFieldCompany1.AlwaysShowMandatoryIcon = False
             browseFieldCompany1.MandatoryProvider = _mandatoryProvider
             browseFieldCompany1.MandatoryMessage = _mandatoryMessage
-            browseFieldCompany1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseCompany = DocumentModel.UsageType.Mandatory
+            browseFieldCompany1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseCompany = DocumentModel.Data.DocumentData.UsageModes.Mandatory
             browseFieldCompany1.OriginalMandatoryState = browseFieldCompany1.Mandatory
 
             'Add the control to the panel
@@ -327,7 +327,7 @@ Partial Public Class SaveAsDocument
             dropdownAssortment.MandatoryMessage = _mandatoryMessage
             ' Release-date panel placement below depends on this value, so it must be set before
             ' those fields are created.
-            dropdownAssortment.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseAssortment = DocumentModel.UsageType.Mandatory
+            dropdownAssortment.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseAssortment = DocumentModel.Data.DocumentData.UsageModes.Mandatory
             dropdownAssortment.OriginalMandatoryState = dropdownAssortment.Mandatory
 
             'Add the control to the panel
@@ -409,7 +409,7 @@ Partial Public Class SaveAsDocument
             browseFieldItem1.AlwaysShowMandatoryIcon = False
             browseFieldItem1.MandatoryProvider = _mandatoryProvider
             browseFieldItem1.MandatoryMessage = _mandatoryMessage
-            browseFieldItem1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseItem = DocumentModel.UsageType.Mandatory
+            browseFieldItem1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseItem = DocumentModel.Data.DocumentData.UsageModes.Mandatory
             browseFieldItem1.OriginalMandatoryState = browseFieldItem1.Mandatory
 
             'Add the control to the panel
@@ -432,7 +432,7 @@ Partial Public Class SaveAsDocument
                 browseFieldItemSerialNumber1.AlwaysShowMandatoryIcon = False
                 browseFieldItemSerialNumber1.MandatoryProvider = _mandatoryProvider
                 browseFieldItemSerialNumber1.MandatoryMessage = _mandatoryMessage
-                browseFieldItemSerialNumber1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseSerialNumber = DocumentModel.UsageType.Mandatory
+                browseFieldItemSerialNumber1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseSerialNumber = DocumentModel.Data.DocumentData.UsageModes.Mandatory
                 browseFieldItemSerialNumber1.OriginalMandatoryState = browseFieldItemSerialNumber1.Mandatory
 
                 'Add the control to the panel
@@ -463,7 +463,7 @@ Partial Public Class SaveAsDocument
             browseFieldEntry1.AlwaysShowMandatoryIcon = False
             browseFieldEntry1.MandatoryProvider = _mandatoryProvider
             browseFieldEntry1.MandatoryMessage = _mandatoryMessage
-            browseFieldEntry1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseTransaction = DocumentModel.UsageType.Mandatory
+            browseFieldEntry1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseTransaction = DocumentModel.Data.DocumentData.UsageModes.Mandatory
             browseFieldEntry1.OriginalMandatoryState = browseFieldEntry1.Mandatory
 
             'Add the control to the panel
@@ -493,7 +493,7 @@ Partial Public Class SaveAsDocument
             browseFieldLanguage1.AlwaysShowMandatoryIcon = False
             browseFieldLanguage1.MandatoryProvider = _mandatoryProvider
             browseFieldLanguage1.MandatoryMessage = _mandatoryMessage
-            browseFieldLanguage1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseLanguageID = DocumentModel.UsageType.Mandatory
+            browseFieldLanguage1.Mandatory = _saveDocumentParams.Data.TypeDefinition.UseLanguageID = DocumentModel.Data.DocumentData.UsageModes.Mandatory
             browseFieldLanguage1.OriginalMandatoryState = browseFieldLanguage1.Mandatory
 
             If browseFieldLanguage1.Mandatory Then

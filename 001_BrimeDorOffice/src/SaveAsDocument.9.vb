@@ -105,11 +105,11 @@ Partial Public Class SaveAsDocument
         'Security
         temp = dropdownSecurity.SelectedKey
         Select Case temp
-            Case SecurityLevels.PrivateDocument, SecurityLevels.PrivateDocumentManager                  'Account
+            Case SecurityLevel.CustomerSpecific, SecurityLevel.PartnerSpecific                  'Account
                 If Me.Controls.Find("AssociatCode", True).Count <> 0 Then DirectCast(Me.Controls.Find("AssociatCode", True)(0), BrowserFieldControl).Mandatory = True
-            Case SecurityLevels.UsersPermittedAccess                                                    'User
+            Case SecurityLevel.ResourceSpecific                                                    'User
                 If Me.Controls.Find("Person", True).Count <> 0 Then DirectCast(Me.Controls.Find("Person", True)(0), BrowserFieldControl).Mandatory = True
-            Case SecurityLevels.ProjectPermittedAccess                                                  'Project
+            Case SecurityLevel.ProjectSpecific                                                  'Project
                 If Me.Controls.Find("ProjectNr", True).Count <> 0 Then DirectCast(Me.Controls.Find("ProjectNr", True)(0), BrowserFieldControl).Mandatory = True
         End Select
 

@@ -99,7 +99,7 @@ Public Class Tools
 	''' Both strings are marshalled as VB by-ref ANSI strings, so the native call may write back
 	''' into either argument.
 	''' </summary>
-	<Runtime.InteropServices.DllImport("msfilter.dll", CharSet:=Runtime.InteropServices.CharSet.Ansi, CalvetroSpelling:=True, SetLastError:=True)> _
+	<Runtime.InteropServices.DllImport("msfilter.dll", CharSet:=Runtime.InteropServices.CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> _
 	Public Shared Function MSPeelerMain(<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.VBByRefStr)> ByRef sHTMLFile As String, _
 										<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.VBByRefStr)> ByRef sCmdOptions As String) _
 	As Integer
@@ -518,12 +518,12 @@ Public Class Tools
 
 	Public Shared Function ConvertToDate(ByVal dateString As String, ByRef result As Date) As Boolean
 		Try
-			' ParseCalvetro tries these formats in order and returns the first match, so for slash
+			' ParseExact tries these formats in order and returns the first match, so for slash
 			' dates "M/d/yyyy" wins: "03/04/2020" is 4 March, even for users whose preference is
 			' day first. "/" in a format stands for the current culture's date separator, and MMM
 			' matches that culture's month abbreviations.
 			Dim format As String() = {"M/d/yyyy", "M/d/yy", "MM/dd/yy", "MM/dd/yyyy", "yy/MM/dd", "yyyy-MM-dd", "dd-MMM-yy", "ddMMMyyyy", "dMMMyyyy", "dd/MM/yyyy", GetUserPreferenceDateFormat()}
-			result = DateTime.ParseCalvetro(dateString, format, CultureInfo.CurrentCulture, DateTimeStyles.None)
+			result = DateTime.ParseExact(dateString, format, CultureInfo.CurrentCulture, DateTimeStyles.None)
 			Return True
 		Catch ex As Exception
 			Return False

@@ -12,6 +12,8 @@ using Microsoft.Office.StandIn;
 namespace Microsoft.Office.Interop.Excel
 {
     public enum XlSaveAction { xlDoNotSaveChanges = 2, xlSaveChanges = 1 }
+    public enum XlSaveAsAccessMode { xlExclusive = 3, xlNoChange = 1, xlShared = 2 }
+    public enum XlFileFormat { xlExcel8 = 56, xlOpenXMLWorkbook = 51, xlWorkbookDefault = 51 }
 
     [ComImport, Guid("000208D5-0000-0000-C000-000000000046"), CoClass(typeof(ApplicationClass))]
     public interface Application
@@ -21,6 +23,10 @@ namespace Microsoft.Office.Interop.Excel
         dynamic ActiveSheet { get; }
         dynamic Selection { get; }
         Range ActiveCell { get; }
+        Sheets Worksheets { get; }
+        int SheetsInNewWorkbook { get; set; }
+        bool AlertBeforeOverwriting { get; set; }
+        bool DisplayAlerts { get; set; }
         bool Visible { get; set; }
         string Version { get; }
         void Quit();
@@ -38,6 +44,7 @@ namespace Microsoft.Office.Interop.Excel
 
     public interface Workbook
     {
+        Application Application { get; }
         string Name { get; }
         string Path { get; }
         string FullName { get; }
@@ -65,6 +72,7 @@ namespace Microsoft.Office.Interop.Excel
     {
         string Name { get; set; }
         Range Cells { get; }
+        Range UsedRange { get; }
         Range get_Range(object Cell1, [Optional] object Cell2);
         void Activate();
         object Paste([Optional] object Destination, [Optional] object Link);
@@ -75,6 +83,10 @@ namespace Microsoft.Office.Interop.Excel
         int Row { get; }
         int Column { get; }
         Range Cells { get; }
+        Range Rows { get; }
+        Range Columns { get; }
+        int Count { get; }
+        object NumberFormat { get; set; }
         object Value { get; set; }
         object Value2 { get; set; }
         string Text { get; }
@@ -112,6 +124,10 @@ namespace Microsoft.Office.Interop.Excel
         public dynamic ActiveSheet => Active?.ActiveSheet;
         public dynamic Selection => SelectionRange;
         public Range ActiveCell => SelectionRange == null ? null : new RangeClass(SelectionRange.Sheet, SelectionRange.Row, SelectionRange.Column, SelectionRange.Row, SelectionRange.Column);
+        public Sheets Worksheets => Active?.Worksheets;
+        public int SheetsInNewWorkbook { get; set; } = 1;
+        public bool AlertBeforeOverwriting { get; set; } = true;
+        public bool DisplayAlerts { get; set; } = true;
         public bool Visible { get; set; }
         public string Version => "16.0";
 
@@ -127,6 +143,7 @@ namespace Microsoft.Office.Interop.Excel
         public Workbook Add([Optional] object Template)
         {
             var workbook = new WorkbookClass(this, "Book" + ++_newCount, null);
+            for (int sheet = 2; sheet <= SheetsInNewWorkbook; sheet++) workbook.Add();
             if (Template is string template && File.Exists(template)) workbook.LoadFrom(template);
             return Activate(workbook);
         }
@@ -188,6 +205,7 @@ namespace Microsoft.Office.Interop.Excel
             ActiveWorksheet = SheetList[0];
         }
 
+        Application Workbook.Application => Application;
         public string Name { get; private set; }
         public string FullName { get; private set; }
         public string Path => FullName == Name ? "" : System.IO.Path.GetDirectoryName(FullName);
@@ -263,6 +281,10 @@ namespace Microsoft.Office.Interop.Excel
 
         public string Name { get; set; }
         public Range Cells => new RangeClass(this, 1, 1, 1048576, 16384);
+        internal readonly Dictionary<Tuple<int, int>, object> Formats = new Dictionary<Tuple<int, int>, object>();
+
+        /// <summary>From A1 to the last row and column that hold a value.</summary>
+        public Range UsedRange => new RangeClass(this, 1, 1, Values.Keys.Select(k => k.Item1).DefaultIfEmpty(1).Max(), Values.Keys.Select(k => k.Item2).DefaultIfEmpty(1).Max());
 
         /// <summary>A range by address, "A1" or "A1:C3".</summary>
         public Range get_Range(object Cell1, [Optional] object Cell2)
@@ -315,6 +337,17 @@ namespace Microsoft.Office.Interop.Excel
         public int Row { get; }
         public int Column { get; }
         public Range Cells => this;
+        public Range Rows => new RangeClass(Sheet, Row, Column, _lastRow, Column);
+        public Range Columns => new RangeClass(Sheet, Row, Column, Row, _lastColumn);
+
+        /// <summary>The number of cells; of rows for Rows, of columns for Columns.</summary>
+        public int Count => (_lastRow - Row + 1) * (_lastColumn - Column + 1);
+
+        public object NumberFormat
+        {
+            get { Sheet.Formats.TryGetValue(Tuple.Create(Row, Column), out object f); return f ?? "General"; }
+            set => Sheet.Formats[Tuple.Create(Row, Column)] = value;
+        }
         public Worksheet Worksheet => Sheet;
         public Hyperlinks Hyperlinks => this;
 

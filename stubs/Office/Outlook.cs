@@ -22,6 +22,9 @@ namespace Microsoft.Office.Interop.Outlook
     public enum OlTaskStatus { olTaskNotStarted = 0, olTaskInProgress = 1, olTaskComplete = 2, olTaskWaiting = 3, olTaskDeferred = 4 }
     public enum OlMailRecipientType { olOriginator = 0, olTo = 1, olCC = 2, olBCC = 3 }
     public enum OlMeetingRecipientType { olOrganizer = 0, olRequired = 1, olOptional = 2, olResource = 3 }
+    public enum OlUserPropertyType { olOutlookInternal = 0, olText = 1, olNumber = 3, olDateTime = 5, olYesNo = 6, olDuration = 7, olKeywords = 11, olPercent = 12, olCurrency = 14, olFormula = 18, olCombination = 19, olInteger = 20 }
+    public enum OlDisplayType { olUser = 0, olDistList = 1, olForum = 2, olAgent = 3, olOrganization = 4, olPrivateDistList = 5, olRemoteUser = 6 }
+    public enum OlSaveAsType { olTXT = 0, olRTF = 1, olTemplate = 2, olMSG = 3, olDoc = 4, olHTML = 5, olVCard = 6, olVCal = 7, olICal = 8, olMSGUnicode = 9 }
     public enum OlAttachmentType { olByValue = 1, olByReference = 4, olEmbeddeditem = 5, olOLE = 6 }
 
     [ComImport, Guid("00063001-0000-0000-C000-000000000046"), CoClass(typeof(ApplicationClass))]
@@ -40,6 +43,8 @@ namespace Microsoft.Office.Interop.Outlook
     public interface NameSpace
     {
         Recipient CurrentUser { get; }
+        AddressList GetGlobalAddressList();
+        Recipient GetRecipientFromID(string EntryID);
         Folders Folders { get; }
         MAPIFolder GetDefaultFolder(OlDefaultFolders FolderType);
         dynamic GetItemFromID(string EntryIDItem, [Optional] object EntryIDStore);
@@ -64,8 +69,11 @@ namespace Microsoft.Office.Interop.Outlook
         Folder Add(string Name, [Optional] object Type);
     }
 
+    public delegate void ItemsEvents_ItemAddEventHandler(object Item);
+
     public interface Items : IEnumerable
     {
+        event ItemsEvents_ItemAddEventHandler ItemAdd;
         int Count { get; }
         dynamic this[object Index] { get; }
         Items Restrict(string Filter);
@@ -104,8 +112,62 @@ namespace Microsoft.Office.Interop.Outlook
         Attachment Add(object Source, [Optional] object Type, [Optional] object Position, [Optional] object DisplayName);
     }
 
+    /// <summary>MAPI properties by schema name ("http://schemas.microsoft.com/mapi/proptag/0x3704001F", ...).</summary>
+    public interface PropertyAccessor
+    {
+        object GetProperty(string SchemaName);
+        void SetProperty(string SchemaName, object Value);
+        void DeleteProperty(string SchemaName);
+    }
+
+    public interface AddressList
+    {
+        string Name { get; }
+        AddressEntries AddressEntries { get; }
+    }
+
+    public interface AddressEntries : IEnumerable
+    {
+        int Count { get; }
+        AddressEntry this[object Index] { get; }
+    }
+
+    public interface AddressEntry
+    {
+        string Name { get; }
+        string Address { get; }
+        string ID { get; }
+        string Type { get; }
+        OlDisplayType DisplayType { get; }
+        AddressEntries Members { get; }
+        PropertyAccessor PropertyAccessor { get; }
+    }
+
+    public interface ItemProperty
+    {
+        string Name { get; }
+        object Value { get; set; }
+    }
+
+    public interface UserProperty : ItemProperty
+    {
+        OlUserPropertyType Type { get; }
+        void Delete();
+    }
+
+    public interface UserProperties : IEnumerable
+    {
+        int Count { get; }
+        UserProperty this[object Index] { get; }
+        UserProperty Add(string Name, OlUserPropertyType Type, [Optional] object AddToFolderFields, [Optional] object DisplayFormat);
+        UserProperty Find(string Name, [Optional] object Custom);
+        void Remove(int Index);
+    }
+
     public interface Attachment
     {
+        PropertyAccessor PropertyAccessor { get; }
+        int Size { get; }
         string FileName { get; }
         string DisplayName { get; set; }
         void SaveAsFile(string Path);
@@ -121,6 +183,7 @@ namespace Microsoft.Office.Interop.Outlook
 
     public interface Recipient
     {
+        AddressEntry AddressEntry { get; }
         string Name { get; }
         string Address { get; }
         int Type { get; set; }
@@ -139,6 +202,8 @@ namespace Microsoft.Office.Interop.Outlook
         string Categories { get; set; }
         bool Saved { get; }
         Attachments Attachments { get; }
+        UserProperties UserProperties { get; }
+        PropertyAccessor PropertyAccessor { get; }
         Inspector GetInspector { get; }
         void Save();
         void Display([Optional] object Modal);
@@ -146,8 +211,20 @@ namespace Microsoft.Office.Interop.Outlook
         object Move(MAPIFolder DestFldr);
     }
 
-    public interface MailItem : OutlookItemBase
+    public interface Account
     {
+        string DisplayName { get; }
+        string SmtpAddress { get; }
+    }
+
+    public interface MailItem : _MailItem { }
+
+    public interface _MailItem : OutlookItemBase
+    {
+        NameSpace Session { get; }
+        Account SendUsingAccount { get; set; }
+        string SentOnBehalfOfName { get; set; }
+        void SaveAs(string Path, [Optional] object Type);
         string To { get; set; }
         string CC { get; set; }
         string BCC { get; set; }
@@ -196,6 +273,11 @@ namespace Microsoft.Office.Interop.Outlook
         DateTime DueDate { get; set; }
     }
 
+    public interface MeetingItem : OutlookItemBase
+    {
+        Recipients Recipients { get; }
+    }
+
     public interface AppointmentItem : OutlookItemBase
     {
         DateTime Start { get; set; }
@@ -242,6 +324,13 @@ namespace Microsoft.Office.Interop.Outlook
 
         /// <summary>The signed-in user of the stand-in's mailbox.</summary>
         public Recipient CurrentUser { get; set; } = new RecipientClass("Stand-in User", "user@localhost");
+
+        /// <summary>The organisation's addresses: the current user and the Contacts folder's first e-mail addresses.</summary>
+        public Recipient GetRecipientFromID(string EntryID) => new RecipientClass(EntryID, EntryID);
+
+        public AddressList GetGlobalAddressList() => new AddressListClass("Global Address List",
+            new[] { CurrentUser.AddressEntry }.Concat(_defaults[OlDefaultFolders.olFolderContacts].Contents.OfType<ContactItemClass>()
+                .Where(c => !string.IsNullOrEmpty(c.Email1Address)).Select(c => (AddressEntry)new AddressEntryClass(c.FullName, c.Email1Address))));
         public NameSpace Session => this;
         public string Version => "16.0";
         public Folders Folders => Root;
@@ -301,7 +390,9 @@ namespace Microsoft.Office.Interop.Outlook
         public string EntryID { get; } = Guid.NewGuid().ToString("N");
         public string FolderPath => (_parent == null ? "\\" : _parent.FolderPath + "\\") + Name;
         public OlItemType DefaultItemType { get; }
-        public Items Items => new ItemsClass(this, Contents);
+        private ItemsClass _items;
+        public Items Items => _items ?? (_items = new ItemsClass(this, null));
+        internal void Added(ItemClass item) => _items?.OnItemAdd(item);
         public Folders Folders => this;
 
         internal IEnumerable<ItemClass> AllItems() => Contents.Concat(Children.SelectMany(c => c.AllItems()));
@@ -324,19 +415,24 @@ namespace Microsoft.Office.Interop.Outlook
     public class ItemsClass : Items
     {
         private readonly FolderClass _folder;
-        private readonly List<ItemClass> _items;
+        private readonly List<ItemClass> _filtered;
         private int _found = -1;
         private string _filter;
 
-        internal ItemsClass(FolderClass folder, IEnumerable<ItemClass> items)
+        /// <summary>A view of the folder's items; filtered is Nothing for all of them, as they change.</summary>
+        internal ItemsClass(FolderClass folder, IEnumerable<ItemClass> filtered)
         {
             _folder = folder;
-            _items = items.ToList();
+            _filtered = filtered?.ToList();
         }
+
+        private List<ItemClass> _items => _filtered ?? _folder.Contents;
+        public event ItemsEvents_ItemAddEventHandler ItemAdd;
+        internal void OnItemAdd(ItemClass item) => ItemAdd?.Invoke(item);
 
         public int Count => _items.Count;
         public dynamic this[object Index] => _items[(int)Index - 1];
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+        public IEnumerator GetEnumerator() => _items.ToList().GetEnumerator();
         public Items Restrict(string Filter) => new ItemsClass(_folder, _items.Where(i => Matches(i, Filter)));
 
         public dynamic Find(string Filter)
@@ -401,11 +497,108 @@ namespace Microsoft.Office.Interop.Outlook
         public IEnumerator GetEnumerator() => Items.ToList().GetEnumerator();
     }
 
+    /// <summary>
+    /// Properties set by schema name; the MAPI tags the stand-in knows (attachment file name and
+    /// method, addresses, display name) are read from the object they belong to.
+    /// </summary>
+    public class PropertyAccessorClass : PropertyAccessor
+    {
+        private readonly Dictionary<string, object> _values = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
+        private readonly Func<string, object> _known;
+        internal PropertyAccessorClass(Func<string, object> known) { _known = known; }
+
+        public object GetProperty(string SchemaName)
+        {
+            if (_values.TryGetValue(SchemaName, out object value)) return value;
+            int tag = SchemaName.LastIndexOf("/0x", StringComparison.OrdinalIgnoreCase);
+            object known = tag < 0 ? null : _known(SchemaName.Substring(tag + 1, 6).ToLowerInvariant());
+            if (known == null) throw new COMException("The property " + SchemaName + " is unknown or cannot be found.");
+            return known;
+        }
+
+        public void SetProperty(string SchemaName, object Value) => _values[SchemaName] = Value;
+        public void DeleteProperty(string SchemaName) => _values.Remove(SchemaName);
+    }
+
+    public class UserPropertyClass : UserProperty
+    {
+        private readonly UserPropertiesClass _owner;
+        internal UserPropertyClass(UserPropertiesClass owner, string name, OlUserPropertyType type) { _owner = owner; Name = name; Type = type; }
+        public string Name { get; }
+        public object Value { get; set; }
+        public OlUserPropertyType Type { get; }
+        public void Delete() => _owner.List.Remove(this);
+    }
+
+    public class UserPropertiesClass : UserProperties
+    {
+        internal readonly List<UserPropertyClass> List = new List<UserPropertyClass>();
+        public int Count => List.Count;
+        public UserProperty this[object Index] => Index is int i ? List[i - 1] : Find((string)Index);
+        public IEnumerator GetEnumerator() => List.ToList().GetEnumerator();
+        public void Remove(int Index) => List.RemoveAt(Index - 1);
+        public UserProperty Find(string Name, [Optional] object Custom) => List.FirstOrDefault(p => string.Equals(p.Name, Name, StringComparison.OrdinalIgnoreCase));
+
+        public UserProperty Add(string Name, OlUserPropertyType Type, [Optional] object AddToFolderFields, [Optional] object DisplayFormat)
+        {
+            var property = (UserPropertyClass)Find(Name);
+            if (property == null) { property = new UserPropertyClass(this, Name, Type); List.Add(property); }
+            return property;
+        }
+    }
+
+    public class AddressListClass : AddressList, AddressEntries
+    {
+        private readonly List<AddressEntry> _entries;
+        internal AddressListClass(string name, IEnumerable<AddressEntry> entries) { Name = name; _entries = entries.ToList(); }
+        public string Name { get; }
+        public AddressEntries AddressEntries => this;
+        public int Count => _entries.Count;
+        public AddressEntry this[object Index] => _entries[(int)Index - 1];
+        public IEnumerator GetEnumerator() => _entries.GetEnumerator();
+    }
+
+    public class AccountClass : Account
+    {
+        internal AccountClass(string displayName, string smtpAddress) { DisplayName = displayName; SmtpAddress = smtpAddress; }
+        public string DisplayName { get; }
+        public string SmtpAddress { get; }
+    }
+
+    public class AddressEntryClass : AddressEntry
+    {
+        public string ID => Address;
+        public string Type => "SMTP";
+        public OlDisplayType DisplayType => OlDisplayType.olUser;
+        public AddressEntries Members => new AddressListClass(Name, Enumerable.Empty<AddressEntry>());
+
+        internal AddressEntryClass(string name, string address)
+        {
+            Name = name;
+            Address = address;
+            PropertyAccessor = new PropertyAccessorClass(tag =>
+                tag == "0x39fe" || tag == "0x3003" ? (object)Address : tag == "0x3001" || tag == "0x3a00" ? Name : null);
+        }
+        public string Name { get; }
+        public string Address { get; }
+        public PropertyAccessor PropertyAccessor { get; }
+    }
+
     public class AttachmentClass : Attachment
     {
         internal readonly AttachmentsClass Owner;
         internal byte[] Content;
-        internal AttachmentClass(AttachmentsClass owner, string fileName, byte[] content) { Owner = owner; FileName = fileName; DisplayName = fileName; Content = content; }
+        internal AttachmentClass(AttachmentsClass owner, string fileName, byte[] content)
+        {
+            Owner = owner;
+            FileName = fileName;
+            DisplayName = fileName;
+            Content = content;
+            PropertyAccessor = new PropertyAccessorClass(tag =>
+                tag == "0x3704" ? (object)FileName : tag == "0x3705" ? (object)(int)OlAttachmentType.olByValue : tag == "0x3714" ? (object)0 : tag == "0x3712" ? "" : null);
+        }
+        public PropertyAccessor PropertyAccessor { get; }
+        public int Size => Content.Length;
         public string FileName { get; }
         public string DisplayName { get; set; }
         public void SaveAsFile(string Path) => File.WriteAllBytes(Path, Content);
@@ -433,7 +626,8 @@ namespace Microsoft.Office.Interop.Outlook
 
     public class RecipientClass : Recipient
     {
-        internal RecipientClass(string name, string address) { Name = name; Address = address; Type = (int)OlMailRecipientType.olTo; }
+        internal RecipientClass(string name, string address) { Name = name; Address = address; Type = (int)OlMailRecipientType.olTo; AddressEntry = new AddressEntryClass(name, address); }
+        public AddressEntry AddressEntry { get; }
         public string Name { get; }
         public string Address { get; }
         public int Type { get; set; }
@@ -484,6 +678,8 @@ namespace Microsoft.Office.Interop.Outlook
         public string Categories { get; set; }
         public bool Saved { get; protected set; }
         public Attachments Attachments => _attachments;
+        public UserProperties UserProperties { get; } = new UserPropertiesClass();
+        public PropertyAccessor PropertyAccessor { get; } = new PropertyAccessorClass(tag => null);
         public Inspector GetInspector => Application.Open(this);
 
         public string Body
@@ -508,8 +704,12 @@ namespace Microsoft.Office.Interop.Outlook
         public void Save()
         {
             if (EntryID == null) EntryID = Guid.NewGuid().ToString("N");
-            if (!Folder.Contents.Contains(this)) Folder.Contents.Add(this);
             Saved = true;
+            if (!Folder.Contents.Contains(this))
+            {
+                Folder.Contents.Add(this);
+                Folder.Added(this);
+            }
         }
 
         public void Display([Optional] object Modal) => Application.Open(this);
@@ -540,9 +740,27 @@ namespace Microsoft.Office.Interop.Outlook
             Importance = OlImportance.olImportanceNormal;
             SenderName = application.CurrentUser.Name;
             SenderEmailAddress = application.CurrentUser.Address;
+            SendUsingAccount = new AccountClass(application.CurrentUser.Name, application.CurrentUser.Address);
         }
 
         public override OlObjectClass Class => OlObjectClass.olMail;
+        public NameSpace Session => Application;
+        public Account SendUsingAccount { get; set; }
+        public string SentOnBehalfOfName { get; set; } = "";
+
+        /// <summary>Writes the mail as a file: its subject, addresses, body and attachment names.</summary>
+        public void SaveAs(string Path, [Optional] object Type)
+        {
+            var file = new Microsoft.Office.StandIn.StandInFile();
+            file.Properties["Subject"] = Subject ?? "";
+            file.Properties["From"] = SenderEmailAddress ?? "";
+            file.Properties["To"] = To;
+            file.Properties["CC"] = CC;
+            file.Content.Add(new System.Xml.Linq.XElement("text", Body));
+            foreach (AttachmentClass attachment in Attachments) file.Content.Add(new System.Xml.Linq.XElement("attachment", attachment.FileName));
+            file.Save(Path);
+        }
+
         public string To { get => _recipients.Of(OlMailRecipientType.olTo); set => _recipients.Set(OlMailRecipientType.olTo, value); }
         public string CC { get => _recipients.Of(OlMailRecipientType.olCC); set => _recipients.Set(OlMailRecipientType.olCC, value); }
         public string BCC { get => _recipients.Of(OlMailRecipientType.olBCC); set => _recipients.Set(OlMailRecipientType.olBCC, value); }

@@ -11,6 +11,7 @@ using Microsoft.Office.StandIn;
 
 namespace Microsoft.Office.Interop.PowerPoint
 {
+    public enum PpPlaceholderType { ppPlaceholderTitle = 1, ppPlaceholderBody = 2, ppPlaceholderCenterTitle = 3, ppPlaceholderSubtitle = 4, ppPlaceholderVerticalTitle = 5 }
     public enum PpSaveAsFileType { ppSaveAsPresentation = 1, ppSaveAsDefault = 11, ppSaveAsOpenXMLPresentation = 24 }
 
     [ComImport, Guid("91493442-5A91-11CF-8700-00AA0060263B"), CoClass(typeof(ApplicationClass))]
@@ -42,6 +43,7 @@ namespace Microsoft.Office.Interop.PowerPoint
         void Save();
         void SaveAs(string FileName, PpSaveAsFileType FileFormat = PpSaveAsFileType.ppSaveAsDefault, MsoTriState EmbedTrueTypeFonts = MsoTriState.msoTriStateMixed);
         void Close();
+        object NewWindow();
     }
 
     public interface Slides : IEnumerable
@@ -55,7 +57,30 @@ namespace Microsoft.Office.Interop.PowerPoint
     {
         int SlideIndex { get; }
         string Text { get; set; }
+        Shapes Shapes { get; }
     }
+
+    public interface Shapes : IEnumerable
+    {
+        int Count { get; }
+        Placeholders Placeholders { get; }
+    }
+
+    public interface Placeholders : IEnumerable
+    {
+        int Count { get; }
+    }
+
+    /// <summary>A placeholder of a slide: its title or its body text.</summary>
+    public interface Shape
+    {
+        PlaceholderFormat PlaceholderFormat { get; }
+        TextFrame TextFrame { get; }
+    }
+
+    public interface PlaceholderFormat { PpPlaceholderType Type { get; } }
+    public interface TextFrame { TextRange TextRange { get; } }
+    public interface TextRange { string Text { get; set; } }
 
     /// <summary>The in-memory PowerPoint; "PowerPoint.Application" for CreateObject.</summary>
     [ProgId("PowerPoint.Application")]
@@ -137,6 +162,13 @@ namespace Microsoft.Office.Interop.PowerPoint
             Save();
         }
 
+        /// <summary>Shows the presentation in a window of its own.</summary>
+        public object NewWindow()
+        {
+            _application.Activate(this);
+            return this;
+        }
+
         public void Close()
         {
             _application.OpenPresentations.Remove(this);
@@ -156,12 +188,33 @@ namespace Microsoft.Office.Interop.PowerPoint
         }
     }
 
-    public class SlideClass : Slide
+    /// <summary>A slide: its text, whose first line is its title.</summary>
+    public class SlideClass : Slide, Shapes, Placeholders
     {
         private readonly PresentationClass _presentation;
         private string _text = "";
         internal SlideClass(PresentationClass presentation) { _presentation = presentation; }
         public int SlideIndex => _presentation.SlideList.IndexOf(this) + 1;
         public string Text { get => _text; set { _text = value; _presentation.Saved = MsoTriState.msoFalse; } }
+        public Shapes Shapes => this;
+        public Placeholders Placeholders => this;
+        public int Count => 2;
+
+        public IEnumerator GetEnumerator()
+        {
+            int newLine = _text.IndexOf('\r');
+            yield return new PlaceholderClass(PpPlaceholderType.ppPlaceholderTitle, newLine < 0 ? _text : _text.Substring(0, newLine));
+            yield return new PlaceholderClass(PpPlaceholderType.ppPlaceholderBody, newLine < 0 ? "" : _text.Substring(newLine + 1));
+        }
+    }
+
+    internal class PlaceholderClass : Shape, PlaceholderFormat, TextFrame, TextRange
+    {
+        public PlaceholderClass(PpPlaceholderType type, string text) { Type = type; Text = text; }
+        public PlaceholderFormat PlaceholderFormat => this;
+        public TextFrame TextFrame => this;
+        public TextRange TextRange => this;
+        public PpPlaceholderType Type { get; }
+        public string Text { get; set; }
     }
 }

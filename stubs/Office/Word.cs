@@ -16,7 +16,9 @@ namespace Microsoft.Office.Interop.Word
     public enum WdCollapseDirection { wdCollapseEnd = 0, wdCollapseStart = 1 }
     public enum WdColorIndex { wdAuto = 0, wdBlack = 1, wdBlue = 2, wdYellow = 7, wdNoHighlight = 0 }
     public enum WdSelectionType { wdNoSelection = 0, wdSelectionIP = 1, wdSelectionNormal = 2 }
-    public enum WdSaveFormat { wdFormatDocument = 0, wdFormatTemplate = 1, wdFormatText = 2, wdFormatXMLDocument = 12, wdFormatXMLTemplate = 14, wdFormatDocumentDefault = 16 }
+    public enum WdSaveFormat { wdFormatDocument = 0, wdFormatTemplate = 1, wdFormatText = 2, wdFormatHTML = 8, wdFormatFilteredHTML = 10, wdFormatXMLDocument = 12, wdFormatXMLTemplate = 14, wdFormatDocumentDefault = 16 }
+    public enum WdMailMergeDestination { wdSendToNewDocument = 0, wdSendToPrinter = 1, wdSendToEmail = 2, wdSendToFax = 3 }
+    public enum WdMailMergeActiveRecord { wdNoActiveRecord = -1, wdNextRecord = -2, wdPreviousRecord = -3, wdFirstRecord = -4, wdLastRecord = -5 }
     public enum WdSaveOptions { wdDoNotSaveChanges = 0, wdPromptToSaveChanges = -2, wdSaveChanges = -1 }
 
     [ComImport, Guid("00020970-0000-0000-C000-000000000046"), CoClass(typeof(ApplicationClass))]
@@ -58,6 +60,9 @@ namespace Microsoft.Office.Interop.Word
         RangeList Sentences { get; }
         RangeList Characters { get; }
         object CustomDocumentProperties { get; }
+        MailMerge MailMerge { get; }
+        WebOptions WebOptions { get; }
+        Paragraphs Paragraphs { get; }
         Range Range([Optional] ref object Start, [Optional] ref object End);
         void Activate();
         void Save();
@@ -76,11 +81,88 @@ namespace Microsoft.Office.Interop.Word
         WdColorIndex HighlightColorIndex { get; set; }
         InlineShapes InlineShapes { get; }
         Hyperlinks Hyperlinks { get; }
+        Paragraphs Paragraphs { get; }
         void InsertAfter(string Text);
         void InsertBefore(string Text);
         void Collapse([Optional] ref object Direction);
         object Delete([Optional] ref object Unit, [Optional] ref object Count);
         void Select();
+    }
+
+    public interface WebOptions
+    {
+        int Encoding { get; set; }
+        bool RelyOnCSS { get; set; }
+        bool OrganizeInFolder { get; set; }
+        bool UseLongFileNames { get; set; }
+        bool AllowPNG { get; set; }
+    }
+
+    /// <summary>
+    /// A merge document: its merge fields (written «Name» in the text), the records of its data
+    /// source, and where Execute sends the merged records.
+    /// </summary>
+    public interface MailMerge
+    {
+        MailMergeFields Fields { get; }
+        MailMergeDataSource DataSource { get; }
+        WdMailMergeDestination Destination { get; set; }
+        bool SuppressBlankLines { get; set; }
+        bool MailAsAttachment { get; set; }
+        string MailSubject { get; set; }
+        string MailAddressFieldName { get; set; }
+        int ViewMailMergeFieldCodes { get; set; }
+        void OpenDataSource(string Name, [Optional] ref object Format, [Optional] ref object ConfirmConversions, [Optional] ref object ReadOnly,
+            [Optional] ref object LinkToSource, [Optional] ref object AddToRecentFiles, [Optional] ref object PasswordDocument, [Optional] ref object PasswordTemplate,
+            [Optional] ref object Revert, [Optional] ref object WritePasswordDocument, [Optional] ref object WritePasswordTemplate, [Optional] ref object Connection,
+            [Optional] ref object SQLStatement, [Optional] ref object SQLStatement1, [Optional] ref object OpenExclusive, [Optional] ref object SubType);
+        void Execute([Optional] ref object Pause);
+    }
+
+    public interface MailMergeFields : IEnumerable
+    {
+        int Count { get; }
+        MailMergeField this[int Index] { get; }
+        MailMergeField Add(Range Range, string Name);
+    }
+
+    public interface MailMergeField
+    {
+        Range Code { get; }
+    }
+
+    public interface MailMergeDataSource
+    {
+        string Name { get; }
+        int ActiveRecord { get; set; }
+        int FirstRecord { get; set; }
+        int LastRecord { get; set; }
+        int RecordCount { get; }
+        MailMergeDataFields DataFields { get; }
+    }
+
+    public interface MailMergeDataFields : IEnumerable
+    {
+        int Count { get; }
+        MailMergeDataField this[object Index] { get; }
+    }
+
+    public interface MailMergeDataField
+    {
+        string Name { get; }
+        string Value { get; }
+    }
+
+    public interface Paragraphs : IEnumerable
+    {
+        int Count { get; }
+        Paragraph First { get; }
+        Paragraph this[int Index] { get; }
+    }
+
+    public interface Paragraph
+    {
+        Range Range { get; }
     }
 
     public interface RangeList : IEnumerable
@@ -230,6 +312,10 @@ namespace Microsoft.Office.Interop.Word
         public RangeList Sentences => new RangeListClass(this, @"[^.!?\r]+[.!?\r]*\s*");
         public RangeList Characters => new RangeListClass(this, @"(?s).");
         public object CustomDocumentProperties => new PropertyList(Properties, () => Saved = false);
+        private MailMergeClass _mailMerge;
+        public MailMerge MailMerge => _mailMerge ?? (_mailMerge = new MailMergeClass(this));
+        public WebOptions WebOptions { get; } = new WebOptionsClass();
+        public Paragraphs Paragraphs => Content.Paragraphs;
 
         public Range Range([Optional] ref object Start, [Optional] ref object End)
         {
@@ -302,6 +388,10 @@ namespace Microsoft.Office.Interop.Word
         public InlineShapes InlineShapes => new InlineShapesClass(Document, this);
         public Hyperlinks Hyperlinks => new HyperlinksClass(Document, this);
 
+        /// <summary>The paragraphs (text up to each paragraph mark) within this range.</summary>
+        public Paragraphs Paragraphs => new ParagraphsClass(Regex.Matches(Text, @"[^\r]+\r?|\r").Cast<Match>()
+            .Select(m => (Paragraph)new ParagraphClass(new RangeClass(Document, Start + m.Index, Start + m.Index + m.Length))).ToList());
+
         public string Text
         {
             get => Document.Text.Substring(Start, End - Start);
@@ -329,6 +419,152 @@ namespace Microsoft.Office.Interop.Word
             Document.Activate();
             Document.Owner.SelectionRange = this;
         }
+    }
+
+    internal class WebOptionsClass : WebOptions
+    {
+        public int Encoding { get; set; } = 65001;
+        public bool RelyOnCSS { get; set; }
+        public bool OrganizeInFolder { get; set; }
+        public bool UseLongFileNames { get; set; }
+        public bool AllowPNG { get; set; }
+    }
+
+    public class MailMergeClass : MailMerge, MailMergeFields, MailMergeDataSource, MailMergeDataFields
+    {
+        private static readonly Regex FieldPattern = new Regex("«(?<name>[^»]+)»");
+        private readonly DocumentClass _document;
+        private List<string> _columns = new List<string>();
+        private List<string[]> _records = new List<string[]>();
+        private int _active = -1;
+
+        internal MailMergeClass(DocumentClass document) { _document = document; }
+
+        public MailMergeFields Fields => this;
+        public MailMergeDataSource DataSource => this;
+        public WdMailMergeDestination Destination { get; set; }
+        public bool SuppressBlankLines { get; set; }
+        public bool MailAsAttachment { get; set; }
+        public string MailSubject { get; set; }
+        public string MailAddressFieldName { get; set; }
+        public int ViewMailMergeFieldCodes { get; set; }
+
+        /// <summary>Reads the records: a text file whose first line names the fields, values separated by tabs.</summary>
+        public void OpenDataSource(string Name, [Optional] ref object Format, [Optional] ref object ConfirmConversions, [Optional] ref object ReadOnly,
+            [Optional] ref object LinkToSource, [Optional] ref object AddToRecentFiles, [Optional] ref object PasswordDocument, [Optional] ref object PasswordTemplate,
+            [Optional] ref object Revert, [Optional] ref object WritePasswordDocument, [Optional] ref object WritePasswordTemplate, [Optional] ref object Connection,
+            [Optional] ref object SQLStatement, [Optional] ref object SQLStatement1, [Optional] ref object OpenExclusive, [Optional] ref object SubType)
+        {
+            var lines = File.ReadAllLines(Name).Where(l => l.Length > 0).ToList();
+            _columns = lines[0].Split('\t').ToList();
+            _records = lines.Skip(1).Select(l => l.Split('\t')).ToList();
+            this.Name = Name;
+            FirstRecord = 1;
+            LastRecord = _records.Count;
+            _active = _records.Count > 0 ? 1 : -1;
+        }
+
+        /// <summary>Merges the records FirstRecord to LastRecord into one new document, each record on its own page.</summary>
+        public void Execute([Optional] ref object Pause)
+        {
+            if (_records.Count == 0) throw new InvalidOperationException("The document has no data source.");
+            var pages = Enumerable.Range(FirstRecord, LastRecord - FirstRecord + 1).Select(r =>
+                FieldPattern.Replace(_document.Text, m => Value(r, m.Groups["name"].Value) ?? ""));
+            if (Destination != WdMailMergeDestination.wdSendToNewDocument) return;
+            object missing = System.Type.Missing;
+            var merged = (DocumentClass)_document.Owner.Add(ref missing, ref missing, ref missing, ref missing);
+            merged.Text = string.Join("\f", pages);
+        }
+
+        private string Value(int record, string field)
+        {
+            int column = _columns.FindIndex(c => string.Equals(c, field, StringComparison.OrdinalIgnoreCase));
+            var values = _records[record - 1];
+            return column < 0 || column >= values.Length ? null : values[column];
+        }
+
+        private List<MailMergeField> FieldList =>
+            FieldPattern.Matches(_document.Text).Cast<Match>().Select(m => (MailMergeField)new MailMergeFieldClass(m.Groups["name"].Value)).ToList();
+        int MailMergeFields.Count => FieldList.Count;
+        MailMergeField MailMergeFields.this[int Index] => FieldList[Index - 1];
+        IEnumerator IEnumerable.GetEnumerator() => FieldList.GetEnumerator();
+
+        /// <summary>Writes the merge field «Name» over the range.</summary>
+        public MailMergeField Add(Range Range, string Name)
+        {
+            Range.Text = "«" + Name + "»";
+            return new MailMergeFieldClass(Name);
+        }
+
+        public string Name { get; private set; } = "";
+        public int FirstRecord { get; set; }
+        public int LastRecord { get; set; }
+        public int RecordCount => _records.Count;
+        public MailMergeDataFields DataFields => this;
+
+        /// <summary>The record shown, 1-based; the WdMailMergeActiveRecord values move it.</summary>
+        public int ActiveRecord
+        {
+            get => _active;
+            set
+            {
+                switch ((WdMailMergeActiveRecord)value)
+                {
+                    case WdMailMergeActiveRecord.wdFirstRecord: _active = 1; break;
+                    case WdMailMergeActiveRecord.wdLastRecord: _active = _records.Count; break;
+                    case WdMailMergeActiveRecord.wdNextRecord: _active = Math.Min(_active + 1, _records.Count); break;
+                    case WdMailMergeActiveRecord.wdPreviousRecord: _active = Math.Max(_active - 1, 1); break;
+                    default: _active = value; break;
+                }
+            }
+        }
+
+        int MailMergeDataFields.Count => _columns.Count;
+        MailMergeDataField MailMergeDataFields.this[object Index]
+        {
+            get
+            {
+                string name = Index is int i ? _columns[i - 1] : (string)Index;
+                return new MailMergeDataFieldClass(name, Value(_active, name));
+            }
+        }
+    }
+
+    internal class MailMergeFieldClass : MailMergeField
+    {
+        private readonly string _name;
+        public MailMergeFieldClass(string name) { _name = name; }
+        public Range Code => new CodeRange(" MERGEFIELD " + _name + " ");
+
+        /// <summary>The field's code as text, apart from the document.</summary>
+        private class CodeRange : RangeClass
+        {
+            private readonly string _code;
+            public CodeRange(string code) : base(new DocumentClass(new ApplicationClass(), "code", null) { Text = code }, 0, code.Length) { _code = code; }
+        }
+    }
+
+    internal class MailMergeDataFieldClass : MailMergeDataField
+    {
+        public MailMergeDataFieldClass(string name, string value) { Name = name; Value = value; }
+        public string Name { get; }
+        public string Value { get; }
+    }
+
+    internal class ParagraphClass : Paragraph
+    {
+        public ParagraphClass(Range range) { Range = range; }
+        public Range Range { get; }
+    }
+
+    internal class ParagraphsClass : Paragraphs
+    {
+        private readonly List<Paragraph> _paragraphs;
+        public ParagraphsClass(List<Paragraph> paragraphs) { _paragraphs = paragraphs; }
+        public int Count => _paragraphs.Count;
+        public Paragraph First => _paragraphs.FirstOrDefault();
+        public Paragraph this[int Index] => _paragraphs[Index - 1];
+        public IEnumerator GetEnumerator() => _paragraphs.GetEnumerator();
     }
 
     internal class RangeListClass : RangeList

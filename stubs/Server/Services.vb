@@ -93,6 +93,12 @@ Public Class DocumentManagementService
         Return Store.Load(Of DocumentService.DocumentManagementData)("documents", id.ToString(), number & ".xml")
     End Function
 
+    ''' <summary>True when someone other than the user holds the document checked out.</summary>
+    Private Shared Function CheckedOutByAnother(ByVal record As DocumentService.DocumentManagementData, ByVal user As XElement) As Boolean
+        Dim holder As String = CStr(ValueOf(record, "CheckedOutBy"))
+        Return holder <> "" AndAlso holder <> "0" AndAlso holder <> user.@resourceId
+    End Function
+
     Private Sub Keep(ByVal record As DocumentService.DocumentManagementData)
         Store.Save(record, "documents", ValueOf(record, "ID").ToString(), CStr(ValueOf(record, "Version")) & ".xml")
     End Sub
@@ -109,15 +115,15 @@ Public Class DocumentManagementService
         SyncLock _lock
             Dim record = Existing(data)
             If CBool(If(ValueOf(data, "AllowToCheckOut"), False)) Then
-                If CBool(If(ValueOf(record, "CheckedOut"), False)) AndAlso CStr(ValueOf(record, "CheckedOutBy")) <> user.@resourceId Then
+                If CheckedOutByAnother(record, user) Then
                     Throw Fault(Of DocumentService.EntityFault)("The document is checked out by " & CStr(ValueOf(record, "CheckedOutByName")) & ".", "CheckedOut", "CheckedOutException")
                 End If
-                SetValue(record, "CheckedOut", True)
+                SetValue(record, "CheckedOut", Date.Now)
                 SetValue(record, "CheckedOutBy", user.@resourceId)
                 SetValue(record, "CheckedOutByName", user.@fullName)
                 Keep(record)
             ElseIf CBool(If(ValueOf(data, "AllowToCheckIn"), False)) Then
-                SetValue(record, "CheckedOut", False)
+                SetValue(record, "CheckedOut", Nothing)
                 SetValue(record, "CheckedOutBy", Nothing)
                 SetValue(record, "CheckedOutByName", Nothing)
                 Keep(record)
@@ -146,7 +152,7 @@ Public Class DocumentManagementService
         Dim id As Guid = Find(data)
         If id <> Guid.Empty Then record = Load(id, "")
         Merge(record, data)
-        CheckMandatory(Of DocumentService.EntityFault)("Document", record)
+        CheckMandatory(Of DocumentService.EntityFault)("DocumentManagement", record)
         Return record
     End Function
 
@@ -168,14 +174,24 @@ Public Class DocumentManagementService
                 If IsEmpty(ValueOf(record, "Owner")) Then SetValue(record, "Owner", user.@resourceId)
             Else
                 record = Load(id, "")
-                If CBool(ValueOf(record, "CheckedOut")) AndAlso CStr(ValueOf(record, "CheckedOutBy")) <> user.@resourceId Then
+                If CheckedOutByAnother(record, user) Then
                     Throw Fault(Of DocumentService.EntityFault)("The document is checked out by " & CStr(ValueOf(record, "CheckedOutByName")) & ".", "CheckedOut", "CheckedOutException")
                 End If
                 Merge(record, data)
                 If CBool(If(ValueOf(data, "IsSaveNewVersion"), False)) Then SetValue(record, "Version", CStr(Versions(id).Last() + 1))
-                If CBool(If(ValueOf(data, "AllowToCheckIn"), False)) Then SetValue(record, "CheckedOut", False)
             End If
-            CheckMandatory(Of DocumentService.EntityFault)("Document", record)
+            If CBool(If(ValueOf(data, "AllowToCheckOut"), False)) Then
+                SetValue(record, "CheckedOut", Date.Now)
+                SetValue(record, "CheckedOutBy", user.@resourceId)
+                SetValue(record, "CheckedOutByName", user.@fullName)
+            ElseIf CBool(If(ValueOf(data, "AllowToCheckIn"), False)) Then
+                SetValue(record, "CheckedOut", Nothing)
+                SetValue(record, "CheckedOutBy", Nothing)
+                SetValue(record, "CheckedOutByName", Nothing)
+            End If
+            SetValue(record, "AllowToCheckOut", False)
+            SetValue(record, "AllowToCheckIn", False)
+            CheckMandatory(Of DocumentService.EntityFault)("DocumentManagement", record)
             Keep(record)
             Return record
         End SyncLock
@@ -419,7 +435,7 @@ Public Class Metadata
     Implements MetadataService.entities
 
     Private Shared ReadOnly Contracts As New Dictionary(Of String, Type)(StringComparer.OrdinalIgnoreCase) From {
-        {"Document", GetType(DocumentService.DocumentManagementData)},
+        {"DocumentManagement", GetType(DocumentService.DocumentManagementData)},
         {"DocumentAttachment", GetType(DocumentAttachmentService.DocumentAttachmentData)},
         {"DocumentType", GetType(Global.BrimeDor.Office.Client.Services.DocumentTypeService.DocumentTypeData)},
         {"Binary", GetType(BinaryService.BinaryData)},

@@ -55,7 +55,7 @@ Namespace Personalization
         ''' A type ID with no stored template gives fresh empty User defaults. The cast keeps the
         ''' numeric value of TemplateType.
         ''' </summary>
-        Default Private ReadOnly Property RecentUsedTypeTemplate(ByVal TemplateType As MostRecentUsedDefaultType, ByVal TypeID As String) As ProfileDefaultSettings
+        Default Friend ReadOnly Property RecentUsedTypeTemplate(ByVal TemplateType As MostRecentUsedDefaultType, ByVal TypeID As String) As ProfileDefaultSettings
             Get
                 Dim MruTemplates = Me.RecentUsedTypeTemplate(TemplateType)
                 If MruTemplates Is Nothing Then
@@ -414,7 +414,7 @@ Namespace Personalization
         ''' <summary>
         ''' Throws when the setting is missing or empty, instead of returning Nothing.
         ''' </summary>
-        Private Function GetTemplate(ByVal TemplateType As QuickSaveDefaultType, ByVal SettingName As String) As ProfileDefaultSettings
+        Friend Function GetTemplate(ByVal TemplateType As QuickSaveDefaultType, ByVal SettingName As String) As ProfileDefaultSettings
             Dim settingValue As String = CStr(_settingUser(SettingName))
             If String.IsNullOrEmpty(settingValue) Then
                 Throw New Exception("Quick save defaults not found")

@@ -31,6 +31,9 @@ namespace BrimeDor.Office.PlugInModel
         /// <summary>
         /// Microsoft Access application
         /// </summary>
-        Access = 0x20
+        Access = 0x20,
+
+        /// <summary>Every application: the plug-in runs in each host.</summary>
+        All = Word | Outlook | Excel | PowerPoint | InfoPath | Access
     }
 }

@@ -401,7 +401,7 @@ Namespace OfficeModel.DocumentModel
 
             ' The mode is set on the caller's own instance, so it stays CheckIn on that object
             ' even if Save throws.
-            data.CheckInOutMode = CheckInOutModeType.CheckIn
+            data.CheckInOutMode = Common.CheckInOutMode.CheckIn
 
             ' The server result is returned without InternalPostProcessing, so IsSavedToSynergy is
             ' not recomputed.
@@ -423,7 +423,7 @@ Namespace OfficeModel.DocumentModel
             ' Working on a clone keeps the caller's VersionToDealWith and CheckInOutMode as they
             ' were. The checkout targets the version currently held in Version.
             checkOutData.VersionToDealWith = checkOutData.Version
-            checkOutData.CheckInOutMode = CheckInOutModeType.CheckOut
+            checkOutData.CheckInOutMode = Common.CheckInOutMode.CheckOut
 
             checkOutData = _documentDataLayer.Save(checkOutData)
 

@@ -235,13 +235,13 @@ Public Class DocumentController
     ''' True when any of these seven links is Mandatory; UseAccount is not checked here.
     ''' </summary>
     Private Function DocumentTypeContainsManadatoryData(ByVal saveParameter As DocumentHelper.SaveDocumentParameters) As Boolean
-        If saveParameter.Data.TypeDefinition.UseProject <> UseOption.Mandatory AndAlso _
-        saveParameter.Data.TypeDefinition.UseAssortment <> UseOption.Mandatory AndAlso _
-        saveParameter.Data.TypeDefinition.UseItem <> UseOption.Mandatory AndAlso _
-        saveParameter.Data.TypeDefinition.UseOpportunity <> UseOption.Mandatory AndAlso _
-        saveParameter.Data.TypeDefinition.UseResource <> UseOption.Mandatory AndAlso _
-        saveParameter.Data.TypeDefinition.UseSerialNumber <> UseOption.Mandatory AndAlso _
-        saveParameter.Data.TypeDefinition.UseTransaction <> UseOption.Mandatory Then
+        If saveParameter.Data.TypeDefinition.UseProject <> Data.DocumentData.UsageModes.Mandatory AndAlso _
+        saveParameter.Data.TypeDefinition.UseAssortment <> Data.DocumentData.UsageModes.Mandatory AndAlso _
+        saveParameter.Data.TypeDefinition.UseItem <> Data.DocumentData.UsageModes.Mandatory AndAlso _
+        saveParameter.Data.TypeDefinition.UseOpportunity <> Data.DocumentData.UsageModes.Mandatory AndAlso _
+        saveParameter.Data.TypeDefinition.UseResource <> Data.DocumentData.UsageModes.Mandatory AndAlso _
+        saveParameter.Data.TypeDefinition.UseSerialNumber <> Data.DocumentData.UsageModes.Mandatory AndAlso _
+        saveParameter.Data.TypeDefinition.UseTransaction <> Data.DocumentData.UsageModes.Mandatory Then
             Return False
         End If
         Return True
@@ -351,17 +351,17 @@ Public Class DocumentController
                 If saveDocumentParameters.Data.Type <> 0 AndAlso _
                  (Not (saveDocumentParameters.Data.TypeDefinition Is Nothing)) Then
                     If saveDocumentParameters.Data.SecurityLevel = Client.SecurityLevel.User OrElse saveDocumentParameters.Data.SecurityLevel = Client.SecurityLevel.Organization Then
-                        If saveDocumentParameters.Data.TypeDefinition.UseAccount = UseOption.Disabled Then
+                        If saveDocumentParameters.Data.TypeDefinition.UseAccount = Data.DocumentData.UsageModes.None Then
                             active = True
                         End If
                     End If
                     If saveDocumentParameters.Data.SecurityLevel = Client.SecurityLevel.Resource Then
-                        If saveDocumentParameters.Data.TypeDefinition.UseResource = UseOption.Disabled Then
+                        If saveDocumentParameters.Data.TypeDefinition.UseResource = Data.DocumentData.UsageModes.None Then
                             active = True
                         End If
                     End If
                     If saveDocumentParameters.Data.SecurityLevel = Client.SecurityLevel.Project Then
-                        If saveDocumentParameters.Data.TypeDefinition.UseProject = UseOption.Disabled Then
+                        If saveDocumentParameters.Data.TypeDefinition.UseProject = Data.DocumentData.UsageModes.None Then
                             active = True
                         End If
                     End If

@@ -77,7 +77,7 @@ Namespace OfficeModel.DocumentModel
         ''' </summary>
         Friend Shared Function CheckESSLicense(ByRef uiHelper As OfficeUIHelper) As Boolean
 
-            If OfficeCore.Resource.UserLicenseType = GALNENIX.Office.Personalization.UserLicenseType.EmployeeSelfService Then
+            If OfficeCore.Resource.UserLicenseType = BrimeDor.Office.Personalization.UserLicenseType.EmployeeSelfService Then
                 OfficeUIHelper.ShowMessage(OfficeCore.Term.String(35916, "You are not able to make use of this functionality, because of the license type linked to your resource card."), OfficeUIHelper.MessageType.[Error], False)
                 uiHelper.LicenseCheckFailed()
                 Return False
@@ -91,7 +91,7 @@ Namespace OfficeModel.DocumentModel
         ''' </summary>
         Friend Shared Function CheckBusinessLicense(ByRef uiHelper As OfficeUIHelper) As Boolean
 
-            If OfficeCore.Resource.UserLicenseType = GALNENIX.Office.Personalization.UserLicenseType.Business Or OfficeCore.Resource.UserLicenseType = GALNENIX.Office.Personalization.UserLicenseType.CRM Then
+            If OfficeCore.Resource.UserLicenseType = BrimeDor.Office.Personalization.UserLicenseType.Business Or OfficeCore.Resource.UserLicenseType = BrimeDor.Office.Personalization.UserLicenseType.CRM Then
                 OfficeUIHelper.ShowMessage(OfficeCore.Term.String(35916, "You are not able to make use of this functionality, because of the license type linked to your resource card."), OfficeUIHelper.MessageType.[Error], False)
                 uiHelper.LicenseCheckFailed()
                 Return False
@@ -289,7 +289,7 @@ Namespace OfficeModel.DocumentModel
             End If
 
             ' Employee self-service users are always recorded as the document's resource.
-            If OfficeCore.Resource.UserLicenseType = GALNENIX.Office.Personalization.UserLicenseType.EmployeeSelfService Then
+            If OfficeCore.Resource.UserLicenseType = BrimeDor.Office.Personalization.UserLicenseType.EmployeeSelfService Then
                 data.ResourceID = OfficeCore.Resource.ResourceID
                 data.ResourceFullName = OfficeCore.Resource.FullName
             End If

@@ -383,7 +383,7 @@ Namespace OfficeModel.DocumentModel
             Return String.Empty
         End Function
 
-        Public Function QueueUpSave(ByRef uiHelper As BrimeDor.Office.Client.OfficeUIHelper, ByVal saveDocumentParameters As BrimeDor.Office.OfficeModel.DocumentModel.DocumentHelper.SaveDocumentParameters) As Boolean Implements BrimeDor.Office.OfficeModel.DocumentModel.Interfaces.IOfficeDocumentHelper.QueueUpSave
+        Public Function QueueUpSave(ByRef uiHelper As BrimeDor.Office.OfficeUIHelper, ByVal saveDocumentParameters As BrimeDor.Office.OfficeModel.DocumentModel.DocumentHelper.SaveDocumentParameters) As Boolean Implements BrimeDor.Office.OfficeModel.DocumentModel.Interfaces.IOfficeDocumentHelper.QueueUpSave
             Return True
         End Function
 
@@ -402,11 +402,11 @@ Namespace OfficeModel.DocumentModel
             End Get
         End Property
 
-        Public Sub PerformSaveDocumentCopiesLogic(ByRef uiHelper As BrimeDor.Office.Client.OfficeUIHelper, ByRef saveDocumentParameters As BrimeDor.Office.OfficeModel.DocumentModel.DocumentHelper.SaveDocumentParameters) Implements BrimeDor.Office.OfficeModel.DocumentModel.Interfaces.IOfficeDocumentHelper.PerformSaveDocumentCopiesLogic
+        Public Sub PerformSaveDocumentCopiesLogic(ByRef uiHelper As BrimeDor.Office.OfficeUIHelper, ByRef saveDocumentParameters As BrimeDor.Office.OfficeModel.DocumentModel.DocumentHelper.SaveDocumentParameters) Implements BrimeDor.Office.OfficeModel.DocumentModel.Interfaces.IOfficeDocumentHelper.PerformSaveDocumentCopiesLogic
 
         End Sub
 
-        Public Sub PrepareSaveDocumentCopiesData(ByRef uiHelper As BrimeDor.Office.Client.OfficeUIHelper, ByRef saveDocumentParameters As BrimeDor.Office.OfficeModel.DocumentModel.DocumentHelper.SaveDocumentParameters) Implements BrimeDor.Office.OfficeModel.DocumentModel.Interfaces.IOfficeDocumentHelper.PrepareSaveDocumentCopiesData
+        Public Sub PrepareSaveDocumentCopiesData(ByRef uiHelper As BrimeDor.Office.OfficeUIHelper, ByRef saveDocumentParameters As BrimeDor.Office.OfficeModel.DocumentModel.DocumentHelper.SaveDocumentParameters) Implements BrimeDor.Office.OfficeModel.DocumentModel.Interfaces.IOfficeDocumentHelper.PrepareSaveDocumentCopiesData
 
         End Sub
 
@@ -479,10 +479,10 @@ Namespace OfficeModel.DocumentModel
                 ' user's open workbook or windows.
                 officeApp = New Microsoft.Office.Interop.Excel.Application
 
-                If String.Compare(Globalization.CultureInfo.CurrentCulture.Name, Globalization.CultureInfo.CurrentUICulture.Name) <> 0 Then
+                If String.Compare(Global.System.Globalization.CultureInfo.CurrentCulture.Name, Global.System.Globalization.CultureInfo.CurrentUICulture.Name) <> 0 Then
                     ' Only the thread's formatting culture is changed, and it stays changed after
                     ' this method returns.
-                    Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(Globalization.CultureInfo.CurrentUICulture.Name)
+                    Threading.Thread.CurrentThread.CurrentCulture = New Global.System.Globalization.CultureInfo(Global.System.Globalization.CultureInfo.CurrentUICulture.Name)
                 End If
 
                 officeApp.Workbooks.Add()

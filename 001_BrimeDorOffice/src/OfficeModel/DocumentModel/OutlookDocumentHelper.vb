@@ -43,6 +43,8 @@ Namespace OfficeModel.DocumentModel
         Private Shared inquireActiveDirectoryUserList As System.Collections.Specialized.HybridDictionary
         Private sentFolder As Outlook.MAPIFolder
         Private _saveDocumentDelegate As DocumentHelper.SaveDocumentDelegate
+        Private _queuedUIHelper As OfficeUIHelper
+
 
         Public Property SaveDocumentDelegate() As DocumentHelper.SaveDocumentDelegate Implements IOfficeDocumentHelper.SaveDocumentDelegate
             Get
@@ -272,6 +274,41 @@ Namespace OfficeModel.DocumentModel
 
             Return HTMLBody
         End Function
+
+        Public Function UpdateDocumentData(ByRef uiHelper As OfficeUIHelper, ByVal data As DocumentData) As Boolean Implements IOfficeDocumentHelper.UpdateDocumentData
+            uiHelper(DataFields.DocumentData) = data
+            Return True
+        End Function
+
+        ''' <summary>
+        ''' A mail that is still being written is saved once it has been sent and reaches Sent
+        ''' Items; any other item is saved now through SaveDocumentDelegate.
+        ''' </summary>
+        Public Function QueueUpSave(ByRef uiHelper As OfficeUIHelper, ByVal saveDocumentParameters As SaveDocumentParameters) As Boolean Implements IOfficeDocumentHelper.QueueUpSave
+            Dim mailItem As Outlook.MailItem = TryCast(uiHelper.GetActiveItem(), Outlook.MailItem)
+            If mailItem IsNot Nothing AndAlso Not mailItem.Sent Then
+                _mailItemKVP = New KeyValuePair(Of Outlook.MailItem, SaveDocumentParameters)(mailItem, saveDocumentParameters)
+                _queuedUIHelper = uiHelper
+                sentFolder = mailItem.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderSentMail)
+                sentItems = sentFolder.Items
+                uiHelper(DataFields.DelayedSaveTriggered) = True
+                Return True
+            End If
+            Return _saveDocumentDelegate(uiHelper, Me, saveDocumentParameters)
+        End Function
+
+        ''' <summary>Saves the queued mail when it arrives in Sent Items.</summary>
+        Private Sub sentItems_ItemAdd(ByVal item As Object) Handles sentItems.ItemAdd
+            Dim sentMail As Outlook.MailItem = TryCast(item, Outlook.MailItem)
+            If sentMail Is Nothing OrElse _mailItemKVP.Key Is Nothing OrElse sentMail.ConversationIndex <> _mailItemKVP.Key.ConversationIndex Then Return
+            Dim saveDocumentParameters As SaveDocumentParameters = _mailItemKVP.Value
+            Dim uiHelper As OfficeUIHelper = _queuedUIHelper
+            _mailItemKVP = New KeyValuePair(Of Outlook.MailItem, SaveDocumentParameters)
+            _queuedUIHelper = Nothing
+            sentItems = Nothing
+            uiHelper(DataFields.DelayedSaveTriggered) = False
+            _saveDocumentDelegate(uiHelper, Me, saveDocumentParameters)
+        End Sub
 
         Public Function PopulateDataForQuickSave(ByRef uiHelper As OfficeUIHelper, ByRef data As DocumentData) As Boolean Implements IOfficeDocumentHelper.PopulateDataForQuickSave
             Return True
@@ -995,7 +1032,7 @@ Namespace OfficeModel.DocumentModel
                             Return
                         End If
 
-                        Dim TempSaveFolder As String = Common.OfficeCore.GetDocumentTemporarySavePath()
+                        Dim TempSaveFolder As String = OfficeCore.GetDocumentTemporarySavePath()
                         Dim attachmentDetail As FileDetail
 
                         Try

@@ -512,6 +512,46 @@ Namespace OfficeModel.DocumentModel
             Return True
         End Function
 
+        ''' <summary>
+        ''' A Word document is saved as an attachment, new or to an existing document, and may be
+        ''' published; it has no e-mail recipients.
+        ''' </summary>
+        Public Function GetDefaultSaveDocumentParameters(ByRef uiHelper As OfficeUIHelper) As DocumentHelper.SaveDocumentParameters Implements IOfficeDocumentHelper.GetDefaultSaveDocumentParameters
+            Dim saveDocumentParams As New DocumentHelper.SaveDocumentParameters
+            With saveDocumentParams
+                .SaveMethod = SaveMethod.QuickSave
+                .SaveAsMode = SaveAsModes.NewDocument
+                .SaveAsDocumentBody = False
+                .AllowSaveAsNewDocument = True
+                .AllowSaveAsExistingDocument = True
+                .AllowSaveAsBody = False
+                .AllowSaveAsAttachment = True
+                .FilePath = String.Empty
+                .FileName = String.Empty
+                .FileItemFolderPath = String.Empty
+                .Attachments = New List(Of FileDetail)
+                .ShowDocumentSaveAsModeControl = True
+                .ShowSaveAsBodyOrAttachmentControl = False
+                .ShowMainDocumentControl = True
+                .ShowAccountControl = True
+                .ShowResourceControl = True
+                .ShowPublishAsControl = True
+                .ShowFollowUpControl = True
+                .ShowSaveAsDraftButton = True
+                .ShowKnownRecipientsLinkLabel = False
+                .Data = Nothing
+            End With
+            Return saveDocumentParams
+        End Function
+
+        ''' <summary>Opens the downloaded file in Word as the active document.</summary>
+        Public Function OpenPhysicalFile(ByVal uiHelper As OfficeUIHelper, ByVal filePath As String) As Boolean Implements IOfficeDocumentHelper.OpenPhysicalFile
+            Dim wordApp As Microsoft.Office.Interop.Word.Application = uiHelper.GetActiveApplication
+            Dim fileName As Object = filePath
+            wordApp.Documents.Open(fileName)
+            Return True
+        End Function
+
         Public Function ViewDocument(ByRef uiHelper As OfficeUIHelper) As Boolean Implements IOfficeDocumentHelper.ViewDocument
             Return False
         End Function
@@ -955,6 +995,47 @@ Namespace OfficeModel.DocumentModel
 
             Return True
         End Function
+        ''' <summary>
+        ''' Merges each record of the data source (FirstRecord to LastRecord) into a document of
+        ''' its own, saved in the temporary folder, and queues it with the account (CRM) or
+        ''' resource (HRM) of its record; MapMailMergeDataIntoDocumentData then saves one queued
+        ''' copy per call.
+        ''' </summary>
+        Friend Sub PrepareMailMergeData(ByRef uiHelper As OfficeUIHelper, ByRef saveDocumentParameters As DocumentHelper.SaveDocumentParameters)
+            Dim mergeDocument As Document = uiHelper.GetActiveItem()
+            Dim keyField As String = If(CType(uiHelper(By.Index, 3), MailMergeGroups) = MailMergeGroups.HRM, "HR_Personal_ResourceId", "CRM_Company_Guid")
+            Dim folder As String = OfficeCore.GetDocumentTemporarySavePath("MailMerge")
+            Dim baseName As String = Path.GetFileNameWithoutExtension(mergeDocument.Name)
+            Dim extension As String = Path.GetExtension(mergeDocument.Name)
+            Dim missing As Object = Type.Missing
+            Dim doNotSave As Object = False
+            _mailMergeDocumentDictionary.Clear()
+            With mergeDocument.MailMerge
+                Dim firstRecord As Integer = .DataSource.FirstRecord
+                Dim lastRecord As Integer = .DataSource.LastRecord
+                .Destination = WdMailMergeDestination.wdSendToNewDocument
+                Try
+                    For record As Integer = firstRecord To lastRecord
+                        .DataSource.ActiveRecord = record
+                        Dim key As String = .DataSource.DataFields(keyField).Value
+                        .DataSource.FirstRecord = record
+                        .DataSource.LastRecord = record
+                        .Execute(missing)
+                        Dim merged As Document = mergeDocument.Application.ActiveDocument
+                        Dim fileName As String = baseName & "_" & record & extension
+                        Dim fullName As Object = Path.Combine(folder, fileName)
+                        merged.SaveAs(fullName)
+                        merged.Close(doNotSave)
+                        _mailMergeDocumentDictionary.Add(record, New FileDetail With {.Filename = fileName, .FilePath = folder, .FileExtension = extension, .MailMergeAcctResID = key})
+                    Next
+                Finally
+                    .DataSource.FirstRecord = firstRecord
+                    .DataSource.LastRecord = lastRecord
+                End Try
+            End With
+            mergeDocument.Activate()
+        End Sub
+
         ''' <summary>
         ''' Moves exactly one queued mail-merge copy into saveDocumentParameters per call and drops
         ''' it from the queue. isSaveNextDocumentCopy turns False once the queue is empty.
