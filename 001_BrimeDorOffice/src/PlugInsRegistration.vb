@@ -295,7 +295,7 @@ Public Class PlugInsRegistration
     ''' selected items not yet visited. Removed items are recorded so that Ok can delete them from
     ''' the file.
     ''' </summary>
-    Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
         Try
             'remove selected plugins
             If lstPlugIns.SelectedItems.Count > 0 Then
@@ -362,7 +362,7 @@ Public Class PlugInsRegistration
     End Sub
 
     'choose to delete and recreate the plugIn info file 
-    Private Sub btnRecreate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRecreate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRecreate.Click
         ' Any manual changes still pending are discarded; the file is rebuilt only from the
         ' installation folder.
         Dim infoPath As String = PlugInModel.PlugInInfoLocation.PlugInInfoPath

@@ -134,6 +134,30 @@ Partial Public Class SaveAsDocument
         bAccount = Nothing
     End Sub
 
+    ''' <summary>
+    ''' The account's values also change when they are set without the browser (account mapping,
+    ''' clearing the form); the contact and opportunity follow the account as they do after a
+    ''' browse.
+    ''' </summary>
+    Private Sub browseFieldAccount_ValuesChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles browseFieldAccount.ValuesChanged
+        browseFieldAccount_BrowserField_OnChangeAfter(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' An emptied opportunity is saved as none: its ID, description and code are cleared and
+    ''' sent as Nothing, as when the account changes.
+    ''' </summary>
+    Private Sub browseFieldOpportunity_ValuesChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles browseFieldOpportunity.ValuesChanged
+        If Not String.IsNullOrEmpty(browseFieldOpportunity.Code) AndAlso browseFieldOpportunity.Code <> "0" Then Return
+        _saveDocumentParams.Data.OpportunityID = 0
+        _saveDocumentParams.Data.OpportunityDescription = String.Empty
+        _saveDocumentParams.Data.OpportunityCode = String.Empty
+        For Each name As String In {"OpportunityID", "OpportunityDescription", "OpportunityCode"}
+            _saveDocumentParams.Data.MetadataProperties(name).IsNothing = True
+            _saveDocumentParams.Data.SetDirty(name, True)
+        Next
+    End Sub
+
     Private Sub dropdownAssortment_ChangeListAfter(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim dds As DropDownFieldControl = CType(sender, DropDownFieldControl)
         ' The first list change only records the description, because the stored description

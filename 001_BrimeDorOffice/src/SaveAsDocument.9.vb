@@ -699,10 +699,10 @@ Partial Public Class SaveAsDocument
 #Region "Tagging"
 
     ''' <summary>
-    ''' Handles the TagRemoved event of the ctlMyTags control.
+    ''' Handles the TagRemoved event of the ctlMyTags and ctlPopularTags controls.
     ''' </summary>
     ''' <param name="tagName">Name of the tag.</param>
-    Private Sub ctlMyTags_TagRemoved(ByVal tagName As String) Handles ctlMyTags.TagRemoved
+    Private Sub ctlMyTags_TagRemoved(ByVal tagName As String) Handles ctlMyTags.TagRemoved, ctlPopularTags.TagRemoved
         ' A tag removed from this list becomes available again in the tags-to-use list.
         ctlTagsToUse.AddTag(tagName)
     End Sub

@@ -1,8 +1,9 @@
 ''' <summary>
 ''' One item of a DropDownFieldControl: its Key, the Description shown in the list, and the
-''' field values that choosing it fills in (Values(0) is the text shown in the value field).
+''' field values that choosing it fills in (Values(0) is the text shown in the value field). A
+''' value type, so a control's selection is never Nothing.
 ''' </summary>
-Public Class DropDownFieldDataBoundValues
+Public Structure DropDownFieldDataBoundValues
     Implements ICloneable
 
     Public Property Key As Object
@@ -23,4 +24,4 @@ Public Class DropDownFieldDataBoundValues
         Return Description
     End Function
 
-End Class
+End Structure

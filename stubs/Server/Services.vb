@@ -503,6 +503,11 @@ Public Class ProfileServiceHost
                 merged(setting.@SettingGroup & "|" & setting.@Name) = setting
             Next
         End SyncLock
+        ' Who the caller is, as the users file says: the add-ins read it as their resource.
+        For Each identity In {New XElement("setting", New XAttribute("SettingGroup", 2), New XAttribute("Type", 0), New XAttribute("Name", "ResourceID"), New XAttribute("Value", user.@resourceId)),
+                              New XElement("setting", New XAttribute("SettingGroup", 2), New XAttribute("Type", 0), New XAttribute("Name", "ResourceName"), New XAttribute("Value", user.@fullName))}
+            merged("2|" & identity.@Name) = identity
+        Next
         Return New ProfileService.DataSet With {.Entities = merged.Values.Select(Function(s) FromElement(Of ProfileService.ProfileData)(s)).
             Where(Function(p) DocumentManagementService.Matches(p, data.FilterQuery)).ToArray()}
     End Function

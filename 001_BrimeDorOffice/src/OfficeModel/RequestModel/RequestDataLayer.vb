@@ -11,7 +11,8 @@ Public Class RequestDataLayer
     ''' </summary>
     Public Function Retrieve(ByVal requestId As Guid) As RequestData
         Try
-            Dim serviceData As BrimeDor.Office.Client.Services.RequestService.RequestData = Nothing
+            Dim serviceData As New BrimeDor.Office.Client.Services.RequestService.RequestData With {
+                .RequestID = New BrimeDor.Office.Client.Services.RequestService.EntityGuid With {.Value = requestId, .IsDirty = True}}
 
             Try
                 serviceData = BrimeDor.Office.Client.Utils.RequestServiceUtil.Retrieve(serviceData)

@@ -1,0 +1,70 @@
+Imports BrimeDor.Office
+Imports BrimeDor.Office.Client
+Imports BrimeDor.Office.Client.Globalization
+Imports BrimeDor.Office.OfficeModel.DocumentModel
+Imports BrimeDor.Office.OfficeModel.DocumentModel.Data
+Imports BrimeDor.Office.Personalization
+
+''' <summary>001: the core's settings, captions and document save, against the server stand-in.</summary>
+Public Class CoreTests
+
+    ''' <summary>Signs in as the program does and reads the settings files.</summary>
+    Friend Shared Sub SignIn()
+        WriteSettings()
+        If ApplicationContext.Current Is Nothing Then ApplicationRuntime.CreateCurrentContext(Of OfficeApplicationContext)()
+        Assert.True(ApplicationContext.Current.AuthenticateUser(Server.BaseUrl, "jdoe", "secret", False))
+        OfficeCore.Setting.Load(GetUserSettingsFrom.File, True)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsComeFromTheSettingsFileTheServerAndThisMachine()
+        SignIn()
+        Assert.Equal(Server.BaseUrl, OfficeCore.Setting.DefaultWebSite(True))
+        OfficeCore.Setting.Load(GetUserSettingsFrom.Server, True)
+        Assert.Equal("dd-MM-yyyy", OfficeCore.Setting.DateFormat)
+        Assert.Equal(1001, OfficeCore.Resource.ResourceID)
+        OfficeCore.Setting.LastUsedUserName("") = "jdoe"
+        OfficeCore.Setting.Save()
+        OfficeCore.Setting.Reset()
+        Assert.Equal("nobody", OfficeCore.Setting.LastUsedUserName("nobody"))
+        Assert.Contains("jdoe", File.ReadAllText(Path.Combine(ClientDataFolder, "BrimeDor.Office.LocalSettings.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub TermsShowTheUsersLanguage()
+        SignIn()
+        TermManager.SetLanguage("NL")
+        TermManager.GetTermsFromServer(Server.BaseUrl)
+        Assert.Equal("Verzoek", OfficeCore.Term.String(16, "Request"))
+        Assert.Equal("Verzoek (2)", OfficeCore.Term.ConstructTerm("16", "Request", 0, " (2)"))
+        TermManager.SetLanguage("EN")
+    End Sub
+
+    <Fact>
+    Public Sub SavesADocumentAndRetrievesItByNumber()
+        SignIn()
+        Dim data As New DocumentData With {.EnableDocumentTypeAutoRetrieval = True}
+        data.Type = 2
+        data.Subject = "Quotation for Anna"
+        data.ProjectNumber = "P-17"
+        Assert.Equal("Letter", data.TypeDefinition.TypeDescription)
+
+        Dim saved As DocumentData = DocumentBusinessLayer.SaveAsNewDocument(data)
+        Assert.True(saved.DocumentNumber > 0)
+        Assert.Equal("1", saved.Version)
+
+        Dim read As DocumentData = DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(saved.DocumentNumber)
+        Assert.Equal(saved.ID, read.ID)
+        Assert.Equal("Quotation for Anna", read.Subject)
+        Assert.Equal("P-17", read.ProjectNumber)
+    End Sub
+
+    <Fact>
+    Public Sub RefusesADocumentWithoutItsMandatoryFields()
+        SignIn()
+        Dim data As New DocumentData With {.Type = 2}
+        Dim fault = Assert.Throws(Of Exceptions.OperationException)(Function() DocumentBusinessLayer.SaveAsNewDocument(data))
+        Assert.Contains("Subject", fault.Message)
+    End Sub
+
+End Class
