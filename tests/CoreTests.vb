@@ -1,4 +1,5 @@
 Imports BrimeDor.Office
+Imports BrimeDor.Office.Common
 Imports BrimeDor.Office.Client
 Imports BrimeDor.Office.Client.Globalization
 Imports BrimeDor.Office.OfficeModel.DocumentModel
@@ -67,4 +68,28 @@ Public Class CoreTests
         Assert.Contains("Subject", fault.Message)
     End Sub
 
+
+    <Fact>
+    Public Sub SaveAsFormReportsAnEmptyMandatoryField()
+        SignIn()
+        Dim data As New DocumentData With {.EnableDocumentTypeAutoRetrieval = True, .ServerURL = Server.BaseUrl}
+        data.Type = 2
+        Dim uiHelper As New OfficeUIHelper()
+        Dim parameters = New ExcelDocumentHelper().GetDefaultSaveDocumentParameters(uiHelper)
+        parameters.SaveMethod = SaveMethod.SaveAs
+        parameters.Data = data
+        Dim messages As List(Of String)
+        Using form As New SaveAsDocument(uiHelper, parameters)
+            AddHandler form.Shown, Sub() form.BeginInvoke(Sub()
+                                                              form.AcceptButton.PerformClick()
+                                                              form.Close()
+                                                          End Sub)
+            messages = AnswerDialogs(Sub() form.ShowDialog(), Windows.Forms.DialogResult.OK, form)
+        End Using
+        ' Letter (type 2) needs an account; the subject is always needed; the type is given.
+        Dim message As String = Assert.Single(messages)
+        Assert.Contains("Mandatory: Subject", message)
+        Assert.Contains("Mandatory: Account", message)
+        Assert.DoesNotContain("Document type", message)
+    End Sub
 End Class

@@ -73,16 +73,18 @@ Public Module StandIns
     End Sub
 
     ''' <summary>
-    ''' Runs action; every dialog that it shows is recorded by caption and answered with answer.
+    ''' Runs action; every dialog that it shows, other than keepOpen, is recorded by caption (and
+    ''' a message box's text after a colon) and answered with answer.
     ''' </summary>
-    Public Function AnswerDialogs(ByVal action As Action, ByVal answer As DialogResult) As List(Of String)
+    Public Function AnswerDialogs(ByVal action As Action, ByVal answer As DialogResult, Optional ByVal keepOpen As Form = Nothing) As List(Of String)
         Dim captions As New List(Of String)
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick,
             Sub()
                 For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If form.Modal Then
-                        captions.Add(form.Text)
+                    If form.Modal AndAlso form IsNot keepOpen Then
+                        Dim text = form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(form)
+                        captions.Add(form.Text & If(text Is Nothing, "", ": " & CStr(text)))
                         form.DialogResult = answer
                     End If
                 Next

@@ -11,7 +11,7 @@ Public Class UpdaterTests
 
     <Fact>
     Public Sub OffersUpdateOnlyWhenTheServerIsNewer()
-        Assert.Equal({"Synergy Office Integration"}, RunUpdater("5.9.0", "5.10.0", Server.BaseUrl))
+        Assert.StartsWith("Synergy Office Integration: ", Assert.Single(RunUpdater("5.9.0", "5.10.0", Server.BaseUrl)))
         Assert.Empty(RunUpdater("5.10.0", "5.10.0", Server.BaseUrl))
         Assert.Equal("Program terminated.", Main.MessageLog(Main.MessageLog.Count - 1))
     End Sub

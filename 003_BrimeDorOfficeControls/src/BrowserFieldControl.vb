@@ -9,7 +9,7 @@ Public Class BrowserFieldControl
     Private _entity As StandardBrowser
     Private _browseUrl As String
     Private _id As String
-    Private _text As String
+    Private _text As String = String.Empty
     Private _description As String
     Private _code As String
     Private _extraCode As ArrayList
@@ -71,9 +71,10 @@ Public Class BrowserFieldControl
         End Get
         Set(ByVal value As String)
             Me._id = value
-            ' The text box and the control itself take the ID as their Name.
-            Me.TextBox.Name = value
-            Me.Name = value
+            ' The text box and the control itself take the ID as their Name ("" for Nothing, as
+            ' .NET reads it; Mono keeps Nothing, which Controls.Find cannot compare).
+            Me.TextBox.Name = If(value, "")
+            Me.Name = If(value, "")
             ' _caption starts as "Label", so ID becomes the caption only after Caption has been
             ' set to Nothing.
             If Me._caption Is Nothing Then

@@ -171,10 +171,10 @@ Public Class DropDownFieldControl
         Set(ByVal Value As String)
             Me._id = Value
             'Keep Id uniques otherwise controls with similar Id might be overwritten or used wrong references
-            Me.Name = Value
+            Me.Name = If(Value, "")
             ' The mandatory and error providers attach to ComboBox, so it gets the same name as
-            ' the control.
-            Me.ComboBox.Name = Value
+            ' the control ("" for Nothing, as .NET reads it; Mono keeps Nothing).
+            Me.ComboBox.Name = If(Value, "")
             ' _caption starts as "Label", so this only applies after Caption has been set to
             ' Nothing.
             If Me._caption Is Nothing Then

@@ -37,8 +37,9 @@ Public Class TextFieldControl
 		End Get
 		Set(ByVal value As String)
 			_ID = value
-			TextBox.Name = _ID
-			Me.Name = _ID
+			' Mono keeps a Name of Nothing, which Controls.Find cannot compare; .NET reads it as "".
+			TextBox.Name = If(_ID, "")
+			Me.Name = If(_ID, "")
 			' _caption starts as "Label", so this fallback only applies after Caption has been
 			' set to Nothing.
 			If (_caption Is Nothing) Then

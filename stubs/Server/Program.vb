@@ -37,6 +37,7 @@ Public Class DocumentServer
     Private ReadOnly _hosts As New List(Of ServiceHost)
     Public ReadOnly Property Port As Integer
     Public ReadOnly Property DataDirectory As String
+    Public Property Documents As DocumentManagementService
 
     Public Sub New(ByVal port As Integer, ByVal dataDirectory As String)
         Me.Port = port
@@ -57,7 +58,8 @@ Public Class DocumentServer
         Dim worker As New Thread(AddressOf Listen) With {.IsBackground = True}
         worker.Start()
         Dim binaries As New BinaryServiceHost(Me)
-        Host(Of DocumentService.DocumentManagement)(New DocumentManagementService(Me), DocumentServiceUtil.ServicePath)
+        Documents = New DocumentManagementService(Me)
+        Host(Of DocumentService.DocumentManagement)(Documents, DocumentServiceUtil.ServicePath)
         Host(Of BinaryService.Binary)(binaries, BinaryServiceUtil.ServicePath)
         Host(Of DocumentAttachmentService.DocumentAttachment)(New DocumentAttachmentServiceHost(Me, binaries), DocumentAttachmentServiceUtil.ServicePath)
         Host(Of Global.BrimeDor.Office.Client.Services.DocumentTypeService.DocumentType)(New DocumentTypeService(Me), DocumentTypeServiceUtil.ServicePath)
@@ -124,6 +126,7 @@ Public Class DocumentServer
                 Write(response, reply.ContentType, reply.Text)
             End If
         Catch ex As Exception
+            Console.Error.WriteLine(ex)
             response.StatusCode = 500
             Write(response, "text/plain", ex.Message)
         End Try

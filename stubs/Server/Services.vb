@@ -73,6 +73,13 @@ Public Class DocumentManagementService
         Return Directory.GetFiles(folder, "*.xml").Select(Function(f) CInt(Path.GetFileNameWithoutExtension(f))).OrderBy(Function(v) v).ToList()
     End Function
 
+    ''' <summary>The latest version of every document.</summary>
+    Friend Function LatestDocuments() As List(Of DocumentService.DocumentManagementData)
+        SyncLock _lock
+            Return AllDocumentIds().Select(Function(d) Load(d, "")).ToList()
+        End SyncLock
+    End Function
+
     Private Function AllDocumentIds() As IEnumerable(Of Guid)
         Dim folder As String = Store.PathOf("documents")
         If Not Directory.Exists(folder) Then Return Enumerable.Empty(Of Guid)()
