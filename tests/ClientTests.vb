@@ -4,6 +4,7 @@ Imports BrimeDor.Office.Client.Security
 
 ''' <summary>002: signing in, the stored server profiles, and reading the server's pages.</summary>
 Public Class ClientTests
+    Inherits StandInTests
 
     Private Shared Function Context() As ApplicationContext
         WriteSettings()

@@ -3,6 +3,7 @@ Imports BrimeDor.Office.Controls
 
 ''' <summary>003: the field controls that the save-as and mail-merge forms are built from.</summary>
 Public Class ControlsTests
+    Inherits StandInTests
 
     ''' <summary>Shows the control on a form, runs the check, and closes the form.</summary>
     Private Shared Sub OnForm(ByVal control As Control, ByVal check As Action)

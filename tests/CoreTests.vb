@@ -8,6 +8,7 @@ Imports BrimeDor.Office.Personalization
 
 ''' <summary>001: the core's settings, captions and document save, against the server stand-in.</summary>
 Public Class CoreTests
+    Inherits StandInTests
 
     ''' <summary>Signs in as the program does and reads the settings files.</summary>
     Friend Shared Sub SignIn()

@@ -5,6 +5,7 @@ Imports BrimeDor.Office.Client.Utils
 
 ''' <summary>The server stand-in's WCF services, through 002's service wrappers.</summary>
 Public Class ServerServiceTests
+    Inherits StandInTests
 
     Public Sub New()
         WriteSettings()

@@ -100,3 +100,13 @@ Public Module StandIns
     End Function
 
 End Module
+
+''' <summary>
+''' What every test class inherits: the private home is set up before its first test, so no
+''' data folder is looked up in the real one.
+''' </summary>
+Public MustInherit Class StandInTests
+    Protected Sub New()
+        Directory.CreateDirectory(Home)
+    End Sub
+End Class

@@ -2,6 +2,7 @@ Imports System.Windows.Forms
 Imports Calvetro.Updater.OA
 
 Public Class UpdaterTests
+    Inherits StandInTests
 
     Private Shared Function RunUpdater(ByVal localVersion As String, ByVal serverVersion As String, ByVal url As String) As List(Of String)
         File.WriteAllText(Server.DataFile("addin-version.txt"), serverVersion)

@@ -7,6 +7,7 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 
 ''' <summary>005: the Office wrappers over each application, and the plug-in manager.</summary>
 Public Class WrapperTests
+    Inherits StandInTests
 
     Private Shared Function Kinds(ByVal wrapper As OfficeWrapper) As Boolean()
         Return {wrapper.IsWord, wrapper.IsExcel, wrapper.IsPowerPoint, wrapper.IsOutlook}

@@ -52,7 +52,8 @@ Public Class DocumentServer
 
     Public Sub Start()
         SeedData()
-        _listener.Prefixes.Add(BaseUrl & "docs/")
+        ' The whole site, so that "//docs/" and "Docs/" (as some callers join them) reach the pages too.
+        _listener.Prefixes.Add(BaseUrl)
         _listener.AuthenticationSchemes = AuthenticationSchemes.Basic
         _listener.Start()
         Dim worker As New Thread(AddressOf Listen) With {.IsBackground = True}
@@ -117,8 +118,9 @@ Public Class DocumentServer
                 Write(response, "text/plain", "Unauthorized")
                 Return
             End If
-            Dim page As String = context.Request.Url.AbsolutePath.Substring("/docs/".Length)
-            Dim reply As PageReply = Pages.Answer(Me, page, context.Request, user)
+            Dim page As String = System.Text.RegularExpressions.Regex.Replace(context.Request.Url.AbsolutePath, "/+", "/")
+            Dim reply As PageReply = Nothing
+            If page.StartsWith("/docs/", StringComparison.OrdinalIgnoreCase) Then reply = Pages.Answer(Me, page.Substring("/docs/".Length), context.Request, user)
             If reply Is Nothing Then
                 response.StatusCode = 404
                 Write(response, "text/plain", "Unknown page " & page)
