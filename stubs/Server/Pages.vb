@@ -5,6 +5,9 @@ Imports System.Net
 Public Class PageReply
     Public Property ContentType As String = "text/xml"
     Public Property Text As String
+    ''' <summary>A binary reply, sent instead of Text.</summary>
+    Public Property Data As Byte()
+    Public Property Status As Integer = 200
 End Class
 
 Public Module Pages
@@ -19,7 +22,9 @@ Public Module Pages
             Case "xmldownload.aspx"
                 Select Case LCase(query("Topic"))
                     Case "documents"
-                        Return Documents(server, Parameters(query))
+                        Return Documents(server, Parameters(query), user)
+                    Case "requests"
+                        Return Requests(server, Parameters(query))
                     Case "terms"
                         Return Xml(New XElement("terms",
                             From t In XDocument.Load(server.DataFile("terms.xml")).Root.Elements("language")
@@ -27,14 +32,17 @@ Public Module Pages
                             From term In t.Elements("term") Select term))
                 End Select
             Case "docxmlwordmerge.aspx"
-                Select Case UCase(query("Topic"))
-                    Case "OFFICEDOCUMENTTYPE"
-                        Return DocumentTypeLayout(server, query("TYPEID"), user)
-                    Case "GETDOCUMENTTYPETAGSCOUNT"
-                        Return Xml(New XElement("eCalvetro", New XElement("tagscount", New XAttribute("Count", CorporateTags(server, query("DocumentType"), Nothing).Count()))))
-                    Case "GETDOCUMENTTAGVALUES"
-                        Return Xml(New XElement("eCalvetro", CorporateTags(server, query("DocumentType"), query("TagNames"))))
-                End Select
+                Return Portal.WordMerge(server, query, request, user)
+            Case "crmsearch.aspx"
+                Return Portal.ContactSearch(server, query)
+            Case "crmvcard.aspx"
+                Return Portal.Cards(server, query, user)
+            Case "sysfavorite.aspx"
+                Return Portal.Favorites(server, query, user)
+            Case "crmaccountsimport.aspx"
+                Return Portal.AccountsImport(server, request, user)
+            Case "docbinblob.aspx"
+                Return Portal.Blob(server, query("ID"))
             Case "sysofficeaddinversions.aspx"
                 Return Plain(File.ReadAllText(server.DataFile("addin-version.txt")).Trim())
             Case "syswordmergeinstalls.aspx"
@@ -57,21 +65,62 @@ Public Module Pages
     End Function
 
     ''' <summary>XMLDownload.aspx?Topic=Documents: what the Action parameter asks about documents.</summary>
-    Private Function Documents(ByVal server As DocumentServer, ByVal parameters As Dictionary(Of String, String)) As PageReply
+    Private Function Documents(ByVal server As DocumentServer, ByVal parameters As Dictionary(Of String, String), ByVal user As XElement) As PageReply
         Dim action As String = Nothing
         parameters.TryGetValue("Action", action)
         Select Case action
             Case "1" ' the lists a new document is saved with
                 Return Xml(XElement.Load(server.DataFile("documentsettings.xml")))
+            Case "8", "12", "13" ' whether the document exists, check it out, its status
+                Dim hid, version, typeId, checkOut As String
+                parameters.TryGetValue("HID", hid)
+                parameters.TryGetValue("Version", version)
+                parameters.TryGetValue("TypeID", typeId)
+                parameters.TryGetValue("AllowCheckOut", checkOut)
+                Dim number As Integer
+                If Not Integer.TryParse(hid, number) Then Return Bad("HID must be a document number.")
+                Dim record = server.Documents.ByNumber(number, version, user, action = "12" AndAlso checkOut = "1")
+                If record IsNot Nothing AndAlso Not String.IsNullOrEmpty(typeId) AndAlso CStr(ValueOf(record, "Type")) <> typeId Then record = Nothing
+                Return Xml(New XElement("XMLDownload", New XElement("Documents", If(record Is Nothing, Nothing, DocumentElement(server, record, user)))))
         End Select
-        Return Nothing
+        Return Bad("Unknown action " & action & ".")
+    End Function
+
+    ''' <summary>
+    ''' A document as the add-ins read it; CICOType is 1 for the types whose versions are made by
+    ''' checking out and in (VersionType N), and CheckedOutBy is only given when someone else holds it.
+    ''' </summary>
+    Private Function DocumentElement(ByVal server As DocumentServer, ByVal record As Object, ByVal user As XElement) As XElement
+        Dim type As XElement = XDocument.Load(server.DataFile("documenttypes.xml")).Root.Elements("type").FirstOrDefault(Function(t) t.@ID = CStr(ValueOf(record, "Type")))
+        Dim holder As String = CStr(ValueOf(record, "CheckedOutByName"))
+        Dim byAnother As Boolean = DocumentManagementService.CheckedOutByAnother(DirectCast(record, Client.Services.DocumentService.DocumentManagementData), user)
+        Return New XElement("Document",
+            New XElement("HID", ValueOf(record, "DocumentNumber")),
+            New XElement("ID", ValueOf(record, "ID")),
+            New XElement("Subject", ValueOf(record, "Subject")),
+            New XElement("Version", ValueOf(record, "Version")),
+            New XElement("Type", ValueOf(record, "Type")),
+            New XElement("Status", If(ValueOf(record, "Status"), 0)),
+            New XElement("CICOType", If(type?.@VersionType = "N", 1, 0)),
+            New XElement("CheckedOutByMe", If(Not byAnother AndAlso Not String.IsNullOrEmpty(holder), 1, 0)),
+            If(byAnother, {New XElement("CheckedOutBy", holder), New XElement("CheckedOut", ValueOf(record, "CheckedOut"))}, Nothing))
+    End Function
+
+    ''' <summary>XMLDownload.aspx?Topic=Requests: the request with the ID (its RequestID or number).</summary>
+    Private Function Requests(ByVal server As DocumentServer, ByVal parameters As Dictionary(Of String, String)) As PageReply
+        Dim id As String = Nothing
+        If Not parameters.TryGetValue("ID", id) Then Return Bad("ID is missing.")
+        Return Xml(New XElement("XMLDownload", New XElement("Requests",
+            From r In XDocument.Load(server.DataFile("requests.xml")).Root.Elements("request")
+            Where String.Equals(r.@RequestID, id.Trim("{"c, "}"c), StringComparison.OrdinalIgnoreCase) OrElse r.@RequestNumber = id
+            Select New XElement("Request", From a In r.Attributes() Select New XElement(a.Name, a.Value)))))
     End Function
 
     ''' <summary>
     ''' The save-as layout of a document type (0: none chosen yet): the layout's fields, less those
     ''' that the type sets to unused through the type attribute named in the field's Use.
     ''' </summary>
-    Private Function DocumentTypeLayout(ByVal server As DocumentServer, ByVal typeId As String, ByVal user As XElement) As PageReply
+    Friend Function DocumentTypeLayout(ByVal server As DocumentServer, ByVal typeId As String, ByVal user As XElement) As PageReply
         Dim type As XElement = XDocument.Load(server.DataFile("documenttypes.xml")).Root.Elements("type").FirstOrDefault(Function(t) t.@ID = typeId)
         If type Is Nothing AndAlso typeId <> "0" Then Return Nothing
         Dim layout As XElement = XElement.Load(server.DataFile("layout.xml"))
@@ -90,18 +139,23 @@ Public Module Pages
     End Function
 
     ''' <summary>The corporate tags of a document type (Name is kept on documents, Value shown), or of those named, in their order.</summary>
-    Private Function CorporateTags(ByVal server As DocumentServer, ByVal typeId As String, ByVal names As String) As IEnumerable(Of XElement)
+    Friend Function CorporateTags(ByVal server As DocumentServer, ByVal typeId As String, ByVal names As String) As IEnumerable(Of XElement)
         Dim tags = XDocument.Load(server.DataFile("tags.xml")).Root.Elements("tag").Where(Function(t) t.@type = typeId).
             Select(Function(t) New XElement("tag", New XAttribute("Name", t.@Name), New XAttribute("Value", t.@Value)))
         If names Is Nothing Then Return tags
         Return names.Split(","c).Select(Function(n) tags.FirstOrDefault(Function(t) t.@Name = n.Trim())).Where(Function(t) t IsNot Nothing)
     End Function
 
-    Private Function Xml(ByVal root As XElement) As PageReply
+    Friend Function Xml(ByVal root As XElement) As PageReply
         Return New PageReply With {.Text = root.ToString()}
     End Function
 
-    Private Function Plain(ByVal text As String) As PageReply
+    ''' <summary>The error reply to a request the page cannot answer.</summary>
+    Friend Function Bad(ByVal message As String) As PageReply
+        Return New PageReply With {.ContentType = "text/plain", .Text = message, .Status = 400}
+    End Function
+
+    Friend Function Plain(ByVal text As String) As PageReply
         Return New PageReply With {.ContentType = "text/plain", .Text = text}
     End Function
 

@@ -125,7 +125,8 @@ Public Class DocumentServer
                 response.StatusCode = 404
                 Write(response, "text/plain", "Unknown page " & page)
             Else
-                Write(response, reply.ContentType, reply.Text)
+                response.StatusCode = reply.Status
+                Write(response, reply.ContentType, reply.Text, reply.Data)
             End If
         Catch ex As Exception
             Console.Error.WriteLine(ex)
@@ -134,9 +135,9 @@ Public Class DocumentServer
         End Try
     End Sub
 
-    Private Shared Sub Write(ByVal response As HttpListenerResponse, ByVal contentType As String, ByVal text As String)
-        Dim body As Byte() = Encoding.UTF8.GetBytes(text)
-        response.ContentType = contentType & "; charset=utf-8"
+    Private Shared Sub Write(ByVal response As HttpListenerResponse, ByVal contentType As String, ByVal text As String, Optional ByVal data As Byte() = Nothing)
+        Dim body As Byte() = If(data, Encoding.UTF8.GetBytes(text))
+        response.ContentType = contentType & If(data Is Nothing, "; charset=utf-8", "")
         response.ContentLength64 = body.Length
         response.OutputStream.Write(body, 0, body.Length)
         response.Close()

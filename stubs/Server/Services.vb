@@ -101,9 +101,31 @@ Public Class DocumentManagementService
     End Function
 
     ''' <summary>True when someone other than the user holds the document checked out.</summary>
-    Private Shared Function CheckedOutByAnother(ByVal record As DocumentService.DocumentManagementData, ByVal user As XElement) As Boolean
+    Friend Shared Function CheckedOutByAnother(ByVal record As DocumentService.DocumentManagementData, ByVal user As XElement) As Boolean
         Dim holder As String = CStr(ValueOf(record, "CheckedOutBy"))
         Return holder <> "" AndAlso holder <> "0" AndAlso holder <> user.@resourceId
+    End Function
+
+    Private Shared Sub CheckOutTo(ByVal record As DocumentService.DocumentManagementData, ByVal user As XElement)
+        SetValue(record, "CheckedOut", Date.Now)
+        SetValue(record, "CheckedOutBy", user.@resourceId)
+        SetValue(record, "CheckedOutByName", user.@fullName)
+    End Sub
+
+    ''' <summary>
+    ''' The document with the number (the version given, or else its latest), first checked out
+    ''' to the user when checkOut is set and no one else holds it; Nothing when there is none.
+    ''' </summary>
+    Friend Function ByNumber(ByVal number As Integer, ByVal version As String, ByVal user As XElement, ByVal checkOut As Boolean) As DocumentService.DocumentManagementData
+        SyncLock _lock
+            Dim id As Guid = AllDocumentIds().FirstOrDefault(Function(d) CInt(ValueOf(Load(d, ""), "DocumentNumber")) = number)
+            Dim record = If(id = Guid.Empty, Nothing, Load(id, version))
+            If record IsNot Nothing AndAlso checkOut AndAlso Not CheckedOutByAnother(record, user) Then
+                CheckOutTo(record, user)
+                Keep(record)
+            End If
+            Return record
+        End SyncLock
     End Function
 
     Private Sub Keep(ByVal record As DocumentService.DocumentManagementData)
@@ -125,9 +147,7 @@ Public Class DocumentManagementService
                 If CheckedOutByAnother(record, user) Then
                     Throw Fault(Of DocumentService.EntityFault)("The document is checked out by " & CStr(ValueOf(record, "CheckedOutByName")) & ".", "CheckedOut", "CheckedOutException")
                 End If
-                SetValue(record, "CheckedOut", Date.Now)
-                SetValue(record, "CheckedOutBy", user.@resourceId)
-                SetValue(record, "CheckedOutByName", user.@fullName)
+                CheckOutTo(record, user)
                 Keep(record)
             ElseIf CBool(If(ValueOf(data, "AllowToCheckIn"), False)) Then
                 SetValue(record, "CheckedOut", Nothing)
@@ -188,9 +208,7 @@ Public Class DocumentManagementService
                 If CBool(If(ValueOf(data, "IsSaveNewVersion"), False)) Then SetValue(record, "Version", CStr(Versions(id).Last() + 1))
             End If
             If CBool(If(ValueOf(data, "AllowToCheckOut"), False)) Then
-                SetValue(record, "CheckedOut", Date.Now)
-                SetValue(record, "CheckedOutBy", user.@resourceId)
-                SetValue(record, "CheckedOutByName", user.@fullName)
+                CheckOutTo(record, user)
             ElseIf CBool(If(ValueOf(data, "AllowToCheckIn"), False)) Then
                 SetValue(record, "CheckedOut", Nothing)
                 SetValue(record, "CheckedOutBy", Nothing)
