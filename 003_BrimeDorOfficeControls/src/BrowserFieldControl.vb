@@ -9,7 +9,7 @@ Public Class BrowserFieldControl
     Private _entity As StandardBrowser
     Private _browseUrl As String
     Private _id As String
-    Private _text As String = String.Empty
+    Private _text As String
     Private _description As String
     Private _code As String
     Private _extraCode As ArrayList
@@ -96,6 +96,15 @@ Public Class BrowserFieldControl
             End If
             SetValuesToControls()
         End Set
+    End Property
+
+    ''' <summary>Mono cannot create a window whose caption is Nothing, as Text is until it is set; .NET reads it as "".</summary>
+    Protected Overrides ReadOnly Property CreateParams As CreateParams
+        Get
+            Dim params As CreateParams = MyBase.CreateParams
+            params.Caption = If(params.Caption, "")
+            Return params
+        End Get
     End Property
 
     Public Property Description As String

@@ -69,7 +69,17 @@ Public Class TextFieldControl
 			End If
 		End Set
 	End Property
-	Private _Text As String = String.Empty
+	Private _Text As String
+
+	''' <summary>Mono cannot create a window whose caption is Nothing, as Text is until it is set; .NET reads it as "".</summary>
+	Protected Overrides ReadOnly Property CreateParams As CreateParams
+		Get
+			Dim params As CreateParams = MyBase.CreateParams
+			params.Caption = If(params.Caption, "")
+			Return params
+		End Get
+	End Property
+
 
 
 	' <summary>
