@@ -51,6 +51,13 @@ Namespace Utils
       End Try
     End Function
 
+    ''' <summary>Calls one operation that returns nothing on a new proxy for the service at servicePath.</summary>
+    Friend Shared Sub Invoke(Of TClient As {ICommunicationObject})(ByVal servicePath As String, ByVal operation As Action(Of TClient))
+      Invoke(Of TClient, Boolean)(servicePath, Function(c)
+                                                 operation(c)
+                                                 Return True
+                                               End Function)
+    End Sub
   End Class
 
   Public NotInheritable Class DocumentServiceUtil
@@ -77,10 +84,8 @@ Namespace Utils
 
     ''' <summary>True once the server has deleted the document; a refusal throws its fault.</summary>
     Public Shared Function Delete(ByVal data As DocumentService.DocumentManagementData) As Boolean
-      Return ServiceUtil.Invoke(Of DocumentService.DocumentManagementClient, Boolean)(ServicePath, Function(c)
-                                                                                                       c.Delete(data)
-                                                                                                       Return True
-                                                                                                     End Function)
+      ServiceUtil.Invoke(Of DocumentService.DocumentManagementClient)(ServicePath, Sub(c) c.Delete(data))
+      Return True
     End Function
   End Class
 
@@ -103,10 +108,7 @@ Namespace Utils
     End Function
 
     Public Shared Sub Delete(ByVal data As BinaryService.BinaryData)
-      ServiceUtil.Invoke(Of BinaryService.BinaryClient, Boolean)(ServicePath, Function(c)
-                                                                                  c.Delete(data)
-                                                                                  Return True
-                                                                                End Function)
+      ServiceUtil.Invoke(Of BinaryService.BinaryClient)(ServicePath, Sub(c) c.Delete(data))
     End Sub
   End Class
 
@@ -190,18 +192,14 @@ Namespace Utils
 
     Public Shared Function Update(ByVal data As ProfileService.ProfileData) As Boolean
       Reset()
-      Return ServiceUtil.Invoke(Of ProfileService.ProfileClient, Boolean)(ServicePath, Function(c)
-                                                                                          c.Update(data)
-                                                                                          Return True
-                                                                                        End Function)
+      ServiceUtil.Invoke(Of ProfileService.ProfileClient)(ServicePath, Sub(c) c.Update(data))
+      Return True
     End Function
 
     Public Shared Function Delete(ByVal data As ProfileService.ProfileData) As Boolean
       Reset()
-      Return ServiceUtil.Invoke(Of ProfileService.ProfileClient, Boolean)(ServicePath, Function(c)
-                                                                                          c.Delete(data)
-                                                                                          Return True
-                                                                                        End Function)
+      ServiceUtil.Invoke(Of ProfileService.ProfileClient)(ServicePath, Sub(c) c.Delete(data))
+      Return True
     End Function
 
     ''' <summary>Forgets the settings read so far, so the next Retrieve asks the server.</summary>
