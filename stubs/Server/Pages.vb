@@ -91,7 +91,7 @@ Public Module Pages
     ''' checking out and in (VersionType N), and CheckedOutBy is only given when someone else holds it.
     ''' </summary>
     Private Function DocumentElement(ByVal server As DocumentServer, ByVal record As Object, ByVal user As XElement) As XElement
-        Dim type As XElement = XDocument.Load(server.DataFile("documenttypes.xml")).Root.Elements("type").FirstOrDefault(Function(t) t.@ID = CStr(ValueOf(record, "Type")))
+        Dim type As XElement = DocumentTypeService.Find(server, CInt(If(ValueOf(record, "Type"), 0)))
         Dim holder As String = CStr(ValueOf(record, "CheckedOutByName"))
         Dim byAnother As Boolean = DocumentManagementService.CheckedOutByAnother(DirectCast(record, Client.Services.DocumentService.DocumentManagementData), user)
         Return New XElement("Document",
@@ -121,7 +121,9 @@ Public Module Pages
     ''' that the type sets to unused through the type attribute named in the field's Use.
     ''' </summary>
     Friend Function DocumentTypeLayout(ByVal server As DocumentServer, ByVal typeId As String, ByVal user As XElement) As PageReply
-        Dim type As XElement = XDocument.Load(server.DataFile("documenttypes.xml")).Root.Elements("type").FirstOrDefault(Function(t) t.@ID = typeId)
+        Dim id As Integer
+        Integer.TryParse(typeId, id)
+        Dim type As XElement = DocumentTypeService.Find(server, id)
         If type Is Nothing AndAlso typeId <> "0" Then Return Nothing
         Dim layout As XElement = XElement.Load(server.DataFile("layout.xml"))
         If type IsNot Nothing Then

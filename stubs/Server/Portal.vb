@@ -18,6 +18,11 @@ Public Module Portal
         Return given IsNot Nothing AndAlso String.Equals(given.Trim().Trim("{"c, "}"c), id, StringComparison.OrdinalIgnoreCase)
     End Function
 
+    ''' <summary>The user's name as it can stand in a file name.</summary>
+    Private Function FileNameOf(ByVal user As XElement) As String
+        Return user.@name.Replace("\"c, "_"c)
+    End Function
+
     Private Function FullName(ByVal person As XElement) As String
         Return person.@FirstName & " " & person.@LastName
     End Function
@@ -142,7 +147,7 @@ Public Module Portal
             Dim posted As XElement = XElement.Load(request.InputStream)
             Dim folder As String = server.DataFile("recent")
             Directory.CreateDirectory(folder)
-            posted.Save(Path.Combine(folder, user.@name.Replace("\"c, "_"c) & "-" & name & ".xml"))
+            posted.Save(Path.Combine(folder, FileNameOf(user) & "-" & name & ".xml"))
         Catch ex As Xml.XmlException
             description = "The posted list is not XML: " & ex.Message
         End Try
@@ -221,8 +226,10 @@ Public Module Portal
                         given("JobTitle", r.@JobTitle) AndAlso given("Manager", r.@Manager) AndAlso given("Resource", r.@ID) AndAlso
                         Enumerable.Range(1, 4).All(Function(n) given("DivisionGroup" & n, r.Attribute("DivisionGroup" & n)?.Value)))
                 End If
-                cardsFound = resources.Select(Function(r) CardOf(r, Crm(server, "divisions").FirstOrDefault(Function(d) d.@Code = r.@Division)?.@Description,
-                                                                 Crm(server, "jobtitles").FirstOrDefault(Function(j) j.@Code = r.@JobTitle)?.@Description))
+                Dim divisions = Crm(server, "divisions").ToList()
+                Dim jobTitles = Crm(server, "jobtitles").ToList()
+                cardsFound = resources.Select(Function(r) CardOf(r, divisions.FirstOrDefault(Function(d) d.@Code = r.@Division)?.@Description,
+                                                                 jobTitles.FirstOrDefault(Function(j) j.@Code = r.@JobTitle)?.@Description))
             Case "4", "6"
                 Dim contacts = From c In Crm(server, "contacts") Let a = accounts.First(Function(x) x.@ID = c.@Account) Select Contact = c, Account = a
                 If action = "4" Then
@@ -258,7 +265,7 @@ Public Module Portal
 
     ''' <summary>SysFavorite.aspx: BCAction=2 adds the Description and URL to the user's favourites; otherwise lists them.</summary>
     Public Function Favorites(ByVal server As DocumentServer, ByVal query As Specialized.NameValueCollection, ByVal user As XElement) As PageReply
-        Dim fileName As String = Path.Combine(server.DataFile("favorites"), user.@name.Replace("\"c, "_"c) & ".xml")
+        Dim fileName As String = Path.Combine(server.DataFile("favorites"), FileNameOf(user) & ".xml")
         Dim list As XElement = If(File.Exists(fileName), XElement.Load(fileName), New XElement("favorites"))
         If query("BCAction") = "2" Then
             If String.IsNullOrEmpty(query("URL")) Then Return Bad("URL is missing.")
@@ -275,7 +282,7 @@ Public Module Portal
         If request.HttpMethod <> "POST" Then Return Html("Accounts import", "<p>Post a workbook of accounts.</p>")
         Dim folder As String = server.DataFile("imports")
         Directory.CreateDirectory(folder)
-        Dim fileName As String = Path.Combine(folder, Date.Now.ToString("yyyyMMddHHmmssfff") & "-" & user.@name.Replace("\"c, "_"c) & ".xls")
+        Dim fileName As String = Path.Combine(folder, Date.Now.ToString("yyyyMMddHHmmssfff") & "-" & FileNameOf(user) & ".xls")
         Using target As FileStream = File.Create(fileName)
             request.InputStream.CopyTo(target)
         End Using

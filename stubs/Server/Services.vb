@@ -90,7 +90,10 @@ Public Class DocumentManagementService
     Private Function Find(ByVal data As DocumentService.DocumentManagementData) As Guid
         Dim id As Guid = If(ValueOf(data, "ID"), Guid.Empty)
         If id <> Guid.Empty Then Return If(Versions(id).Any(), id, Guid.Empty)
-        Dim number As Integer = If(ValueOf(data, "DocumentNumber"), 0)
+        Return IdOfNumber(If(ValueOf(data, "DocumentNumber"), 0))
+    End Function
+
+    Private Function IdOfNumber(ByVal number As Integer) As Guid
         Return AllDocumentIds().FirstOrDefault(Function(d) CInt(ValueOf(Load(d, ""), "DocumentNumber")) = number)
     End Function
 
@@ -118,7 +121,7 @@ Public Class DocumentManagementService
     ''' </summary>
     Friend Function ByNumber(ByVal number As Integer, ByVal version As String, ByVal user As XElement, ByVal checkOut As Boolean) As DocumentService.DocumentManagementData
         SyncLock _lock
-            Dim id As Guid = AllDocumentIds().FirstOrDefault(Function(d) CInt(ValueOf(Load(d, ""), "DocumentNumber")) = number)
+            Dim id As Guid = IdOfNumber(number)
             Dim record = If(id = Guid.Empty, Nothing, Load(id, version))
             If record IsNot Nothing AndAlso checkOut AndAlso Not CheckedOutByAnother(record, user) Then
                 CheckOutTo(record, user)
