@@ -156,7 +156,7 @@ Public Class frmWizard
         ' grid  texts see FillGrid()
 
         ' congrat screen
-        lblHeader.Text = resManager.GetString("congrat_header")
+        lblHeader.Text = resManager.GetString("header_congrat")
         lblCongrat_Message.Text = resManager.GetString("congrat_message")
 
         ' sorry screen

@@ -71,6 +71,8 @@ Public Module Pages
         Select Case action
             Case "1" ' the lists a new document is saved with
                 Return Xml(XElement.Load(server.DataFile("documentsettings.xml")))
+            Case "11" ' the document structure the server keeps
+                Return Xml(New XElement("XMLDownload", New XElement("DocumentStructure", XElement.Load(server.DataFile("documentsettings.xml")).@Structure)))
             Case "8", "12", "13" ' whether the document exists, check it out, its status
                 Dim hid, version, typeId, checkOut As String
                 parameters.TryGetValue("HID", hid)
