@@ -97,6 +97,52 @@ Partial Public Class MailMerge
 
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Lists the merge fields of the group that the caller passes as Key ("HRM", else CRM), one
+    ''' list per area, for the active document; a field dragged from a list becomes a merge field
+    ''' of the document. All listed fields are kept in the "AllMailMergeFields" cache for the merge.
+    ''' </summary>
+    Protected Overrides Sub OnStart()
+        wordDoc = CType(OfficeWrapper.OfficeApplication, Word.Application).ActiveDocument
+        IsHRRole = OfficeCore.Resource.IsUserInRole(Common.UserRole.HR)
+        IsAHRRole = OfficeCore.Resource.IsUserInRole(Common.UserRole.HRAssistant)
+        IsGMRole = OfficeCore.Resource.IsUserInRole(Common.UserRole.GeneralManager)
+        IsFunc153 = OfficeCore.Resource.CheckFunction(Common.FunctionRight.ViewRestrictedHRMItemsInSearch)
+        bolA = IsHRRole OrElse IsAHRRole OrElse IsFunc153
+        bolM = bolA OrElse IsGMRole
+
+        Dim areas As New List(Of KeyValuePair(Of String, Office.OfficeModel.MailMergeModel.Data.FieldRecords))
+        Dim add = Sub(header As String, records As Office.OfficeModel.MailMergeModel.Data.FieldRecords) areas.Add(New KeyValuePair(Of String, Office.OfficeModel.MailMergeModel.Data.FieldRecords)(header, records))
+        If CallParameters IsNot Nothing AndAlso CStr(CallParameters("Key")) = "HRM" Then
+            InitHRMFields()
+            add("Personal", _HRMPersonalFieldRecords) : add("Office", _HRMOfficeFieldRecords) : add("Private", _HRMPrivateFieldRecords)
+            add("Employment", _HRMEmploymentFieldRecords) : add("Organization", _HRMOrganizationFieldRecords) : add("Accounts", _HRMAccountsFieldRecords)
+            add("Free fields", _HRMFreeFieldsFieldRecords) : add("Current", _HRMCurrentFieldRecords) : add("Cost center", _HRMCostCenterFieldRecords)
+            add("Applicant", _HRMApplicantFieldRecords) : add("Vacancy", _HRMVacancyFieldRecords)
+        Else
+            InitCRMFields()
+            add("General", _CRMGeneralFieldRecords) : add("Address", _CRMAddressFieldRecords) : add("Account manager", _CRMAccountManagerFieldRecords)
+            add("Contact", _CRMContactFieldRecords) : add("Reseller", _CRMResellerFieldRecords) : add("Division", _CRMDivisionFieldRecords)
+            add("Quotation", _CRMQuotationFieldRecords) : add("Quotation lines", _CRMQuotationLinesFieldRecords) : add("Quotation owner", _CRMQuotationOwnerFieldRecords)
+        End If
+
+        Me.Size = New Size(ContainerWidth, ContainerHeight)
+        m_FieldRecords.Clear()
+        For Each area In areas
+            Dim list As New ListBoxControl(area.Key, area.Value.GetAllRecordsAsKeyValuePair())
+            AddHandler list.DragDropComplete, AddressOf listDragDropComplete
+            Me.ListBoxWithHeaderCollection1.Controls.Add(list)
+            list.Collapse()
+            m_FieldRecords.AddRange(area.Value.GetAllRecords())
+        Next
+        CType(Me.ListBoxWithHeaderCollection1.Controls(0), ListBoxControl).Expand()
+        Client.ApplicationRuntime.Cache("AllMailMergeFields") = m_FieldRecords
+    End Sub
+
+    Protected Overrides Sub OnRebuild()
+        UpdatePlugInLayout(True)
+    End Sub
 #Region "HRM"
     ''' <summary>
     ''' Builds the HR field lists, grouped by record area. The bolA and bolM flags decide which

@@ -1,5 +1,4 @@
 Option Explicit On
-Imports System.String
 Imports System.Xml
 Imports Microsoft.Office.Interop
 Imports BrimeDor.Office.Client
@@ -188,8 +187,9 @@ Public Class VCardPersister
         contact.CarTelephoneNumber = CType(CheckNullPhone(phone).Number.Value, String)
 
         ' ISDN
-        If CheckNullPhone(phones.ExtractPhone(VCardPhoneType.vptVoice, 0, VCardPhoneAttributes.vpaISDN)).Number IsNot Nothing Then
-            contact.ISDNNumber = CType(CheckNullPhone(phones.ExtractPhone(VCardPhoneType.vptVoice, 0, VCardPhoneAttributes.vpaISDN)).Number.Value, String)
+        phone = phones.ExtractPhone(VCardPhoneType.vptVoice, 0, VCardPhoneAttributes.vpaISDN)
+        If CheckNullPhone(phone).Number IsNot Nothing Then
+            contact.ISDNNumber = CType(CheckNullPhone(phone).Number.Value, String)
         End If
 
         ' PhoneNumber
@@ -248,6 +248,7 @@ Public Class VCardPersister
         Try
             doc = WebUtil.RetrieveXml(Me.SynergyHome & "/docs/CRMVCard.aspx" & Params)
         Catch ex As Exception
+            _errorText = ex.Message
             RaiseEvent OnError(VCardSyncAction.vsaLoadData, _errorText, _
                                 Me.SynergyHome & "/docs/CRMVCard.aspx" & Params)
             Return Nothing

@@ -18,6 +18,7 @@ namespace Microsoft.Office.Interop.Outlook
     public enum OlImportance { olImportanceLow = 0, olImportanceNormal = 1, olImportanceHigh = 2 }
     public enum OlFlagIcon { olNoFlagIcon = 0, olPurpleFlagIcon = 1, olOrangeFlagIcon = 2, olGreenFlagIcon = 3, olYellowFlagIcon = 4, olBlueFlagIcon = 5, olRedFlagIcon = 6 }
     public enum OlPane { olOutlookBar = 1, olFolderList = 2, olPreview = 3, olNavigationPane = 4 }
+    public enum OlGender { olUnspecified = 0, olFemale = 1, olMale = 2 }
     public enum OlDefaultFolders { olFolderDeletedItems = 3, olFolderOutbox = 4, olFolderSentMail = 5, olFolderInbox = 6, olFolderCalendar = 9, olFolderContacts = 10, olFolderJournal = 11, olFolderNotes = 12, olFolderTasks = 13, olFolderDrafts = 16, olFolderJunk = 23 }
     public enum OlTaskStatus { olTaskNotStarted = 0, olTaskInProgress = 1, olTaskComplete = 2, olTaskWaiting = 3, olTaskDeferred = 4 }
     public enum OlMailRecipientType { olOriginator = 0, olTo = 1, olCC = 2, olBCC = 3 }
@@ -263,6 +264,43 @@ namespace Microsoft.Office.Interop.Outlook
         string MailingAddressState { get; set; }
         string MailingAddressPostalCode { get; set; }
         string MailingAddressCountry { get; set; }
+        string MiddleName { get; set; }
+        string Profession { get; set; }
+        string Title { get; set; }
+        string Suffix { get; set; }
+        string WebPage { get; set; }
+        string BusinessAddressPostOfficeBox { get; set; }
+        string BusinessAddressStreet { get; set; }
+        string BusinessAddressPostalCode { get; set; }
+        string BusinessAddressCity { get; set; }
+        string BusinessAddressState { get; set; }
+        string BusinessAddressCountry { get; set; }
+        string HomeAddressPostOfficeBox { get; set; }
+        string HomeAddressStreet { get; set; }
+        string HomeAddressPostalCode { get; set; }
+        string HomeAddressCity { get; set; }
+        string HomeAddressState { get; set; }
+        string HomeAddressCountry { get; set; }
+        string OtherAddressPostOfficeBox { get; set; }
+        string OtherAddressStreet { get; set; }
+        string OtherAddressPostalCode { get; set; }
+        string OtherAddressCity { get; set; }
+        string OtherAddressState { get; set; }
+        string OtherAddressCountry { get; set; }
+        string CarTelephoneNumber { get; set; }
+        string ISDNNumber { get; set; }
+        string Business2TelephoneNumber { get; set; }
+        string BusinessFaxNumber { get; set; }
+        string HomeTelephoneNumber { get; set; }
+        string Home2TelephoneNumber { get; set; }
+        string HomeFaxNumber { get; set; }
+        string Department { get; set; }
+        string OfficeLocation { get; set; }
+        string ManagerName { get; set; }
+        string AssistantName { get; set; }
+        string AssistantTelephoneNumber { get; set; }
+        DateTime Birthday { get; set; }
+        OlGender Gender { get; set; }
     }
 
     public interface TaskItem : OutlookItemBase
@@ -289,10 +327,14 @@ namespace Microsoft.Office.Interop.Outlook
 
 namespace Microsoft.Office.Interop.Outlook
 {
-    /// <summary>The in-memory Outlook; "Outlook.Application" for CreateObject and New Application.</summary>
+    /// <summary>
+    /// The in-memory Outlook; "Outlook.Application" for CreateObject and New Application. As
+    /// Outlook runs once, every application made in a process shares the first one's mailbox.
+    /// </summary>
     [ProgId("Outlook.Application")]
     public class ApplicationClass : Application, NameSpace
     {
+        private static ApplicationClass _running;
         internal readonly FolderClass Root;
         internal readonly StandIn.Explorer Explorer;
         internal readonly List<InspectorClass> Inspectors = new List<InspectorClass>();
@@ -300,6 +342,12 @@ namespace Microsoft.Office.Interop.Outlook
 
         public ApplicationClass()
         {
+            if (_running != null)
+            {
+                Root = _running.Root; Explorer = _running.Explorer; Inspectors = _running.Inspectors; _defaults = _running._defaults;
+                return;
+            }
+            _running = this;
             Root = new FolderClass(this, null, "Personal Folders", OlItemType.olMailItem);
             AddDefault(OlDefaultFolders.olFolderInbox, "Inbox", OlItemType.olMailItem);
             AddDefault(OlDefaultFolders.olFolderOutbox, "Outbox", OlItemType.olMailItem);
@@ -411,7 +459,7 @@ namespace Microsoft.Office.Interop.Outlook
         internal object NewItem() => _application.CreateItem(DefaultItemType);
     }
 
-    /// <summary>A folder's items, or a filtered view of them ("[Name] = 'value' AND [Other] = true").</summary>
+    /// <summary>A folder's items, or a filtered view of them ("[Name] = 'value' AND [Other] = \"text\" AND [Flag] = true").</summary>
     public class ItemsClass : Items
     {
         private readonly FolderClass _folder;
@@ -460,11 +508,12 @@ namespace Microsoft.Office.Interop.Outlook
         {
             foreach (string condition in Regex.Split(filter, @"\s+and\s+", RegexOptions.IgnoreCase))
             {
-                var m = Regex.Match(condition.Trim(), @"^\[(?<name>[^\]]+)\]\s*(?<op>=|<>)\s*'?(?<value>.*?)'?$");
+                var m = Regex.Match(condition.Trim(), @"^\[(?<name>[^\]]+)\]\s*(?<op>=|<>)\s*(?<q>['""]?)(?<value>.*?)\k<q>$");
                 if (!m.Success) throw new ArgumentException("The stand-in cannot read the filter " + filter);
                 var property = item.GetType().GetProperty(m.Groups["name"].Value == "Unread" ? "UnRead" : m.Groups["name"].Value);
                 string actual = Convert.ToString(property?.GetValue(item, null));
-                string expected = m.Groups["value"].Value.Replace("''", "'");
+                string quote = m.Groups["q"].Value;
+                string expected = quote == "" ? m.Groups["value"].Value : m.Groups["value"].Value.Replace(quote + quote, quote);
                 bool equal = string.Equals(actual, expected, StringComparison.OrdinalIgnoreCase);
                 if (equal != (m.Groups["op"].Value == "=")) return false;
             }
@@ -816,6 +865,43 @@ namespace Microsoft.Office.Interop.Outlook
         public string MailingAddressState { get; set; }
         public string MailingAddressPostalCode { get; set; }
         public string MailingAddressCountry { get; set; }
+        public string MiddleName { get; set; }
+        public string Profession { get; set; }
+        public string Title { get; set; }
+        public string Suffix { get; set; }
+        public string WebPage { get; set; }
+        public string BusinessAddressPostOfficeBox { get; set; }
+        public string BusinessAddressStreet { get; set; }
+        public string BusinessAddressPostalCode { get; set; }
+        public string BusinessAddressCity { get; set; }
+        public string BusinessAddressState { get; set; }
+        public string BusinessAddressCountry { get; set; }
+        public string HomeAddressPostOfficeBox { get; set; }
+        public string HomeAddressStreet { get; set; }
+        public string HomeAddressPostalCode { get; set; }
+        public string HomeAddressCity { get; set; }
+        public string HomeAddressState { get; set; }
+        public string HomeAddressCountry { get; set; }
+        public string OtherAddressPostOfficeBox { get; set; }
+        public string OtherAddressStreet { get; set; }
+        public string OtherAddressPostalCode { get; set; }
+        public string OtherAddressCity { get; set; }
+        public string OtherAddressState { get; set; }
+        public string OtherAddressCountry { get; set; }
+        public string CarTelephoneNumber { get; set; }
+        public string ISDNNumber { get; set; }
+        public string Business2TelephoneNumber { get; set; }
+        public string BusinessFaxNumber { get; set; }
+        public string HomeTelephoneNumber { get; set; }
+        public string Home2TelephoneNumber { get; set; }
+        public string HomeFaxNumber { get; set; }
+        public string Department { get; set; }
+        public string OfficeLocation { get; set; }
+        public string ManagerName { get; set; }
+        public string AssistantName { get; set; }
+        public string AssistantTelephoneNumber { get; set; }
+        public DateTime Birthday { get; set; }
+        public OlGender Gender { get; set; }
     }
 
     public class TaskItemClass : ItemClass, TaskItem

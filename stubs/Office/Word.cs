@@ -189,6 +189,7 @@ namespace Microsoft.Office.Interop.Word
 
     public interface Window
     {
+        Application Application { get; }
         void SetFocus();
         void Activate();
     }
@@ -217,11 +218,24 @@ namespace Microsoft.Office.Interop.Word
         string TextToDisplay { get; }
     }
 
+    /// <summary>Word's global object: the active window of the Word that last activated a document.</summary>
+    [ComImport, Guid("000209B9-0000-0000-C000-000000000046"), CoClass(typeof(GlobalClass))]
+    public interface Global
+    {
+        Window ActiveWindow { get; }
+    }
+
+    public class GlobalClass : Global
+    {
+        public Window ActiveWindow => ApplicationClass.Running?.Active;
+    }
+
     /// <summary>The in-memory Word; "Word.Application" for CreateObject.</summary>
     [ProgId("Word.Application"), Guid("000209FF-0000-0000-C000-000000000046")]
     public class ApplicationClass : Application, Documents, Options
     {
         internal readonly List<DocumentClass> OpenDocuments = new List<DocumentClass>();
+        internal static ApplicationClass Running;
         internal DocumentClass Active;
         internal RangeClass SelectionRange;
         private int _newCount;
@@ -270,6 +284,7 @@ namespace Microsoft.Office.Interop.Word
         {
             if (!OpenDocuments.Contains(document)) OpenDocuments.Add(document);
             Active = document;
+            Running = this;
             SelectionRange = new RangeClass(document, document.Text.Length, document.Text.Length);
             return document;
         }

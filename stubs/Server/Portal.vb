@@ -79,9 +79,12 @@ Public Module Portal
                 Return Rows("HRMSearch", From item In Crm(server, "hrmlists")
                                          Select {"", item.@List, "", If(item.Attribute(language)?.Value, item.@EN), item.@Key})
             Case "FREEFIELDS"
+                ' Every slot of each record type in order, empty where no free field is defined.
+                Dim fields As XElement = XElement.Load(server.DataFile("crm.xml")).Element("freefields")
                 Return Xml(New XElement("FreeFields", New XElement("Rows",
-                    From f In Crm(server, "freefields")
-                    Select New XElement("Row", New XElement("Type", f.@Type), New XElement("Field", f.@Field), New XElement("Code", f.@Code), New XElement("Description", f.@Description)))))
+                    From type In fields.Attributes() From slot In Enumerable.Range(1, CInt(type.Value))
+                    Let f = fields.Elements("freefield").FirstOrDefault(Function(e) e.@Type = type.Name.LocalName AndAlso CInt(e.@Field) = slot)
+                    Select New XElement("Row", New XElement("Type", type.Name.LocalName), New XElement("Field", slot), New XElement("Code", f?.@Code), New XElement("Description", f?.@Description)))))
             Case "OFFICEUNSUPPORTEDREQUESTFIELD"
                 Return UnsupportedRequestFields(server, query("RequestID"), query("RequestType"))
             Case "OFFICECALCULATEREQUESTDURATION"
