@@ -2,7 +2,7 @@ Imports BrimeDor.Office
 Imports BrimeDor.Office.PlugInModel
 Imports Word = Microsoft.Office.Interop.Word
 Imports Excel = Microsoft.Office.Interop.Excel
-Imports PowerPoint = Microsoft.Office.Interop.PowerPoint
+Imports PowerPointInterop = Microsoft.Office.Interop.PowerPoint
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
 ''' <summary>005: the Office wrappers over each application, and the plug-in manager.</summary>
@@ -49,11 +49,11 @@ Public Class WrapperTests
 
     <Fact>
     Public Sub PowerPointWrapperFollowsTheActivePresentation()
-        Dim powerPointApplication As New PowerPoint.Application()
+        Dim powerPointApplication As New PowerPointInterop.Application()
         Dim wrapper As New PowerPointWrapper(powerPointApplication)
         Assert.Equal({False, False, True, False}, Kinds(wrapper))
         Dim presentation = powerPointApplication.Presentations.Add()
-        AssertSavedOnlyAfterSave(wrapper, "Presentation1", Sub() presentation.SaveAs(TempFile("pitch.pptx")), "pitch.pptx")
+        AssertSavedOnlyAfterSave(wrapper, presentation.Name, Sub() presentation.SaveAs(TempFile("pitch.pptx")), "pitch.pptx")
     End Sub
 
     <Fact>

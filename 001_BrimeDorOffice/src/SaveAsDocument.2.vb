@@ -157,6 +157,9 @@ Partial Public Class SaveAsDocument
     Private Sub PrepareForm()
         Text = OfficeCore.Term.String(34430, "Calvetro Synergy Enterprise") & ": " & OfficeCore.Term.String(9879, "Save as")
         Me.Size = New Drawing.Point(550, 700)
+        ' Mono's layout shrinks the auto-sized button bar to its separator, as its buttons are
+        ' anchored to its bottom, and so puts them off view: the bar keeps its designed height.
+        pnlControlButtons.MinimumSize = New Size(0, 51)
 
         dropdownSecurity.DropdownWidth = 150
 

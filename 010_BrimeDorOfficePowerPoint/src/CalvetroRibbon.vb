@@ -47,7 +47,7 @@ Public Partial Class CalvetroRibbon
             ' and the next ribbon load tries again.
             If Not Globals.CalvetroAddIn.isSettingsLoaded Then
                 UpdateRoamingLocal()
-                Setting.Load(Personalization.GetUserSettingsFrom.Roaming, True)
+                Setting.Load(Personalization.GetUserSettingsFrom.File, True)
                 Globals.CalvetroAddIn.isSettingsLoaded = True
             End If
         Catch ex As Exception
@@ -74,7 +74,7 @@ Public Partial Class CalvetroRibbon
     ''' raise it.
     ''' </summary>
     Private Sub PowerPointQuickSaveRibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles PowerPointQuickSaveRibbonButton.Click, PowerPointGALNENIXQuickSaveRibbonButton.Click, PowerPointHomeQuickSaveRibbonSplitButton.Click, PowerPointGALNENIXQuickSaveRibbonSplitButton.Click
-        DocumentController.SaveDocument(GetType(PowerPointUIHelper), SaveMethod.Save, True)
+        DocumentController.SaveDocument(GetType(PowerPointUIHelper), SaveMethod.QuickSave, True)
     End Sub
 
     Private Sub PowerPointSaveAsRibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles PowerPointSaveAsRibbonButton.Click, PowerPointGALNENIXSaveAsRibbonButton.Click
@@ -89,7 +89,7 @@ Public Partial Class CalvetroRibbon
 
     '' Option Buttons Click
     Private Sub PowerPointPreferencesRibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles PowerPointPreferencesRibbonButton.Click
-        Controller.LaunchPreference(GetType(PowerPointUIHelper), OfficeApplication.PowerPoint)
+        Controller.LaunchPreference(GetType(PowerPointUIHelper), OfficeModel.GenericModel.OfficeApplication.MSPowerPoint)
     End Sub
 
     Private Sub LoginRibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles LoginRibbonButton.Click

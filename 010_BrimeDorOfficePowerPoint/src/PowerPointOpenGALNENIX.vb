@@ -39,7 +39,7 @@ Public Class PowerPointOpenGALNENIX
             Try
                 OfficeCore.LoadGALNENIXOfficeSettings()
                 If OfficeCore.IsClientPreRequisiteCompleted = False Then
-                    OfficeUIHelper.ShowMessage(OfficeCore.Term.String(38023, "You need to restart your MS Outlook to complete the installation of Synergy Office Integration (SOI)."), OfficeUIHelper.MessageType.Warning, False)
+                    OfficeUIHelper.ShowMessage(OfficeCore.Term.String(38023, "You need to restart your MS Outlook to complete the installation of Synergy Office Integration (SOI)."), OfficeUIHelper.MessageType.Information, False)
                     Exit Sub
                 End If
 
@@ -122,7 +122,7 @@ Public Class PowerPointOpenGALNENIX
                               ByVal attachmentID As String, _
                               ByVal autoCheckOut As Boolean) Implements IaddinPPUtilities.OpenPowerPoint
 
-        If OfficeCore.DoLogIn(Common.LoginMode.None, DomainURL) = False Then Exit Sub
+        If OfficeCore.DoLogIn(Common.LoginMode.Normal, DomainURL) = False Then Exit Sub
         Dim PowerPointUIHelper As New PowerPointUIHelper
         PowerPointUIHelper.EnableDisableLoginControls(True)
         BrimeDor.Office.OfficeModel.DocumentModel.DocumentController.Current().OpenDocument(GetType(PowerPointUIHelper), documentHID, DomainURL, DocGUID, VersionNumber, attachmentID, autoCheckOut)

@@ -64,7 +64,7 @@ Public Class PowerPointUIHelper
     End Function
 
 
-    Public Overloads Function GetRibbon() As CalvetroRibbon
+    Public Overrides Function GetRibbon() As Microsoft.Office.Tools.Ribbon.RibbonBase
         Try
             Return Globals.Ribbons.CalvetroRibbon
         Catch ex As Exception
@@ -230,11 +230,11 @@ Public Class PowerPointUIHelper
         Return MyBase.AfterOpenDocument(openDocumentOk)
     End Function
 
-    Protected Overrides Function BeforeSaveDocument(Optional ByVal method As Common.SaveMethod = Common.SaveMethod.None) As Boolean
+    Protected Overrides Function BeforeSaveDocument(Optional ByVal method As Common.SaveMethod = Common.SaveMethod.QuickSave) As Boolean
         Return MyBase.BeforeSaveDocument(method)
     End Function
 
-    Protected Overrides Function AfterSaveDocument(ByVal saveDocumentOk As Boolean, Optional ByVal method As Common.SaveMethod = Common.SaveMethod.None) As Boolean
+    Protected Overrides Function AfterSaveDocument(ByVal saveDocumentOk As Boolean, Optional ByVal method As Common.SaveMethod = Common.SaveMethod.QuickSave) As Boolean
         If saveDocumentOk Then
             'show view online button if document is save on server.
             SetRibbonViewButtonEnabledProperty(OfficeDocumentHelper.IsSaveToServer(Me))

@@ -275,7 +275,7 @@ Public Class SynergyRibbon
     ''' </summary>
     ''' <param name="control">IRibbonControl</param>
     Public Sub PowerPointPreferencesRibbonButton_Click(ByVal control As IRibbonControl)
-        GenericController.Current().LaunchPreference(GetType(PowerPointUIHelper), OfficeApplication.PowerPoint)
+        GenericController.Current().LaunchPreference(GetType(PowerPointUIHelper), OfficeApplication.MSPowerPoint)
     End Sub
 #End Region
 

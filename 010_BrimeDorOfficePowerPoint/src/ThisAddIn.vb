@@ -194,9 +194,10 @@ Public NotInheritable Class CalvetroAddIn
 
         ' Settings load at most once per add-in instance, even if Startup runs again. The wizard
         ' call below runs on every startup.
+        If Client.ApplicationContext.Current Is Nothing Then Client.ApplicationRuntime.CreateCurrentContext(Of Client.OfficeApplicationContext)()
         If Not isSettingsLoaded Then
             OfficeCore.UpdateRoamingLocal()
-            OfficeCore.Setting.Load(GetUserSettingsFrom.RoamingProfile, True)
+            OfficeCore.Setting.Load(GetUserSettingsFrom.File, True)
             isSettingsLoaded = True
         End If
         OfficeCore.LaunchConfigWizard(True)

@@ -9,6 +9,44 @@ namespace Microsoft.Office.Core
 {
     public enum MsoTriState { msoTrue = -1, msoFalse = 0, msoCTrue = 1, msoTriStateToggle = -3, msoTriStateMixed = -2 }
 
+    public enum RibbonControlSize { RibbonControlSizeRegular = 0, RibbonControlSizeLarge = 1 }
+
+    /// <summary>An add-in's ribbon: its XML, whose callbacks the host calls on this object.</summary>
+    public interface IRibbonExtensibility
+    {
+        string GetCustomUI(string RibbonID);
+    }
+
+    /// <summary>The ribbon as shown; invalidating makes the host ask the callbacks again.</summary>
+    public interface IRibbonUI
+    {
+        void Invalidate();
+        void InvalidateControl(string ControlID);
+    }
+
+    /// <summary>The ribbon control a callback is asked about.</summary>
+    public interface IRibbonControl
+    {
+        string Id { get; }
+        object Context { get; }
+        string Tag { get; }
+    }
+
+    /// <summary>An add-in loaded by the host, with the automation object it hands out.</summary>
+    public interface COMAddIn
+    {
+        string ProgId { get; }
+        string Description { get; }
+        object Object { get; set; }
+        bool Connect { get; set; }
+    }
+
+    public interface COMAddIns : IEnumerable
+    {
+        int Count { get; }
+        COMAddIn Item(object Index);
+    }
+
     public enum MsoDocProperties { msoPropertyTypeNumber = 1, msoPropertyTypeBoolean = 2, msoPropertyTypeDate = 3, msoPropertyTypeString = 4, msoPropertyTypeFloat = 5 }
 
     public interface DocumentProperty
@@ -31,6 +69,27 @@ namespace Microsoft.Office.Core
 namespace Microsoft.Office.StandIn
 {
     using Microsoft.Office.Core;
+
+    /// <summary>The add-ins a host application has loaded.</summary>
+    public class AddInList : COMAddIns
+    {
+        private readonly List<COMAddIn> _addIns = new List<COMAddIn>();
+        public int Count => _addIns.Count;
+        public COMAddIn Item(object Index) => Index is int i ? _addIns[i - 1] : _addIns.First(a => a.ProgId == (string)Index);
+        public IEnumerator GetEnumerator() => _addIns.ToList().GetEnumerator();
+
+        /// <summary>The host registers a loaded add-in with its automation object.</summary>
+        public void Register(string progId, string description, object automationObject) =>
+            _addIns.Add(new AddIn { ProgId = progId, Description = description, Object = automationObject, Connect = true });
+
+        private class AddIn : COMAddIn
+        {
+            public string ProgId { get; set; }
+            public string Description { get; set; }
+            public object Object { get; set; }
+            public bool Connect { get; set; }
+        }
+    }
 
     /// <summary>Custom document properties kept in the document's property dictionary.</summary>
     public class PropertyList : DocumentProperties

@@ -14,13 +14,40 @@ namespace Microsoft.Office.Interop.PowerPoint
     public enum PpPlaceholderType { ppPlaceholderTitle = 1, ppPlaceholderBody = 2, ppPlaceholderCenterTitle = 3, ppPlaceholderSubtitle = 4, ppPlaceholderVerticalTitle = 5 }
     public enum PpSaveAsFileType { ppSaveAsPresentation = 1, ppSaveAsDefault = 11, ppSaveAsOpenXMLPresentation = 24 }
 
+    public delegate void EApplication_PresentationEventHandler(Presentation Pres);
+    public delegate void EApplication_WindowActivateEventHandler(Presentation Pres, DocumentWindow Wn);
+
     [ComImport, Guid("91493442-5A91-11CF-8700-00AA0060263B"), CoClass(typeof(ApplicationClass))]
     public interface Application
     {
         Presentation ActivePresentation { get; }
         Presentations Presentations { get; }
+        DocumentWindow ActiveWindow { get; }
+        DocumentWindows Windows { get; }
+        COMAddIns COMAddIns { get; }
+        MsoTriState Visible { get; set; }
         string Version { get; }
+        void Activate();
         void Quit();
+        event EApplication_PresentationEventHandler NewPresentation;
+        event EApplication_PresentationEventHandler PresentationOpen;
+        event EApplication_PresentationEventHandler PresentationSave;
+        event EApplication_PresentationEventHandler PresentationClose;
+        event EApplication_WindowActivateEventHandler WindowActivate;
+    }
+
+    /// <summary>The window a presentation is shown in.</summary>
+    public interface DocumentWindow
+    {
+        Application Application { get; }
+        Presentation Presentation { get; }
+        MsoTriState Active { get; }
+    }
+
+    public interface DocumentWindows : IEnumerable
+    {
+        int Count { get; }
+        Application Application { get; }
     }
 
     public interface Presentations : IEnumerable
@@ -33,6 +60,7 @@ namespace Microsoft.Office.Interop.PowerPoint
 
     public interface Presentation
     {
+        Application Application { get; }
         string Name { get; }
         string Path { get; }
         string FullName { get; }
@@ -82,24 +110,59 @@ namespace Microsoft.Office.Interop.PowerPoint
     public interface TextFrame { TextRange TextRange { get; } }
     public interface TextRange { string Text { get; set; } }
 
-    /// <summary>The in-memory PowerPoint; "PowerPoint.Application" for CreateObject.</summary>
+    /// <summary>
+    /// The in-memory PowerPoint; "PowerPoint.Application" for CreateObject. Once the host has
+    /// registered its PowerPoint as the running one, New Application gives a handle on that one,
+    /// as PowerPoint runs once.
+    /// </summary>
     [ProgId("PowerPoint.Application")]
-    public class ApplicationClass : Application, Presentations
+    public class ApplicationClass : Application, Presentations, DocumentWindows
     {
+        private static ApplicationClass _running;
+        private readonly ApplicationClass _main;
         internal readonly List<PresentationClass> OpenPresentations = new List<PresentationClass>();
         internal PresentationClass Active;
         private int _newCount;
+        private readonly AddInList _addIns = new AddInList();
+        private MsoTriState _visible;
 
-        public Presentation ActivePresentation => Active;
-        public Presentations Presentations => this;
+        public ApplicationClass() { _main = _running ?? this; }
+
+        /// <summary>The host makes this the running PowerPoint.</summary>
+        public void Register() => _running = this;
+
+        public Presentation ActivePresentation => _main.Active;
+        public Presentations Presentations => _main;
+        public DocumentWindow ActiveWindow => _main.Active;
+        public DocumentWindows Windows => _main;
+        public COMAddIns COMAddIns => _main._addIns;
+        public MsoTriState Visible { get => _main._visible; set => _main._visible = value; }
+        public Application Application => _main;
         public string Version => "16.0";
-        public void Quit() { foreach (var p in OpenPresentations.ToList()) p.Close(); }
+        public void Quit() { foreach (var p in _main.OpenPresentations.ToList()) p.Close(); }
+        /// <summary>Brings the active presentation's window to the front.</summary>
+        public void Activate() { if (_main.Active != null) _main.Activate(_main.Active); }
+
+        private EApplication_PresentationEventHandler _newPresentation, _presentationOpen, _presentationSave, _presentationClose;
+        private EApplication_WindowActivateEventHandler _windowActivate;
+        public event EApplication_PresentationEventHandler NewPresentation { add => _main._newPresentation += value; remove => _main._newPresentation -= value; }
+        public event EApplication_PresentationEventHandler PresentationOpen { add => _main._presentationOpen += value; remove => _main._presentationOpen -= value; }
+        public event EApplication_PresentationEventHandler PresentationSave { add => _main._presentationSave += value; remove => _main._presentationSave -= value; }
+        public event EApplication_PresentationEventHandler PresentationClose { add => _main._presentationClose += value; remove => _main._presentationClose -= value; }
+        public event EApplication_WindowActivateEventHandler WindowActivate { add => _main._windowActivate += value; remove => _main._windowActivate -= value; }
+        internal void OnSave(PresentationClass presentation) => _presentationSave?.Invoke(presentation);
+        internal void OnClose(PresentationClass presentation) => _presentationClose?.Invoke(presentation);
 
         public int Count => OpenPresentations.Count;
         public Presentation this[object index] => index is int i ? OpenPresentations[i - 1] : OpenPresentations.First(p => p.Name == (string)index);
         public IEnumerator GetEnumerator() => OpenPresentations.ToList().GetEnumerator();
 
-        public Presentation Add(MsoTriState WithWindow = MsoTriState.msoTrue) => Activate(new PresentationClass(this, "Presentation" + ++_newCount, null));
+        public Presentation Add(MsoTriState WithWindow = MsoTriState.msoTrue)
+        {
+            var presentation = new PresentationClass(this, "Presentation" + ++_newCount, null);
+            _newPresentation?.Invoke(presentation);
+            return Activate(presentation);
+        }
 
         public Presentation Open(string FileName, MsoTriState ReadOnly = MsoTriState.msoFalse, MsoTriState Untitled = MsoTriState.msoFalse, MsoTriState WithWindow = MsoTriState.msoTrue)
         {
@@ -111,6 +174,7 @@ namespace Microsoft.Office.Interop.PowerPoint
                 var file = StandInFile.Load(path);
                 presentation.Properties = file.Properties;
                 presentation.SlideList.AddRange(file.Content.Elements("slide").Select((s, i) => new SlideClass(presentation) { Text = s.Value }));
+                _presentationOpen?.Invoke(presentation);
             }
             return Activate(presentation);
         }
@@ -119,11 +183,12 @@ namespace Microsoft.Office.Interop.PowerPoint
         {
             if (!OpenPresentations.Contains(presentation)) OpenPresentations.Add(presentation);
             Active = presentation;
+            _windowActivate?.Invoke(presentation, presentation);
             return presentation;
         }
     }
 
-    public class PresentationClass : Presentation, Slides
+    public class PresentationClass : Presentation, Slides, DocumentWindow
     {
         private readonly ApplicationClass _application;
         internal readonly List<SlideClass> SlideList = new List<SlideClass>();
@@ -137,6 +202,9 @@ namespace Microsoft.Office.Interop.PowerPoint
             Saved = fullName != null ? MsoTriState.msoTrue : MsoTriState.msoFalse;
         }
 
+        public Application Application => _application;
+        public Presentation Presentation => this;
+        public MsoTriState Active => _application.Active == this ? MsoTriState.msoTrue : MsoTriState.msoFalse;
         public string Name { get; private set; }
         public string FullName { get; private set; }
         public string Path => FullName == Name ? "" : System.IO.Path.GetDirectoryName(FullName);
@@ -152,6 +220,7 @@ namespace Microsoft.Office.Interop.PowerPoint
             file.Content.Add(SlideList.Select(s => new XElement("slide", s.Text)));
             file.Save(FullName);
             Saved = MsoTriState.msoTrue;
+            _application.OnSave(this);
         }
 
         public void SaveAs(string FileName, PpSaveAsFileType FileFormat = PpSaveAsFileType.ppSaveAsDefault, MsoTriState EmbedTrueTypeFonts = MsoTriState.msoTriStateMixed)
@@ -171,6 +240,7 @@ namespace Microsoft.Office.Interop.PowerPoint
 
         public void Close()
         {
+            _application.OnClose(this);
             _application.OpenPresentations.Remove(this);
             if (_application.Active == this) _application.Active = _application.OpenPresentations.LastOrDefault();
         }

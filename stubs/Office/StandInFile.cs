@@ -38,7 +38,9 @@ namespace Microsoft.Office.StandIn
                 Content);
             string folder = Path.GetDirectoryName(Path.GetFullPath(path));
             Directory.CreateDirectory(folder);
-            new XDocument(root).Save(path);
+            // Carriage returns (paragraph and line breaks of the content) are kept as &#xD;.
+            using (var writer = System.Xml.XmlWriter.Create(path, new System.Xml.XmlWriterSettings { Indent = true, NewLineHandling = System.Xml.NewLineHandling.Entitize }))
+                new XDocument(root).Save(writer);
         }
 
         private static object Convert(string type, string value)

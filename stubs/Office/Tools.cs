@@ -47,8 +47,12 @@ namespace Microsoft.Office.Tools
     }
 
     /// <summary>The host's task panes of one add-in.</summary>
-    public class CustomTaskPaneCollection : IEnumerable<CustomTaskPane>, IDisposable
+    public class CustomTaskPaneCollection : IEnumerable<CustomTaskPane>, IDisposable, ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
+        /// <summary>Raised when the add-in adds a pane, so that the host can show it.</summary>
+        public event EventHandler PaneAdded;
         private readonly List<CustomTaskPane> _panes = new List<CustomTaskPane>();
         public int Count => _panes.Count;
         public CustomTaskPane this[int index] => _panes[index];
@@ -57,6 +61,7 @@ namespace Microsoft.Office.Tools
         {
             var pane = new CustomTaskPane(control, title, window);
             _panes.Add(pane);
+            PaneAdded?.Invoke(pane, EventArgs.Empty);
             return pane;
         }
         public bool Remove(CustomTaskPane customTaskPane) => _panes.Remove(customTaskPane);
@@ -65,15 +70,140 @@ namespace Microsoft.Office.Tools
         IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
         public void Dispose() { foreach (var pane in _panes) pane.Dispose(); _panes.Clear(); }
     }
+
+    /// <summary>Makes the add-in's host objects: its task pane collection and its ribbon factory.</summary>
+    public class Factory
+    {
+        private readonly Ribbon.RibbonFactory _ribbonFactory = new Ribbon.RibbonFactory();
+        /// <summary>The task panes of the add-in, for the host to show.</summary>
+        public CustomTaskPaneCollection CustomTaskPanes { get; private set; }
+        public CustomTaskPaneCollection CreateCustomTaskPaneCollection(object host, object container, string name, string identifier, object extension) => CustomTaskPanes = new CustomTaskPaneCollection();
+        public Ribbon.RibbonFactory GetRibbonFactory() => _ribbonFactory;
+    }
+
+    /// <summary>What the host calls on an add-in: its start, its ribbon, its automation object and its end.</summary>
+    public interface IAddInExtension
+    {
+        void Start();
+        Microsoft.Office.Core.IRibbonExtensibility RibbonExtensibility { get; }
+        object AutomationObject { get; }
+        void Stop();
+    }
+
+    /// <summary>
+    /// The base of an add-in's start class. The host's service provider gives the host items
+    /// (the application) by their type. Start runs the VSTO life cycle: Initialize,
+    /// InitializeDataBindings, FinishInitialization (which raises Startup through OnStartup).
+    /// </summary>
+    public abstract class AddInBase : Component, IAddInExtension, ISupportInitialize
+    {
+        private readonly IServiceProvider _serviceProvider;
+
+        protected AddInBase(Factory factory, IServiceProvider serviceProvider, string primaryCookie, string identifier)
+        {
+            _serviceProvider = serviceProvider;
+        }
+
+        public event EventHandler Startup;
+        public event EventHandler Shutdown;
+
+        /// <summary>No document-level cached data in an add-in.</summary>
+        protected Microsoft.VisualStudio.Tools.Applications.Runtime.ICachedDataHost DataHost => null;
+
+        protected T GetHostItem<T>(Type type, string name) => (T)_serviceProvider.GetService(type);
+        protected virtual void Initialize() { }
+        protected virtual void InitializeDataBindings() { }
+        protected virtual void FinishInitialization() => OnStartup();
+        protected virtual void OnStartup() => Startup?.Invoke(this, EventArgs.Empty);
+        protected virtual void OnShutdown() => Shutdown?.Invoke(this, EventArgs.Empty);
+        protected virtual Microsoft.Office.Core.IRibbonExtensibility CreateRibbonExtensibilityObject() => null;
+        protected virtual object RequestComAddInAutomationService() => null;
+        public void BeginInit() { }
+        public void EndInit() { }
+
+        void IAddInExtension.Start()
+        {
+            Initialize();
+            InitializeDataBindings();
+            FinishInitialization();
+        }
+
+        Microsoft.Office.Core.IRibbonExtensibility IAddInExtension.RibbonExtensibility => CreateRibbonExtensibilityObject();
+        object IAddInExtension.AutomationObject => RequestComAddInAutomationService();
+        void IAddInExtension.Stop() => OnShutdown();
+    }
+}
+
+namespace Microsoft.VisualStudio.Tools.Applications.Runtime
+{
+    /// <summary>Marks the start class of an add-in.</summary>
+    [AttributeUsage(AttributeTargets.Class)]
+    public class StartupObjectAttribute : Attribute
+    {
+        public StartupObjectAttribute(int index) { Index = index; }
+        public int Index { get; }
+    }
+
+    /// <summary>Document-level cached data (not used by add-ins).</summary>
+    public interface ICachedDataHost
+    {
+        bool IsCacheInitialized { get; }
+        void FillCachedData(object host);
+        void StartCaching(object host, string memberName);
+        void StopCaching(object host, string memberName);
+        bool IsCached(object host, string memberName);
+        bool NeedsFill(object host, string memberName);
+    }
 }
 
 namespace Microsoft.Office.Tools.Ribbon
 {
+    public enum RibbonControlIdType { Custom = 0, Office = 1 }
+
     /// <summary>What every designer-ribbon element has.</summary>
     public class RibbonComponent : Component
     {
         public string Name { get; set; }
         public object Tag { get; set; }
+        public void SuspendLayout() { }
+        public void ResumeLayout(bool performLayout) { }
+        public void PerformLayout() { }
+    }
+
+    public class RibbonControlId
+    {
+        public RibbonControlIdType ControlIdType { get; set; }
+        public string OfficeId { get; set; }
+    }
+
+    public class RibbonUIEventArgs : EventArgs { }
+    public delegate void RibbonUIEventHandler(object sender, RibbonUIEventArgs e);
+
+    /// <summary>Makes the designer ribbon's elements.</summary>
+    public class RibbonFactory
+    {
+        public RibbonTab CreateRibbonTab() => new RibbonTab();
+        public RibbonGroup CreateRibbonGroup() => new RibbonGroup();
+        public RibbonButton CreateRibbonButton() => new RibbonButton();
+        public RibbonToggleButton CreateRibbonToggleButton() => new RibbonToggleButton();
+        public RibbonSplitButton CreateRibbonSplitButton() => new RibbonSplitButton();
+        public RibbonMenu CreateRibbonMenu() => new RibbonMenu();
+        public RibbonGallery CreateRibbonGallery() => new RibbonGallery();
+        public RibbonDropDownItem CreateRibbonDropDownItem() => new RibbonDropDownItem();
+        public RibbonBox CreateRibbonBox() => new RibbonBox();
+        public RibbonEditBox CreateRibbonEditBox() => new RibbonEditBox();
+        public RibbonSeparator CreateRibbonSeparator() => new RibbonSeparator();
+    }
+
+    /// <summary>
+    /// The add-in's designer ribbons that the host loaded. An add-in that gives its ribbon as XML
+    /// (CreateRibbonExtensibilityObject) gets no designer ribbon loaded.
+    /// </summary>
+    public class RibbonCollectionBase
+    {
+        private readonly List<RibbonBase> _ribbons = new List<RibbonBase>();
+        protected RibbonCollectionBase(RibbonFactory factory) { }
+        protected T GetRibbon<T>() where T : RibbonBase => _ribbons.OfType<T>().FirstOrDefault();
     }
 
     public class RibbonControl : RibbonComponent
@@ -87,6 +217,29 @@ namespace Microsoft.Office.Tools.Ribbon
         public string OfficeImageId { get; set; }
         public bool ShowImage { get; set; }
         public bool ShowLabel { get; set; } = true;
+        public string KeyTip { get; set; }
+        public Microsoft.Office.Core.RibbonControlSize ControlSize { get; set; }
+        public RibbonControlId ControlId { get; } = new RibbonControlId();
+    }
+
+    public class RibbonDropDownItem : RibbonControl { }
+
+    public class RibbonGallery : RibbonButton
+    {
+        public IList<RibbonButton> Buttons { get; } = new List<RibbonButton>();
+        public IList<RibbonDropDownItem> Items { get; } = new List<RibbonDropDownItem>();
+        public RibbonDropDownItem SelectedItem { get; set; }
+    }
+
+    public class RibbonBox : RibbonControl
+    {
+        public IList<RibbonControl> Items { get; } = new List<RibbonControl>();
+    }
+
+    public class RibbonEditBox : RibbonControl
+    {
+        public string Text { get; set; }
+        public event RibbonControlEventHandler TextChanged;
     }
 
     public class RibbonControlEventArgs : EventArgs
@@ -133,7 +286,15 @@ namespace Microsoft.Office.Tools.Ribbon
     /// <summary>A designer ribbon: its tabs, built by the add-in's InitializeComponent.</summary>
     public class RibbonBase : Component
     {
+        public RibbonBase() { }
+        public RibbonBase(RibbonFactory factory) { Factory = factory; }
+        public RibbonFactory Factory { get; }
         public IList<RibbonTab> Tabs { get; } = new List<RibbonTab>();
         public string RibbonType { get; set; }
+        public string Name { get; set; }
+        public event RibbonUIEventHandler Load;
+        public void SuspendLayout() { }
+        public void ResumeLayout(bool performLayout) { }
+        public void PerformLayout() { }
     }
 }

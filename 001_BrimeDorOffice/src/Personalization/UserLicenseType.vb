@@ -7,5 +7,6 @@ Namespace Personalization
         Business = 10
         CRM = 11
         FullSuite = 100
+        GALNENIXOpen
     End Enum
 End Namespace

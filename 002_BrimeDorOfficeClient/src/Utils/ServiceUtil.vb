@@ -31,6 +31,11 @@ Namespace Utils
       Dim serverUrl As String = ApplicationContext.Current.ServerUrl
       Dim address As New EndpointAddress(serverUrl & If(serverUrl.EndsWith("/"), "", "/") & servicePath)
       Dim client As TClient = DirectCast(Activator.CreateInstance(GetType(TClient), CreateBinding(), address), TClient)
+      ' Mono's WCF client completes its request through the caller's synchronization context: on
+      ' a WinForms thread, which is waiting for the reply, that never comes, so the call runs
+      ' without one.
+      Dim callerContext As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+      Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
       Try
         Dim result As TResult
         Dim channel As IContextChannel = DirectCast(client.GetType().GetProperty("InnerChannel").GetValue(client, Nothing), IContextChannel)
@@ -48,6 +53,8 @@ Namespace Utils
       Catch
         client.Abort()
         Throw
+      Finally
+        Threading.SynchronizationContext.SetSynchronizationContext(callerContext)
       End Try
     End Function
 

@@ -1,0 +1,80 @@
+Imports System.Windows.Forms
+Imports BrimeDor.Office
+Imports BrimeDor.Office.Controls
+Imports BrimeDor.Office.Host
+Imports BrimeDor.Office.OfficeModel.DocumentModel
+Imports BrimeDor.Office.Personalization
+Imports PowerPointInterop = Microsoft.Office.Interop.PowerPoint
+
+''' <summary>010 in the host's life cycle (stubs/OfficeHost without its window), against the server stand-in.</summary>
+Public Class PowerPointTests
+    Inherits StandInTests
+
+    ''' <summary>The add-in may start once a process, as in PowerPoint.</summary>
+    Private Shared ReadOnly Started As New Lazy(Of AddInHost)(
+        Function()
+            CoreTests.SignIn()
+            WriteSettings("OA_ClientPreRequisites", "1")
+            OfficeCore.Setting.Load(GetUserSettingsFrom.Smart, True)
+            Return New AddInHost("PowerPoint")
+        End Function)
+
+    Private Shared ReadOnly Property Host As AddInHost
+        Get
+            Return Started.Value
+        End Get
+    End Property
+
+    ''' <summary>Runs action; the first window of type T that it shows is read by look and closed.</summary>
+    Friend Shared Function Watch(Of T As Form)(ByVal action As Action, ByVal look As Func(Of T, String)) As String
+        Dim seen As String = Nothing
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                   If shown IsNot Nothing AndAlso seen Is Nothing Then
+                                       seen = look(shown)
+                                       shown.Close()
+                                   End If
+                               End Sub
+        timer.Start()
+        action()
+        timer.Stop()
+        Return seen
+    End Function
+
+    <Fact>
+    Public Sub StartsWithTheRibbonThatItsCallbacksDescribe()
+        Dim ribbon As XElement = XElement.Parse(Host.RibbonXml)
+        Dim ids = ribbon.Descendants().Select(Function(e) e.@id).ToList()
+        Assert.Contains("PowerPointGALNENIXQuickSaveRibbonSplitButton_btn", ids)
+        Assert.Contains("PowerPointGALNENIXOpenDocumentRibbonButton", ids)
+        Assert.Equal("Save as", Host.Callback("GetLabel", "PowerPointGALNENIXSaveAsRibbonButton"))
+        Assert.IsType(Of Drawing.Bitmap)(Host.Callback("GetImage", "PowerPointGALNENIXOpenDocumentRibbonButton"))
+    End Sub
+
+    <Fact>
+    Public Sub SavesThePresentationAndOpensItFromAWebPage()
+        Host.OpenDocument(Nothing)
+        Dim presentation As PowerPointInterop.Presentation = Host.Application.ActivePresentation
+        presentation.Slides(1).Text = "Quarterly review" & vbCr & "Figures"
+        Host.Callback("PowerPointGALNENIXQuickSaveRibbonSplitButton_btn_Click", "PowerPointGALNENIXQuickSaveRibbonSplitButton_btn")
+
+        Dim saved = DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(CInt(presentation.CustomDocumentProperties("eSynDocHID").Value))
+        Assert.Equal("Quarterly review", saved.Subject)
+        Assert.Equal(1, saved.Type)
+        Assert.True(CBool(Host.Callback("GetEnabled", "PowerPointGALNENIXViewRibbonToggleButton")))
+
+        Dim portal As String = Watch(Of BrowserForm)(Sub() Host.Callback("PowerPointViewRibbonToggleButton_Click", "PowerPointGALNENIXViewRibbonToggleButton", True), Function(f) f.WebBrowser.Url.ToString())
+        Assert.StartsWith(Server.BaseUrl & "/docs/DocView.aspx?", portal)
+        Assert.Contains(saved.ID.ToString(), portal)
+
+        Dim attachment As String = CStr(presentation.CustomDocumentProperties("eSynDocAttachmentID").Value)
+        presentation.Close()
+        Dim web As New BrimeDor.Office.PowerPoint.PowerPointOpenGALNENIX()
+        Assert.Empty(AnswerDialogs(Sub() web.LaunchPowerPoint(saved.DocumentNumber, Server.BaseUrl, saved.ID.ToString(), saved.Version, attachment, False), DialogResult.OK))
+        Dim opened As PowerPointInterop.Presentation = Host.Application.ActivePresentation
+        Assert.NotSame(presentation, opened)
+        Assert.Equal("Quarterly review" & vbCr & "Figures", opened.Slides(1).Text)
+    End Sub
+
+End Class
