@@ -29,6 +29,11 @@ Public Class WebBrowser
         _browser.Navigate(Address)
     End Sub
 
+    ''' <summary>The page is for the user to see: placed in the task pane, the plug-in brings the pane into view.</summary>
+    Private Sub WebBrowser_ParentChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.ParentChanged
+        TryCast(Parent, CalvetroTaskPaneManager)?.ShowCalvetroTaskPane()
+    End Sub
+
     Protected Overrides Sub OnBeforeNavigateTo()
         Me.AllowNavigation = True
     End Sub

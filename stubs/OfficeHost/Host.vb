@@ -159,6 +159,7 @@ Public Class Host
         _panes.Controls.Clear()
         If shown IsNot Nothing Then
             shown.Control.Dock = DockStyle.Fill
+            shown.Control.Visible = True
             _panes.Width = Math.Max(shown.Width, 300)
             _panes.Controls.Add(shown.Control)
         End If
