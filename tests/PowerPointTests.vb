@@ -19,7 +19,7 @@ Public Class PowerPointTests
             Return New AddInHost("PowerPoint")
         End Function)
 
-    Private Shared ReadOnly Property Host As AddInHost
+    Friend Shared ReadOnly Property Host As AddInHost
         Get
             Return Started.Value
         End Get

@@ -594,6 +594,13 @@ Public Class CalvetroTaskPaneManager
 
 
 
+    ''' <summary>The pane's logo opens the office settings: web-site history and the panes shown.</summary>
+    Private Sub ETPStatusStripLblCalvetroPowered_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ETPStatusStripLblCalvetroPowered.Click
+        Using settings As New CalvetroOfficeSettings(_OfficeWrapper)
+            settings.ShowDialog()
+        End Using
+    End Sub
+
     Private Sub CalvetroTaskPaneManager_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         'Here only CurrentLoadedPlugIn is hidden, but started
         If Me.CurrentLoadedPlugIn IsNot Nothing Then

@@ -518,7 +518,7 @@ Public Class PlugInsRegistration
                 For Each node In items
                     somethingFound = Client.Utils.XmlUtil.GetNodeValue(node, "longName")
                     If somethingFound = data.AssemblyPlugInLongName Then
-                        node.RemoveAll()
+                        rootNode.RemoveChild(node)
                         Exit For
                     End If
                 Next

@@ -44,12 +44,13 @@ Namespace Utils
     End Function
 
     ''' <summary>
-    ''' The inner text of the node's child element, or an empty string when there is none.
+    ''' The inner text of the node's child element, else the value of its attribute of that name
+    ''' (the plug-in list keeps a plug-in's long name as an attribute), else an empty string.
     ''' </summary>
     Public Shared Function GetNodeValue(ByVal node As XmlNode, ByVal childName As String) As String
       If node Is Nothing Then Return String.Empty
       Dim child As XmlNode = node.SelectSingleNode(childName)
-      If child Is Nothing Then Return String.Empty
+      If child Is Nothing Then Return GetAttributeValue(childName, node, String.Empty)
       Return child.InnerText
     End Function
 

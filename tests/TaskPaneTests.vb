@@ -1,0 +1,73 @@
+Imports System.Collections
+Imports System.Windows.Forms
+Imports BrimeDor.Office
+Imports BrimeDor.Office.PlugInModel
+Imports BrimeDor.Office.PowerPoint
+
+''' <summary>001's task pane in PowerPoint's add-in (started in the host's life cycle): navigation, home, registration.</summary>
+Public Class TaskPaneTests
+    Inherits StandInTests
+
+    Private Shared Function Pane() As CalvetroTaskPaneManager
+        Dim start = PowerPointTests.Host
+        Return New PowerPointUIHelper().GetCalvetroTaskPaneManager()
+    End Function
+
+    ''' <summary>Clicks the button of the shown form.</summary>
+    Private Shared Sub Click(ByVal form As Control, ByVal button As String)
+        DirectCast(form.Controls.Find(button, True).Single(), Button).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub NavigatesToAPlugInByLongNameAndBack()
+        Dim manager As CalvetroTaskPaneManager = Pane()
+        Assert.IsType(Of Home)(manager.CurrentLoadedPlugIn)
+        manager.NavigateTo("BrimeDor.Office.PlugIns.WebBrowser", New SortedList From {{"Action", "LaunchHelp"}, {"Parameter2", "MSPowerPoint"}})
+        Assert.Equal("WebBrowser", DirectCast(manager.CurrentLoadedPlugIn, PlugInBase).Name)
+        Dim back = DirectCast(manager.Controls.Find("ETPToolStrip", True).Single(), ToolStrip).Items("TSBtnBack")
+        back.PerformClick()
+        Assert.IsType(Of Home)(manager.CurrentLoadedPlugIn)
+    End Sub
+
+    <Fact>
+    Public Sub AHomeLinkSavedInCustomizeHomeIsShownByHome()
+        Dim manager As CalvetroTaskPaneManager = Pane()
+        Dim wrapper As OfficeWrapper = New PowerPointUIHelper().GetOfficeWrapper()
+        Using customize As New CustomizeHome(manager, wrapper)
+            customize.Show()
+            Dim lists = customize.Controls.Find("Panel1", True).Single().Controls.OfType(Of ListBox)().ToList()
+            lists(0).SelectedIndex = lists(0).Items.Cast(Of ListBoxImageKeyValueItem)().ToList().FindIndex(Function(i) i.Text = "WebBrowser")
+            Click(customize, "btnAdd")
+            Click(customize, "btnOk")
+        End Using
+        Dim shown As New Home With {.OfficeWrapper = wrapper}
+        shown.Start()
+        Dim link As LinkLabelAction = shown.Controls.Find("pnlHome", True).Single().Controls.OfType(Of LinkLabelAction)().Single()
+        Assert.Equal("WebBrowser", link.Text)
+        Dim target As String = Nothing
+        AddHandler shown.EventNavigateTo, Sub(name, parameters) target = name
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {EventArgs.Empty})
+        Assert.Equal("BrimeDor.Office.PlugIns.WebBrowser", target)
+    End Sub
+
+    <Fact>
+    Public Sub APlugInRemovedInRegistrationIsOfferedOnlyAfterRecreation()
+        Dim manager As CalvetroTaskPaneManager = Pane()
+        Dim wrapper As OfficeWrapper = New PowerPointUIHelper().GetOfficeWrapper()
+        Using registration As New PlugInsRegistration(wrapper, manager)
+            registration.ManualyRegisterPlugIns()
+            registration.Show()
+            Dim list As ExListBox = registration.Controls.Find("Panel1", True).Single().Controls.OfType(Of ExListBox)().Single()
+            list.SetSelected(list.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString() = "BrimeDor.Office.PlugIns.WebBrowser"), True)
+            Click(registration, "btnRemove")
+            Click(registration, "btnOk")
+        End Using
+        Assert.False(New PlugInManager(wrapper).Contains("BrimeDor.Office.PlugIns.WebBrowser"))
+        Using registration As New PlugInsRegistration(wrapper, manager)
+            registration.Show()
+            Click(registration, "btnRecreate")
+        End Using
+        Assert.True(New PlugInManager(wrapper).Contains("BrimeDor.Office.PlugIns.WebBrowser"))
+    End Sub
+
+End Class
