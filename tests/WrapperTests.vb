@@ -1,7 +1,7 @@
 Imports BrimeDor.Office
 Imports BrimeDor.Office.PlugInModel
 Imports Word = Microsoft.Office.Interop.Word
-Imports Excel = Microsoft.Office.Interop.Excel
+Imports ExcelInterop = Microsoft.Office.Interop.Excel
 Imports PowerPointInterop = Microsoft.Office.Interop.PowerPoint
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
@@ -40,7 +40,7 @@ Public Class WrapperTests
 
     <Fact>
     Public Sub ExcelWrapperFollowsTheActiveWorkbook()
-        Dim excelApplication As New Excel.Application()
+        Dim excelApplication As New ExcelInterop.Application()
         Dim wrapper As New ExcelWrapper(excelApplication)
         Assert.Equal({False, True, False, False}, Kinds(wrapper))
         Dim workbook = excelApplication.Workbooks.Add()

@@ -55,7 +55,7 @@ Partial Public Class CalvetroRibbon
             ' Load settings after login
             If Not Globals.CalvetroAddIn.isSettingsLoaded Then
                 OfficeCore.UpdateRoamingLocal()
-                OfficeCore.Setting.Load(Personalization.GetUserSettingsFrom.GALNENIXWebservice, True)
+                OfficeCore.Setting.Load(Personalization.GetUserSettingsFrom.Server, True)
                 ' Set only after both calls return. If either throws, the flag stays False and
                 ' the next ribbon load tries again.
                 Globals.CalvetroAddIn.isSettingsLoaded = True
@@ -127,7 +127,7 @@ Partial Public Class CalvetroRibbon
     End Sub
 
     Private Sub ExcelPreferencesRibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ExcelPreferencesRibbonButton.Click
-        Controller.LaunchPreference(System.Type.GetType(ExcelUIHelper.GetTypeName), OfficeApplication.Excel)
+        Controller.LaunchPreference(System.Type.GetType(ExcelUIHelper.GetTypeName), OfficeApplication.MSExcel)
 
     End Sub
 

@@ -47,7 +47,7 @@ Imports System.Runtime.InteropServices
 
                     'Determine that the pre-requisite condition is already completed.  If not, return to the caller.
                     If Not OfficeCore.IsClientPreRequisiteCompleted Then
-                        OfficeUIHelper.ShowMessage(OfficeCore.Term.String(38023, "You need to restart your MS Outlook to complete the installation of Synergy Office Integration (SOI)."), OfficeUIHelper.MessageType.Information_, False)
+                        OfficeUIHelper.ShowMessage(OfficeCore.Term.String(38023, "You need to restart your MS Outlook to complete the installation of Synergy Office Integration (SOI)."), OfficeUIHelper.MessageType.Information, False)
                         Exit Do
                     End If
 

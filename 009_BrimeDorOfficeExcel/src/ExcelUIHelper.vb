@@ -51,7 +51,7 @@ Public Class ExcelUIHelper
             Return Nothing
         End Try
     End Function
-    Public Function GetRibbon() As CalvetroRibbon
+    Public Overrides Function GetRibbon() As Microsoft.Office.Tools.Ribbon.RibbonBase
         Try
             Return Globals.Ribbons.CalvetroRibbon
         Catch ex As Exception
@@ -60,7 +60,7 @@ Public Class ExcelUIHelper
     End Function
     Public Overrides Function HasActiveDocument() As Boolean
         If Globals.CalvetroAddIn.Application.Workbooks.Count = 0 Then
-            ShowMessage(OfficeCore.Term.String(CInt("07226"), "Document") + ": " + OfficeCore.Term.String(CInt("22140"), "Required"), MessageType.Error_, False)
+            ShowMessage(OfficeCore.Term.String(CInt("07226"), "Document") + ": " + OfficeCore.Term.String(CInt("22140"), "Required"), MessageType.Error, False)
             Return False
         End If
         Return True
@@ -88,7 +88,7 @@ Public Class ExcelUIHelper
         End Get
     End Property
 
-    Default Public Overrides Property Data(ByVal field As Integer) As Object
+    Public Overrides Property Data(ByVal field As Integer) As Object
         Get
             If CType(Globals.CalvetroAddIn.ExcelWrapper, OfficeWrapper).Data(GetActiveItem) IsNot Nothing Then
                 Try
@@ -115,7 +115,7 @@ Public Class ExcelUIHelper
         End Set
     End Property
 
-    Default Public Overrides Property Data(ByVal field As String) As Object
+    Public Overrides Property Data(ByVal field As String) As Object
         Get
             If CType(Globals.CalvetroAddIn.ExcelWrapper, OfficeWrapper).Data(GetActiveItem) IsNot Nothing Then
                 Try
@@ -198,11 +198,11 @@ Public Class ExcelUIHelper
         CheckIsAllowExecuteAddInActions()
         Return MyBase.AfterOpenDocument(openDocumentOk)
     End Function
-    Protected Overrides Function BeforeSaveDocument(Optional ByVal method As SaveMethod = SaveMethod.CheckInOnly) As Boolean
+    Protected Overrides Function BeforeSaveDocument(Optional ByVal method As SaveMethod = SaveMethod.QuickSave) As Boolean
 
         Return MyBase.BeforeSaveDocument(method)
     End Function
-    Protected Overrides Function AfterSaveDocument(ByVal saveDocumentOk As Boolean, Optional ByVal method As SaveMethod = SaveMethod.CheckInOnly) As Boolean
+    Protected Overrides Function AfterSaveDocument(ByVal saveDocumentOk As Boolean, Optional ByVal method As SaveMethod = SaveMethod.QuickSave) As Boolean
         If saveDocumentOk Then
             SetRibbonViewButtonEnabledProperty(OfficeDocumentHelper.IsSaveToServer(Me))
         End If
@@ -226,7 +226,7 @@ Public Class ExcelUIHelper
                 SynergyRibbon.InvalidateControl(Nothing)
             Else
                 If OfficeCore.Resource.FullName IsNot Nothing Then
-                    ShowHideToolsGroup(OfficeCore.Resource.CheckFunction(Common.FunctionRight.MappingEditor))
+                    ShowHideToolsGroup(OfficeCore.Resource.CheckFunction(Common.FunctionRight.AllowAccImportWizard))
                 Else
                     ShowHideToolsGroup(True)
                 End If

@@ -187,7 +187,7 @@ Public Class SynergyRibbon
 
                 ' The right is checked only once FullName is set; until then this step does not
                 ' hide the group.
-                If OfficeCore.Resource.FullName IsNot Nothing AndAlso Not OfficeCore.Resource.CheckFunction(FunctionRight.FunctionErp_Admin_ModifyExcelAppSettings) Then
+                If OfficeCore.Resource.FullName IsNot Nothing AndAlso Not OfficeCore.Resource.CheckFunction(FunctionRight.AllowAccImportWizard) Then
                     Return False
                 End If
 
@@ -203,7 +203,7 @@ Public Class SynergyRibbon
                 End If
 
 
-                If OfficeCore.Resource.FullName IsNot Nothing AndAlso Not OfficeCore.Resource.CheckFunction(FunctionRight.FunctionErp_Admin_ModifyExcelAppSettings) Then
+                If OfficeCore.Resource.FullName IsNot Nothing AndAlso Not OfficeCore.Resource.CheckFunction(FunctionRight.AllowAccImportWizard) Then
                     Return False
                 End If
 
@@ -225,7 +225,7 @@ Public Class SynergyRibbon
                 Return True
             Case "ExcelAccountImportWizardRibbonButton"
                 ' Only a full licence shows the import wizard, and hideAll does not apply to it.
-                Return (OfficeCore.Resource.UserLicenseType = UserLicenseType.Full)
+                Return (OfficeCore.Resource.UserLicenseType = UserLicenseType.FullSuite)
         End Select
     End Function
     ''' <summary>
@@ -285,7 +285,7 @@ Public Class SynergyRibbon
     ''' <summary>
     ''' The pressed argument is ignored. For ids not listed, Nothing converts to False.
     ''' </summary>
-    Public Function GetPressed(ByVal control As Microsoft.Office.Core.IRibbonControl, ByVal pressed As Boolean) As Boolean
+    Public Function GetPressed(ByVal control As Microsoft.Office.Core.IRibbonControl) As Boolean
         Select Case control.Id
             Case "ExcelGALNENIXViewRibbonToggleButton", "ExcelHomeViewRibbonToggleButton"
                 Return viewDocument
@@ -304,7 +304,7 @@ Public Class SynergyRibbon
     End Sub
     'Callback for ExcelPreferencesRibbonButton onAction
     Public Sub ExcelPreferencesRibbonButton_Click(ByVal control As Microsoft.Office.Core.IRibbonControl)
-        GenericController.Current.LaunchPreference(Type.GetType(ExcelUIHelper.GetTypeName()), OfficeApplication.Excel)
+        GenericController.Current.LaunchPreference(Type.GetType(ExcelUIHelper.GetTypeName()), OfficeApplication.MSExcel)
     End Sub
 
     'Callback for ExcelUpdateSettingsRibbonButton onAction
@@ -333,7 +333,7 @@ Public Class SynergyRibbon
         'Added below line as a resolution for ESM-5660
         System.Windows.Forms.Application.DoEvents()
         ' Modified the call by adding the UI helper type
-        DocumentController.Current.SaveDocument(GetType(ExcelUIHelper), SaveMethod.SaveActiveDocument, True, New Object() {})
+        DocumentController.Current.SaveDocument(GetType(ExcelUIHelper), SaveMethod.QuickSave, True, New Object() {})
     End Sub
 
     ''' <summary>

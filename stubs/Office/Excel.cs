@@ -15,9 +15,19 @@ namespace Microsoft.Office.Interop.Excel
     public enum XlSaveAsAccessMode { xlExclusive = 3, xlNoChange = 1, xlShared = 2 }
     public enum XlFileFormat { xlExcel8 = 56, xlOpenXMLWorkbook = 51, xlWorkbookDefault = 51 }
 
+    public delegate void AppEvents_WorkbookEventHandler(Workbook Wb);
+    public delegate void AppEvents_WorkbookBeforeCloseEventHandler(Workbook Wb, ref bool Cancel);
+
     [ComImport, Guid("000208D5-0000-0000-C000-000000000046"), CoClass(typeof(ApplicationClass))]
     public interface Application
     {
+        Application Application { get; }
+        Microsoft.Office.Core.COMAddIns COMAddIns { get; }
+        Window ActiveWindow { get; }
+        event AppEvents_WorkbookEventHandler WorkbookOpen;
+        event AppEvents_WorkbookEventHandler NewWorkbook;
+        event AppEvents_WorkbookEventHandler WorkbookActivate;
+        event AppEvents_WorkbookBeforeCloseEventHandler WorkbookBeforeClose;
         Workbook ActiveWorkbook { get; }
         Workbooks Workbooks { get; }
         dynamic ActiveSheet { get; }
@@ -30,6 +40,12 @@ namespace Microsoft.Office.Interop.Excel
         bool Visible { get; set; }
         string Version { get; }
         void Quit();
+    }
+
+    /// <summary>The window a workbook is shown in.</summary>
+    public interface Window
+    {
+        int WindowNumber { get; }
     }
 
     public interface Workbooks : IEnumerable
@@ -114,26 +130,53 @@ namespace Microsoft.Office.Interop.Excel
     [ProgId("Excel.Application")]
     public class ApplicationClass : Application, Workbooks
     {
+        private static ApplicationClass _running;
+        private readonly ApplicationClass _main;
         internal readonly List<WorkbookClass> OpenWorkbooks = new List<WorkbookClass>();
         internal WorkbookClass Active;
         internal RangeClass SelectionRange;
         private int _newCount;
+        private readonly AddInList _addIns = new AddInList();
+        private int _sheetsInNewWorkbook = 1;
+        private bool _alertBeforeOverwriting = true, _displayAlerts = true, _visible;
 
-        public Workbook ActiveWorkbook => Active;
-        public Workbooks Workbooks => this;
-        public dynamic ActiveSheet => Active?.ActiveSheet;
-        public dynamic Selection => SelectionRange;
-        public Range ActiveCell => SelectionRange == null ? null : new RangeClass(SelectionRange.Sheet, SelectionRange.Row, SelectionRange.Column, SelectionRange.Row, SelectionRange.Column);
-        public Sheets Worksheets => Active?.Worksheets;
-        public int SheetsInNewWorkbook { get; set; } = 1;
-        public bool AlertBeforeOverwriting { get; set; } = true;
-        public bool DisplayAlerts { get; set; } = true;
-        public bool Visible { get; set; }
+        /// <summary>Once the host has registered its Excel as the running one, New Application gives a handle on that one, as Excel runs once.</summary>
+        public ApplicationClass() { _main = _running ?? this; }
+        public void Register() => _running = this;
+
+        public Application Application => _main;
+        public Microsoft.Office.Core.COMAddIns COMAddIns => _main._addIns;
+        private AppEvents_WorkbookEventHandler _workbookOpen, _newWorkbook, _workbookActivate;
+        private AppEvents_WorkbookBeforeCloseEventHandler _workbookBeforeClose;
+        public event AppEvents_WorkbookEventHandler WorkbookOpen { add => _main._workbookOpen += value; remove => _main._workbookOpen -= value; }
+        public event AppEvents_WorkbookEventHandler NewWorkbook { add => _main._newWorkbook += value; remove => _main._newWorkbook -= value; }
+        public event AppEvents_WorkbookEventHandler WorkbookActivate { add => _main._workbookActivate += value; remove => _main._workbookActivate -= value; }
+        public event AppEvents_WorkbookBeforeCloseEventHandler WorkbookBeforeClose { add => _main._workbookBeforeClose += value; remove => _main._workbookBeforeClose -= value; }
+
+        /// <summary>Asks the add-ins whether the workbook may close.</summary>
+        internal bool MayClose(WorkbookClass workbook)
+        {
+            bool cancel = false;
+            _workbookBeforeClose?.Invoke(workbook, ref cancel);
+            return !cancel;
+        }
+
+        public Workbook ActiveWorkbook => _main.Active;
+        public Window ActiveWindow => _main.Active;
+        public Workbooks Workbooks => _main;
+        public dynamic ActiveSheet => _main.Active?.ActiveSheet;
+        public dynamic Selection => _main.SelectionRange;
+        public Range ActiveCell => _main.SelectionRange == null ? null : new RangeClass(_main.SelectionRange.Sheet, _main.SelectionRange.Row, _main.SelectionRange.Column, _main.SelectionRange.Row, _main.SelectionRange.Column);
+        public Sheets Worksheets => _main.Active?.Worksheets;
+        public int SheetsInNewWorkbook { get => _main._sheetsInNewWorkbook; set => _main._sheetsInNewWorkbook = value; }
+        public bool AlertBeforeOverwriting { get => _main._alertBeforeOverwriting; set => _main._alertBeforeOverwriting = value; }
+        public bool DisplayAlerts { get => _main._displayAlerts; set => _main._displayAlerts = value; }
+        public bool Visible { get => _main._visible; set => _main._visible = value; }
         public string Version => "16.0";
 
         public void Quit()
         {
-            foreach (var workbook in OpenWorkbooks.ToList()) workbook.Close(false);
+            foreach (var workbook in _main.OpenWorkbooks.ToList()) workbook.Close(false);
         }
 
         public int Count => OpenWorkbooks.Count;
@@ -145,6 +188,7 @@ namespace Microsoft.Office.Interop.Excel
             var workbook = new WorkbookClass(this, "Book" + ++_newCount, null);
             for (int sheet = 2; sheet <= SheetsInNewWorkbook; sheet++) workbook.Add();
             if (Template is string template && File.Exists(template)) workbook.LoadFrom(template);
+            _newWorkbook?.Invoke(workbook);
             return Activate(workbook);
         }
 
@@ -158,6 +202,7 @@ namespace Microsoft.Office.Interop.Excel
             {
                 workbook = new WorkbookClass(this, System.IO.Path.GetFileName(path), path) { ReadOnly = ReadOnly is bool b && b };
                 workbook.LoadFrom(path);
+                _workbookOpen?.Invoke(workbook);
             }
             return Activate(workbook);
         }
@@ -167,12 +212,14 @@ namespace Microsoft.Office.Interop.Excel
             if (!OpenWorkbooks.Contains(workbook)) OpenWorkbooks.Add(workbook);
             Active = workbook;
             SelectionRange = new RangeClass(workbook.ActiveWorksheet, 1, 1, 1, 1);
+            _workbookActivate?.Invoke(workbook);
             return workbook;
         }
     }
 
-    public class WorkbookClass : Workbook, Sheets
+    public class WorkbookClass : Workbook, Sheets, Window
     {
+        public int WindowNumber => Application.OpenWorkbooks.IndexOf(this) + 1;
         internal readonly ApplicationClass Application;
         internal readonly List<WorksheetClass> SheetList = new List<WorksheetClass>();
         internal WorksheetClass ActiveWorksheet;
@@ -241,6 +288,7 @@ namespace Microsoft.Office.Interop.Excel
 
         public void Close([Optional] object SaveChanges, [Optional] object Filename, [Optional] object RouteWorkbook)
         {
+            if (!Application.MayClose(this)) return;
             if ((SaveChanges is bool save && save) || (SaveChanges is XlSaveAction action && action == XlSaveAction.xlSaveChanges)) Save();
             Application.OpenWorkbooks.Remove(this);
             if (Application.Active == this)

@@ -8,5 +8,7 @@ Namespace Personalization
         CRM = 11
         FullSuite = 100
         GALNENIXOpen
+        Enterprise
+        ViewerOnly
     End Enum
 End Namespace

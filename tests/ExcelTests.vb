@@ -1,0 +1,51 @@
+Imports System.Windows.Forms
+Imports BrimeDor.Office
+Imports BrimeDor.Office.Host
+Imports BrimeDor.Office.OfficeModel.DocumentModel
+Imports BrimeDor.Office.Personalization
+Imports ExcelInterop = Microsoft.Office.Interop.Excel
+
+''' <summary>009 in the host's life cycle (stubs/OfficeHost without its window), against the server stand-in.</summary>
+Public Class ExcelTests
+    Inherits StandInTests
+
+    ''' <summary>The add-in may start once a process, as in Excel.</summary>
+    Private Shared ReadOnly Started As New Lazy(Of AddInHost)(
+        Function()
+            CoreTests.SignIn()
+            WriteSettings("OA_ClientPreRequisites", "1")
+            OfficeCore.Setting.Load(GetUserSettingsFrom.Smart, True)
+            Return New AddInHost("Excel")
+        End Function)
+
+    <Fact>
+    Public Sub StartsWithTheRibbonThatItsCallbacksDescribe()
+        Dim ids = XElement.Parse(Started.Value.RibbonXml).Descendants().Select(Function(e) e.@id).ToList()
+        Assert.Contains("ExcelGALNENIXQuickSaveRibbonSplitButton_btn", ids)
+        Assert.Equal("Accounts import wizard", Started.Value.Callback("GetLabel", "ExcelAccountImportWizardRibbonButton"))
+        ' The import wizard is offered to a full licence only; the server stand-in gives none.
+        Assert.False(CBool(Started.Value.Callback("GetVisible", "ExcelAccountImportWizardRibbonButton")))
+    End Sub
+
+    <Fact>
+    Public Sub SavesTheWorkbookAndOpensItFromAWebPage()
+        Dim host As AddInHost = Started.Value
+        host.OpenDocument(Nothing)
+        Dim workbook As ExcelInterop.Workbook = host.Application.ActiveWorkbook
+        workbook.ActiveSheet.Cells(1, 1).Value = "Budget 2027"
+        host.Callback("ExcelGALNENIXQuickSaveRibbonSplitButton_btn_Click", "ExcelGALNENIXQuickSaveRibbonSplitButton_btn")
+
+        Dim number As Integer = CInt(workbook.CustomDocumentProperties("eSynDocHID").Value)
+        Dim saved = DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(number)
+        Assert.Equal(1, saved.Type)
+        Dim attachment As String = CStr(workbook.CustomDocumentProperties("eSynDocAttachmentID").Value)
+        workbook.Close()
+
+        Dim web As New BrimeDor.Office.Excel.ExcelOpenGALNENIX()
+        Assert.Empty(AnswerDialogs(Sub() web.LaunchMSExcel(number, Server.BaseUrl, saved.ID.ToString(), saved.Version, attachment, False), DialogResult.OK))
+        Dim opened As ExcelInterop.Workbook = host.Application.ActiveWorkbook
+        Assert.NotSame(workbook, opened)
+        Assert.Equal("Budget 2027", opened.ActiveSheet.Cells(1, 1).Value)
+    End Sub
+
+End Class
