@@ -10,13 +10,7 @@ Public Class ExcelTests
     Inherits StandInTests
 
     ''' <summary>The add-in may start once a process, as in Excel.</summary>
-    Private Shared ReadOnly Started As New Lazy(Of AddInHost)(
-        Function()
-            CoreTests.SignIn()
-            WriteSettings("OA_ClientPreRequisites", "1")
-            OfficeCore.Setting.Load(GetUserSettingsFrom.Smart, True)
-            Return New AddInHost("Excel")
-        End Function)
+    Private Shared ReadOnly Started As New Lazy(Of AddInHost)(Function() StartAddIn("Excel"))
 
     <Fact>
     Public Sub StartsWithTheRibbonThatItsCallbacksDescribe()
@@ -40,6 +34,8 @@ Public Class ExcelTests
         Assert.Equal(1, saved.Type)
         Dim attachment As String = CStr(workbook.CustomDocumentProperties("eSynDocAttachmentID").Value)
         workbook.Close()
+        ' The wizard has run (a sign-in of another test writes the file again).
+        WriteSettings("OA_ClientPreRequisites", "1")
 
         Dim web As New BrimeDor.Office.Excel.ExcelOpenGALNENIX()
         Assert.Empty(AnswerDialogs(Sub() web.LaunchMSExcel(number, Server.BaseUrl, saved.ID.ToString(), saved.Version, attachment, False), DialogResult.OK))

@@ -6,6 +6,7 @@ Imports BrimeDor.Office
 Imports BrimeDor.Office.Controls
 Imports BrimeDor.Office.PlugIns
 Imports Microsoft.Office.Interop
+Imports WordInterop = Microsoft.Office.Interop.Word
 
 ''' <summary>007: the task-pane plug-ins, against the server and Office stand-ins.</summary>
 Public Class PlugInTests
@@ -48,7 +49,7 @@ Public Class PlugInTests
 
     <Fact>
     Public Sub RegistrationFindsThePlugInsOfTheBuiltAssembly()
-        Dim registration As New PlugInsRegistration(New WordWrapper(New Word.Application()), Nothing)
+        Dim registration As New PlugInsRegistration(New WordWrapper(New WordInterop.Application()), Nothing)
         registration.AutomaticalyRegisterPlugIns(True)
         Dim names = XDocument.Load(PlugInModel.PlugInInfoLocation.PlugInInfoPath()).Root.Elements("plugIn").Select(Function(p) p.@longName)
         Assert.Contains("BrimeDor.Office.PlugIns.MailMerge", names)
@@ -59,7 +60,7 @@ Public Class PlugInTests
     <Fact>
     Public Sub MailMergeListsTheGroupsFieldsAndInsertsADraggedOne()
         CoreTests.SignIn()
-        Dim wordApp As New Word.Application()
+        Dim wordApp As New WordInterop.Application()
         Dim document = wordApp.Documents.Add()
         Dim plugIn = Started(Of MailMerge)(New WordWrapper(wordApp), "Key", "CRM")
         Dim lists = plugIn.Controls.Find("ListBoxWithHeaderCollection1", True).Single().Controls.Cast(Of ListBoxControl)().ToList()
@@ -73,7 +74,7 @@ Public Class PlugInTests
     <Fact>
     Public Sub WebBrowserShowsTheServersPreferencesOrHelpPage()
         CoreTests.SignIn()
-        Dim wrapper As New WordWrapper(New Word.Application())
+        Dim wrapper As New WordWrapper(New WordInterop.Application())
         Dim preferences = Started(Of PlugIns.WebBrowser)(wrapper, "Action", "LaunchPreference", "Parameter1", "paneOfficeAddIn", "Parameter2", "MSWord")
         Assert.Equal(Server.BaseUrl & "docs/SysOfficeAddInPreferences.aspx?Pane=paneOfficeAddIn&Application=MSWord", preferences.Address)
         Dim help = Started(Of PlugIns.WebBrowser)(wrapper, "Action", "LaunchHelp", "Parameter2", "MSWord")

@@ -11,13 +11,7 @@ Public Class PowerPointTests
     Inherits StandInTests
 
     ''' <summary>The add-in may start once a process, as in PowerPoint.</summary>
-    Private Shared ReadOnly Started As New Lazy(Of AddInHost)(
-        Function()
-            CoreTests.SignIn()
-            WriteSettings("OA_ClientPreRequisites", "1")
-            OfficeCore.Setting.Load(GetUserSettingsFrom.Smart, True)
-            Return New AddInHost("PowerPoint")
-        End Function)
+    Private Shared ReadOnly Started As New Lazy(Of AddInHost)(Function() StartAddIn("PowerPoint"))
 
     Friend Shared ReadOnly Property Host As AddInHost
         Get
@@ -70,6 +64,8 @@ Public Class PowerPointTests
 
         Dim attachment As String = CStr(presentation.CustomDocumentProperties("eSynDocAttachmentID").Value)
         presentation.Close()
+        ' The wizard has run (a sign-in of another test writes the file again).
+        WriteSettings("OA_ClientPreRequisites", "1")
         Dim web As New BrimeDor.Office.PowerPoint.PowerPointOpenGALNENIX()
         Assert.Empty(AnswerDialogs(Sub() web.LaunchPowerPoint(saved.DocumentNumber, Server.BaseUrl, saved.ID.ToString(), saved.Version, attachment, False), DialogResult.OK))
         Dim opened As PowerPointInterop.Presentation = Host.Application.ActivePresentation

@@ -1,6 +1,6 @@
 Imports BrimeDor.Office
 Imports BrimeDor.Office.PlugInModel
-Imports Word = Microsoft.Office.Interop.Word
+Imports WordInterop = Microsoft.Office.Interop.Word
 Imports ExcelInterop = Microsoft.Office.Interop.Excel
 Imports PowerPointInterop = Microsoft.Office.Interop.PowerPoint
 Imports Outlook = Microsoft.Office.Interop.Outlook
@@ -29,11 +29,11 @@ Public Class WrapperTests
 
     <Fact>
     Public Sub WordWrapperFollowsTheActiveDocument()
-        Dim wordApplication As New Word.Application()
+        Dim wordApplication As New WordInterop.Application()
         Dim wrapper As New WordWrapper(wordApplication)
         Assert.Equal({True, False, False, False}, Kinds(wrapper))
         Dim document = wordApplication.Documents.Add()
-        AssertSavedOnlyAfterSave(wrapper, "Document1", Sub() document.SaveAs(TempFile("letter.docx")), "letter.docx")
+        AssertSavedOnlyAfterSave(wrapper, document.Name, Sub() document.SaveAs(TempFile("letter.docx")), "letter.docx")
         document.Saved = False
         Assert.False(wrapper.IsSaved)
     End Sub
@@ -44,7 +44,7 @@ Public Class WrapperTests
         Dim wrapper As New ExcelWrapper(excelApplication)
         Assert.Equal({False, True, False, False}, Kinds(wrapper))
         Dim workbook = excelApplication.Workbooks.Add()
-        AssertSavedOnlyAfterSave(wrapper, "Book1", Sub() workbook.SaveAs(TempFile("budget.xlsx")), "budget.xlsx")
+        AssertSavedOnlyAfterSave(wrapper, workbook.Name, Sub() workbook.SaveAs(TempFile("budget.xlsx")), "budget.xlsx")
     End Sub
 
     <Fact>
@@ -70,7 +70,7 @@ Public Class WrapperTests
 
     <Fact>
     Public Sub DataIsKeptPerDocument()
-        Dim wordApplication As New Word.Application()
+        Dim wordApplication As New WordInterop.Application()
         Dim wrapper As New WordWrapper(wordApplication)
         Dim first = wordApplication.Documents.Add()
         wrapper.Data(Nothing)("DocumentNumber") = 17
@@ -85,7 +85,7 @@ Public Class WrapperTests
         File.WriteAllText(Path.Combine(ClientDataFolder, "BrimeDor.Office.Config.xml"),
             "<plugIns home=""BrimeDor.Office.Tests.Sample"">" &
             PlugInEntry("Sample", "Word") & PlugInEntry("SheetOnly", "Excel") & "</plugIns>")
-        Dim manager As New PlugInManager(New WordWrapper(New Word.Application()))
+        Dim manager As New PlugInManager(New WordWrapper(New WordInterop.Application()))
         Assert.Equal(1, manager.Count())
         Assert.False(manager.Contains("BrimeDor.Office.Tests.SheetOnly"))
         Dim plugIn As IPlugIn = manager.PlugIn("BrimeDor.Office.Tests.Sample")

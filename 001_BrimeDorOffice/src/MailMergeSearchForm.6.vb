@@ -370,7 +370,7 @@ L1:
         bfCRMID.Caption = TermManager.GetString(4138, "Code")
         ' The code browser is chosen once, at load. A nonzero division makes it a division lookup,
         ' otherwise an account lookup. A division changed later does not switch it.
-        If bfDivision.Text <> 0 Then
+        If Val(bfDivision.Text) <> 0 Then
             bfCRMID.Entity = StandardBrowser.Division
         Else
             bfCRMID.Entity = StandardBrowser.Account

@@ -49,7 +49,7 @@ Partial Public Class CalvetroRibbon
     Private Sub WordPreferencesRibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles WordPreferencesRibbonButton.Click
       ' Type.GetType resolves the helper by name and returns Nothing if the name cannot be
       ' resolved, unlike GetType(WordUIHelper) used elsewhere.
-      Call Controller.LaunchPreference(System.Type.GetType(WordUIHelper.GetTypeName), GenericModel.OfficeApplication.Word)
+      Call Controller.LaunchPreference(System.Type.GetType(WordUIHelper.GetTypeName), GenericModel.OfficeApplication.MSWord)
     End Sub
 
     Private Sub CalvetroTaskPaneManager_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -68,7 +68,7 @@ Partial Public Class CalvetroRibbon
         ' error is swallowed and _isSettingsLoaded is left unchanged.
         Try
             OfficeCore.UpdateRoamingLocal()
-            OfficeCore.Setting.Load(GetUserSettingsFrom.GetOfiiceUserSettings, True)
+            OfficeCore.Setting.Load(GetUserSettingsFrom.Server, True)
             Globals.CalvetroAddIn._isSettingsLoaded = True
 
         Catch ex As System.Exception
@@ -94,7 +94,7 @@ Partial Public Class CalvetroRibbon
     ''' One handler serves both split buttons and their Save items on the Home and GALNENIX tabs.
     ''' </summary>
     Private Sub QuickSaveRibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles WordHomeQuickSaveRibbonButton.Click, WordGALNENIXQuickSaveRibbonSplitButton.Click, WordGALNENIXQuickSaveRibbonButton.Click, WordHomeQuickSaveRibbonSplitButton.Click
-        Call Me.DocumentController.SaveDocument(System.Type.GetType(WordUIHelper.GetTypeName), Common.SaveMethod.Save, True, New Object() {})
+        Call Me.DocumentController.SaveDocument(System.Type.GetType(WordUIHelper.GetTypeName), Common.SaveMethod.QuickSave, True, New Object() {})
     End Sub
 
     Private Sub SaveAsRibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles WordHomeSaveAsRibbonButton.Click, WordGALNENIXSaveAsRibbonButton.Click
@@ -136,20 +136,20 @@ Partial Public Class CalvetroRibbon
     End Sub
 
     Private Sub WordPerformMerge_NewDocument_RibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles WordPerformMerge_NewDocument_RibbonButton.Click
-        Call WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName), WordDocumentHelper.MailMergeDestination.NewDocument)
+        Call WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName), WordDocumentHelper.MailMergeDestination.SendToNewDocument)
     End Sub
 
     Private Sub WordPerformMerge_Printer_RibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles WordPerformMerge_Printer_RibbonButton.Click
-        Call WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName), WordDocumentHelper.MailMergeDestination.Printer)
+        Call WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName), WordDocumentHelper.MailMergeDestination.SendToPrinter)
     End Sub
 
     Private Sub WordPerformMerge_Email_RibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles WordPerformMerge_Email_RibbonButton.Click
-        Call WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName), WordDocumentHelper.MailMergeDestination.Email)
+        Call WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName), WordDocumentHelper.MailMergeDestination.SendToEmail)
     End Sub
 
     Private Sub WordPerformMerge_Synergy_RibbonButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles WordPerformMerge_Synergy_RibbonButton.Click
 
-        Call WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName), WordDocumentHelper.MailMergeDestination.Synergy)
+        Call WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName), WordDocumentHelper.MailMergeDestination.SendToSynergy)
     End Sub
 
     ''' <summary>

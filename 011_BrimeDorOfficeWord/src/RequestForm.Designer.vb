@@ -328,7 +328,7 @@ Partial Class RequestForm
         Me.txtDescription.Size = New System.Drawing.Size(450, 26)
         Me.txtDescription.TabIndex = 30
         Me.txtDescription.TextFieldMaxLength = 32767
-        Me.txtDescription.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.[Default]
+        Me.txtDescription.ValidateAs = BrimeDor.Office.Controls.TextFieldControl.InputValidateAs.Text
         '
         'bfResource
         '

@@ -467,7 +467,7 @@ Public Class SynergyRibbon
     ' Members used by XML callbacks.
     Public Sub WordMakeMergeDocument_CRM_RibbonButton_Click(control As IRibbonControl)
         ' Open task pane to select mail merge field.
-        WordDocumentHelper.OpenTaskPane(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.Account, True)
+        WordDocumentHelper.OpenTaskPane(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.CRM, True)
     End Sub
 
     ''' <summary>
@@ -475,25 +475,25 @@ Public Class SynergyRibbon
     ''' for Template.
     ''' </summary>
     Public Sub WordSelectGroup_CRM_Search_RibbonButton_Click(control As IRibbonControl)
-        WordDocumentHelper.MailMergeSelectTargetGroup(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.Account, False)
+        WordDocumentHelper.MailMergeSelectTargetGroup(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.CRM, False)
     End Sub
 
     Public Sub WordSelectGroup_CRM_Template_RibbonButton_Click(control As IRibbonControl)
-        WordDocumentHelper.MailMergeSelectTargetGroup(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.Account, True)
+        WordDocumentHelper.MailMergeSelectTargetGroup(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.CRM, True)
     End Sub
 
 
     Public Sub WordMakeMergeDocument_HRM_RibbonButton_Click(control As IRibbonControl)
         ' Open task pane to select mail merge field.
-        WordDocumentHelper.OpenTaskPane(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.Resource, True)
+        WordDocumentHelper.OpenTaskPane(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.HRM, True)
     End Sub
 
     Public Sub WordSelectGroup_HRM_Search_RibbonButton_Click(control As IRibbonControl)
-        WordDocumentHelper.MailMergeSelectTargetGroup(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.Resource, False)
+        WordDocumentHelper.MailMergeSelectTargetGroup(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.HRM, False)
     End Sub
 
     Public Sub WordSelectGroup_HRM_Template_RibbonButton_Click(control As IRibbonControl)
-        WordDocumentHelper.MailMergeSelectTargetGroup(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.Resource, True)
+        WordDocumentHelper.MailMergeSelectTargetGroup(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeGroups.HRM, True)
     End Sub
 
     ''' <summary>
@@ -520,27 +520,27 @@ Public Class SynergyRibbon
 
     Public Sub WordPerformMerge_NewDocument_RibbonButton_Click(control As IRibbonControl)
         ' Perform mail merge
-        WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeDestination.NewDocument)
+        WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeDestination.SendToNewDocument)
     End Sub
 
     Public Sub WordPerformMerge_Printer_RibbonButton_Click(control As IRibbonControl)
         ' Perform mail merge
-        WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeDestination.Printer)
+        WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeDestination.SendToPrinter)
     End Sub
 
     Public Sub WordPerformMerge_Email_RibbonButton_Click(control As IRibbonControl)
         ' Perform mail merge
-        WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeDestination.Email)
+        WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeDestination.SendToEmail)
     End Sub
 
     Public Sub WordPerformMerge_Synergy_RibbonButton_Click(control As IRibbonControl)
         ' Perform mail merge
-        WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeDestination.Synergy)
+        WordDocumentHelper.MailMergePerformMailMerge(System.Type.GetType(WordUIHelper.GetTypeName()), WordDocumentHelper.MailMergeDestination.SendToSynergy)
     End Sub
 
     Public Sub WordPreferencesRibbonButton_Click(control As IRibbonControl)
         ' Launch preference window
-        GenericController.Current.LaunchPreference(System.Type.GetType(WordUIHelper.GetTypeName()), OfficeApplication.Word)
+        GenericController.Current.LaunchPreference(System.Type.GetType(WordUIHelper.GetTypeName()), OfficeModel.GenericModel.OfficeApplication.MSWord)
     End Sub
 
 
@@ -550,11 +550,11 @@ Public Class SynergyRibbon
     ''' each ribbon control names its own onAction callback.
     ''' </summary>
     Public Sub QuickSaveRibbonButton_Click(control As IRibbonControl)
-        BrimeDor.Office.OfficeModel.DocumentModel.DocumentController.Current.SaveDocument(System.Type.GetType(WordUIHelper.GetTypeName()), SaveMethod.Save, True)
+        BrimeDor.Office.OfficeModel.DocumentModel.DocumentController.Current.SaveDocument(System.Type.GetType(WordUIHelper.GetTypeName()), SaveMethod.QuickSave, True)
     End Sub
 
     Public Sub WordGALNENIXQuickSaveRibbonSplitButton_btn_Click(control As IRibbonControl)
-        BrimeDor.Office.OfficeModel.DocumentModel.DocumentController.Current.SaveDocument(System.Type.GetType(WordUIHelper.GetTypeName()), SaveMethod.Save, True)
+        BrimeDor.Office.OfficeModel.DocumentModel.DocumentController.Current.SaveDocument(System.Type.GetType(WordUIHelper.GetTypeName()), SaveMethod.QuickSave, True)
     End Sub
 
     ''' <summary>
@@ -582,7 +582,7 @@ Public Class SynergyRibbon
 
     Public Sub WordHomeQuickSaveRibbonSplitButton_btn_Click(control As IRibbonControl)
         ' Save document 
-        BrimeDor.Office.OfficeModel.DocumentModel.DocumentController.Current.SaveDocument(System.Type.GetType(WordUIHelper.GetTypeName()), SaveMethod.Save, True)
+        BrimeDor.Office.OfficeModel.DocumentModel.DocumentController.Current.SaveDocument(System.Type.GetType(WordUIHelper.GetTypeName()), SaveMethod.QuickSave, True)
     End Sub
 
     ' Reads the manifest for the given resource and returns its content as a string (or null in case of failure).

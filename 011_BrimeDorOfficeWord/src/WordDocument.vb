@@ -18,6 +18,7 @@ Friend Class WordDocument
 
     Public Sub New(ByVal document As Microsoft.Office.Interop.Word.Document)
         _Window = document
+        AddHandler CType(document, Microsoft.Office.Interop.Word.DocumentEvents2_Event).Close, AddressOf WordWindow_Close
 
         _CalvetroTaskPaneManager = Nothing
         _ShowTaskPane = False

@@ -342,11 +342,11 @@ Public Class WordUIHelper
         Return MyBase.AfterOpenDocument(openDocumentOk)
     End Function
 
-    Protected Overrides Function BeforeSaveDocument(Optional ByVal method As SaveMethod = SaveMethod.NotDefined) As Boolean
+    Protected Overrides Function BeforeSaveDocument(Optional ByVal method As SaveMethod = SaveMethod.QuickSave) As Boolean
         Return MyBase.BeforeSaveDocument(method)
     End Function
 
-    Protected Overrides Function AfterSaveDocument(ByVal saveDocumentOk As Boolean, Optional ByVal method As SaveMethod = SaveMethod.NotDefined) As Boolean
+    Protected Overrides Function AfterSaveDocument(ByVal saveDocumentOk As Boolean, Optional ByVal method As SaveMethod = SaveMethod.QuickSave) As Boolean
 
         If saveDocumentOk Then
             SetRibbonViewButtonEnabledProperty(OfficeDocumentHelper.IsSaveToServer(Me))

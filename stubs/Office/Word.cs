@@ -19,11 +19,23 @@ namespace Microsoft.Office.Interop.Word
     public enum WdSaveFormat { wdFormatDocument = 0, wdFormatTemplate = 1, wdFormatText = 2, wdFormatHTML = 8, wdFormatFilteredHTML = 10, wdFormatXMLDocument = 12, wdFormatXMLTemplate = 14, wdFormatDocumentDefault = 16 }
     public enum WdMailMergeDestination { wdSendToNewDocument = 0, wdSendToPrinter = 1, wdSendToEmail = 2, wdSendToFax = 3 }
     public enum WdMailMergeActiveRecord { wdNoActiveRecord = -1, wdNextRecord = -2, wdPreviousRecord = -3, wdFirstRecord = -4, wdLastRecord = -5 }
+    public enum WdViewType { wdNormalView = 1, wdOutlineView = 2, wdPrintView = 3, wdPrintPreview = 4, wdMasterView = 5, wdWebView = 6, wdReadingView = 7 }
     public enum WdSaveOptions { wdDoNotSaveChanges = 0, wdPromptToSaveChanges = -2, wdSaveChanges = -1 }
+
+    public delegate void ApplicationEvents4_DocumentChangeEventHandler();
+    public delegate void ApplicationEvents4_DocumentOpenEventHandler(Document Doc);
+    public delegate void ApplicationEvents4_DocumentBeforeCloseEventHandler(Document Doc, ref bool Cancel);
+    public delegate void DocumentEvents2_CloseEventHandler();
 
     [ComImport, Guid("00020970-0000-0000-C000-000000000046"), CoClass(typeof(ApplicationClass))]
     public interface Application
     {
+        Application Application { get; }
+        Microsoft.Office.Core.COMAddIns COMAddIns { get; }
+        event ApplicationEvents4_DocumentChangeEventHandler DocumentChange;
+        event ApplicationEvents4_DocumentOpenEventHandler DocumentOpen;
+        event ApplicationEvents4_DocumentBeforeCloseEventHandler DocumentBeforeClose;
+        void Activate();
         Document ActiveDocument { get; }
         Documents Documents { get; }
         Selection Selection { get; }
@@ -44,7 +56,12 @@ namespace Microsoft.Office.Interop.Word
             [Optional] ref object OpenAndRepair, [Optional] ref object DocumentDirection, [Optional] ref object NoEncodingDialog, [Optional] ref object XMLTransform);
     }
 
-    public interface Document
+    public interface DocumentEvents2_Event
+    {
+        event DocumentEvents2_CloseEventHandler Close;
+    }
+
+    public interface Document : DocumentEvents2_Event
     {
         Application Application { get; }
         string Name { get; }
@@ -190,8 +207,15 @@ namespace Microsoft.Office.Interop.Word
     public interface Window
     {
         Application Application { get; }
+        bool Active { get; }
+        View View { get; }
         void SetFocus();
         void Activate();
+    }
+
+    public interface View
+    {
+        WdViewType Type { get; set; }
     }
 
     public interface InlineShapes : IEnumerable
@@ -236,22 +260,52 @@ namespace Microsoft.Office.Interop.Word
     {
         internal readonly List<DocumentClass> OpenDocuments = new List<DocumentClass>();
         internal static ApplicationClass Running;
+        private static ApplicationClass _registered;
+        private readonly ApplicationClass _main;
         internal DocumentClass Active;
         internal RangeClass SelectionRange;
         private int _newCount;
+        private readonly AddInList _addIns = new AddInList();
+        private bool _visible, _overtype, _replaceSelection = true;
 
-        public Document ActiveDocument => Active;
-        public Documents Documents => this;
-        public Selection Selection => Active == null ? null : new SelectionClass(this);
-        public Options Options => this;
-        public bool Visible { get; set; }
+        /// <summary>Once the host has registered its Word as the running one, New Application gives a handle on that one, as Word runs once.</summary>
+        public ApplicationClass() { _main = _registered ?? this; }
+        public void Register() => _registered = this;
+
+        public Application Application => _main;
+        public Microsoft.Office.Core.COMAddIns COMAddIns => _main._addIns;
+        private ApplicationEvents4_DocumentChangeEventHandler _documentChange;
+        private ApplicationEvents4_DocumentOpenEventHandler _documentOpen;
+        private ApplicationEvents4_DocumentBeforeCloseEventHandler _documentBeforeClose;
+        public event ApplicationEvents4_DocumentChangeEventHandler DocumentChange { add => _main._documentChange += value; remove => _main._documentChange -= value; }
+        public event ApplicationEvents4_DocumentOpenEventHandler DocumentOpen { add => _main._documentOpen += value; remove => _main._documentOpen -= value; }
+        public event ApplicationEvents4_DocumentBeforeCloseEventHandler DocumentBeforeClose { add => _main._documentBeforeClose += value; remove => _main._documentBeforeClose -= value; }
+
+        /// <summary>Asks the add-ins whether the document may close.</summary>
+        internal bool MayClose(DocumentClass document)
+        {
+            bool cancel = false;
+            _documentBeforeClose?.Invoke(document, ref cancel);
+            return !cancel;
+        }
+
+        internal void OnDocumentChange() => _documentChange?.Invoke();
+
+        /// <summary>Brings the active document's window to the front.</summary>
+        public void Activate() { if (_main.Active != null) _main.Activate(_main.Active); }
+
+        public Document ActiveDocument => _main.Active;
+        public Documents Documents => _main;
+        public Selection Selection => _main.Active == null ? null : new SelectionClass(_main);
+        public Options Options => _main;
+        public bool Visible { get => _main._visible; set => _main._visible = value; }
         public string Version => "16.0";
-        public bool Overtype { get; set; }
-        public bool ReplaceSelection { get; set; } = true;
+        public bool Overtype { get => _main._overtype; set => _main._overtype = value; }
+        public bool ReplaceSelection { get => _main._replaceSelection; set => _main._replaceSelection = value; }
 
         public void Quit([Optional] ref object SaveChanges, [Optional] ref object OriginalFormat, [Optional] ref object RouteDocument)
         {
-            foreach (var document in OpenDocuments.ToList()) document.Close(ref SaveChanges, ref OriginalFormat, ref RouteDocument);
+            foreach (var document in _main.OpenDocuments.ToList()) document.Close(ref SaveChanges, ref OriginalFormat, ref RouteDocument);
         }
 
         public int Count => OpenDocuments.Count;
@@ -276,6 +330,8 @@ namespace Microsoft.Office.Interop.Word
             {
                 document = new DocumentClass(this, System.IO.Path.GetFileName(path), path) { ReadOnly = ReadOnly is bool b && b };
                 document.LoadFrom(path);
+                Activate(document);
+                _documentOpen?.Invoke(document);
             }
             return Activate(document);
         }
@@ -286,6 +342,7 @@ namespace Microsoft.Office.Interop.Word
             Active = document;
             Running = this;
             SelectionRange = new RangeClass(document, document.Text.Length, document.Text.Length);
+            OnDocumentChange();
             return document;
         }
     }
@@ -342,6 +399,9 @@ namespace Microsoft.Office.Interop.Word
         public Application Application => Owner;
         public void Activate() => Owner.Activate(this);
         public void SetFocus() => Activate();
+        bool Window.Active => Owner.Active == this;
+        View Window.View => _view;
+        private readonly ViewClass _view = new ViewClass();
 
         public void Save()
         {
@@ -359,6 +419,8 @@ namespace Microsoft.Office.Interop.Word
         {
             if (FileName is string fileName)
             {
+                // As Word does, a name without an extension gets the default document's.
+                if (!System.IO.Path.HasExtension(fileName)) fileName += ".docx";
                 FullName = System.IO.Path.GetFullPath(fileName);
                 Name = System.IO.Path.GetFileName(FullName);
             }
@@ -366,15 +428,21 @@ namespace Microsoft.Office.Interop.Word
             Save();
         }
 
+        private DocumentEvents2_CloseEventHandler _close;
+        event DocumentEvents2_CloseEventHandler DocumentEvents2_Event.Close { add => _close += value; remove => _close -= value; }
+
         public void Close([Optional] ref object SaveChanges, [Optional] ref object OriginalFormat, [Optional] ref object RouteDocument)
         {
+            if (!Owner.MayClose(this)) return;
             if ((SaveChanges is bool save && save) || (SaveChanges is WdSaveOptions option && option == WdSaveOptions.wdSaveChanges)) Save();
+            _close?.Invoke();
             Owner.OpenDocuments.Remove(this);
             if (Owner.Active == this)
             {
                 Owner.Active = null;
                 var next = Owner.OpenDocuments.LastOrDefault();
                 if (next != null) Owner.Activate(next);
+                else Owner.OnDocumentChange();
             }
         }
 
@@ -384,6 +452,11 @@ namespace Microsoft.Office.Interop.Word
             Text = Text.Substring(0, start) + text + Text.Substring(end);
             Saved = false;
         }
+    }
+
+    internal class ViewClass : View
+    {
+        public WdViewType Type { get; set; } = WdViewType.wdPrintView;
     }
 
     public class RangeClass : Range

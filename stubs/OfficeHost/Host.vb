@@ -38,9 +38,15 @@ Public Class AddInHost
         Return If(serviceType.IsInstanceOfType(Application), Application, Nothing)
     End Function
 
+    ''' <summary>The ribbon XML of the main window, asked for by that window's ribbon ID as Office names it.</summary>
     Public ReadOnly Property RibbonXml As String
         Get
-            Return Ribbon.GetCustomUI("Microsoft." & Name)
+            Select Case Name
+                Case "Word" : Return Ribbon.GetCustomUI("Microsoft.Word.Document")
+                Case "Excel" : Return Ribbon.GetCustomUI("Microsoft.Excel.Workbook")
+                Case "PowerPoint" : Return Ribbon.GetCustomUI("Microsoft.PowerPoint.Presentation")
+                Case Else : Return Ribbon.GetCustomUI("Microsoft.Outlook.Explorer")
+            End Select
         End Get
     End Property
 
@@ -230,9 +236,8 @@ Public Class RibbonView
         Return item
     End Function
 
-    ''' <summary>A strip item for the control; a split button takes its own button's action and label.</summary>
+    ''' <summary>A strip item for the control; a split button takes its own button's action and label, a menu in a menu opens its own list.</summary>
     Private Function Item(ByVal control As XElement) As ToolStripItem
-        Dim children = control.Elements().Where(Function(c) c.Name.LocalName <> "menu").Concat(control.Elements().Where(Function(c) c.Name.LocalName = "menu").SelectMany(Function(m) m.Elements()))
         Select Case control.Name.LocalName
             Case "splitButton"
                 Dim split As New ToolStripSplitButton With {.TextImageRelation = TextImageRelation.ImageAboveText}
@@ -245,7 +250,7 @@ Public Class RibbonView
                 Return Register(control, split)
             Case "menu", "gallery", "dynamicMenu"
                 Dim menu As New ToolStripDropDownButton With {.TextImageRelation = TextImageRelation.ImageAboveText}
-                For Each child In children
+                For Each child In control.Elements()
                     menu.DropDownItems.Add(Item(child, True))
                 Next
                 Return Register(control, menu)
@@ -258,6 +263,13 @@ Public Class RibbonView
 
     Private Function Item(ByVal control As XElement, ByVal inMenu As Boolean) As ToolStripItem
         If control.Name.LocalName.EndsWith("eparator") Then Return New ToolStripSeparator()
+        If control.Name.LocalName = "menu" Then
+            Dim submenu As New ToolStripMenuItem()
+            For Each child In control.Elements()
+                submenu.DropDownItems.Add(Item(child, True))
+            Next
+            Return Register(control, submenu)
+        End If
         Dim button As ToolStripItem = If(inMenu, New ToolStripMenuItem(), CType(New ToolStripButton With {.TextImageRelation = TextImageRelation.ImageAboveText}, ToolStripItem))
         AddHandler button.Click, Sub() Act(control, button)
         Return Register(control, button)

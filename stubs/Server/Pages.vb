@@ -35,6 +35,8 @@ Public Module Pages
                 Return Portal.WordMerge(server, query, request, user)
             Case "crmsearch.aspx"
                 Return Portal.ContactSearch(server, query)
+            Case "hrmresourcesearch.aspx"
+                Return Portal.ResourceSearch(server, query)
             Case "crmvcard.aspx"
                 Return Portal.Cards(server, query, user)
             Case "sysfavorite.aspx"

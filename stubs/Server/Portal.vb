@@ -157,10 +157,51 @@ Public Module Portal
         Return Xml(New XElement("eCalvetro", New XElement("Message", New XElement("Description", description))))
     End Function
 
+    ''' <summary>The CRM search's result columns (XML_ColN): what each gives of a contact and its account.</summary>
+    Private ReadOnly ContactColumns As New Dictionary(Of String, Func(Of XElement, XElement, String))(StringComparer.OrdinalIgnoreCase) From {
+        {"colAccountID", Function(c, a) a.@ID}, {"colAccountCode", Function(c, a) a.@Code}, {"colAccountName", Function(c, a) a.@Name},
+        {"colAccountEmail", Function(c, a) a.@Email}, {"colCity", Function(c, a) a.@City}, {"colAccountCountry", Function(c, a) a.@Country},
+        {"colContactGuid", Function(c, a) c.@ID}, {"colContactFullName", Function(c, a) FullName(c)}, {"colContactFirstName", Function(c, a) c.@FirstName},
+        {"colContactEmail", Function(c, a) c.@Email}, {"colContactPhone", Function(c, a) c.@Phone}, {"colContactJobDescription", Function(c, a) c.@JobTitle}}
+
+    ''' <summary>The HRM search's result columns: what each gives of a resource.</summary>
+    Private ReadOnly ResourceColumns As New Dictionary(Of String, Func(Of XElement, String))(StringComparer.OrdinalIgnoreCase) From {
+        {"colID", Function(r) r.@ID}, {"colName", AddressOf FullName}, {"colFirstName", Function(r) r.@FirstName}, {"colLastName", Function(r) r.@LastName},
+        {"colDivision", Function(r) r.@Division}, {"colCostcenter", Function(r) r.@CostCenter}, {"colJobTitle", Function(r) r.@JobTitle},
+        {"colType", Function(r) r.@Type}, {"colStatus", Function(r) r.@Status}, {"colGender", Function(r) r.@Gender}, {"colEmail", Function(r) r.@Email}}
+
+    ''' <summary>True when the filter is not given, or the value starts with it (contains it when contains is set).</summary>
+    Private Function Matches(ByVal filter As String, ByVal value As String, Optional ByVal contains As Boolean = False) As Boolean
+        If String.IsNullOrEmpty(filter) Then Return True
+        If value Is Nothing Then Return False
+        Return If(contains, value.IndexOf(filter, StringComparison.OrdinalIgnoreCase) >= 0, value.StartsWith(filter, StringComparison.OrdinalIgnoreCase))
+    End Function
+
+    ''' <summary>
+    ''' The rows of a search: at most XML_PageSize of them, each the fixed values followed by the
+    ''' XML_ColN columns from firstColumn to XML_MaxCols; an unknown column gives an error reply.
+    ''' </summary>
+    Private Function SearchRows(Of T)(ByVal root As String, ByVal query As Specialized.NameValueCollection, ByVal found As IEnumerable(Of T), ByVal firstColumn As Integer,
+                                      ByVal fixedValues As Func(Of T, String()), ByVal columnValue As Func(Of String, T, String), ByVal known As ICollection(Of String)) As PageReply
+        Dim pageSize As Integer
+        If Integer.TryParse(query("XML_PageSize"), pageSize) Then found = found.Take(pageSize)
+        Dim columnCount As Integer = firstColumn - 1
+        Integer.TryParse(query("XML_MaxCols"), columnCount)
+        Dim columns As New List(Of String)
+        For n As Integer = firstColumn To columnCount
+            Dim column As String = query("XML_Col" & n)
+            If column Is Nothing OrElse Not known.Contains(column) Then Return Bad("Unknown column XML_Col" & n & "=" & column & ".")
+            columns.Add(column)
+        Next
+        Return Rows(root, From row In found Select fixedValues(row).Concat(columns.Select(Function(column) columnValue(column, row))).ToArray())
+    End Function
+
     ''' <summary>
     ''' CRMSearch.aspx: with XMLOutput=1 the contacts (with their accounts) that match
-    ''' Contact_Email, Contact_Main=1 (main contacts only) and Contact_Inactive=0 (active only), as
-    ''' rows of Col1 account name, Col2 last name and the XML_ColN columns asked for.
+    ''' Contact_Email, Contact_Main=1 (main contacts only), Contact_Inactive=0 (active only),
+    ''' Account_Code, Account_Name (AccountNameSearch=6: contains, else starts with), Address_City
+    ''' and Contact_LastName, as rows of Col1 account name, Col2 last name and the XML_ColN
+    ''' columns asked for.
     ''' </summary>
     Public Function ContactSearch(ByVal server As DocumentServer, ByVal query As Specialized.NameValueCollection) As PageReply
         If query("XMLOutput") <> "1" Then Return Html("CRM search", "")
@@ -170,32 +211,24 @@ Public Module Portal
                     Where a IsNot Nothing AndAlso
                           (query("Contact_Email") Is Nothing OrElse String.Equals(c.@Email, query("Contact_Email"), StringComparison.OrdinalIgnoreCase)) AndAlso
                           (query("Contact_Main") <> "1" OrElse c.@Main = "1") AndAlso
-                          (query("Contact_Inactive") <> "0" OrElse c.@Inactive <> "1")
+                          (query("Contact_Inactive") <> "0" OrElse c.@Inactive <> "1") AndAlso
+                          Matches(query("Account_Code"), a.@Code) AndAlso Matches(query("Account_Name"), a.@Name, query("AccountNameSearch") = "6") AndAlso
+                          Matches(query("Address_City"), a.@City) AndAlso Matches(query("Contact_LastName"), c.@LastName)
                     Select Contact = c, Account = a
-        Dim pageSize As Integer
-        If Integer.TryParse(query("XML_PageSize"), pageSize) Then found = found.Take(pageSize)
-        Dim columnCount As Integer = 2
-        Integer.TryParse(query("XML_MaxCols"), columnCount)
-        Dim columns As New List(Of String)
-        For n As Integer = 3 To columnCount
-            Dim column As String = LCase(query("XML_Col" & n))
-            If Not {"colaccountid", "colaccountcode", "colaccountname", "colcontactguid", "colcontactfullname", "colcontactemail"}.Contains(column) Then
-                Return Bad("Unknown column XML_Col" & n & "=" & query("XML_Col" & n) & ".")
-            End If
-            columns.Add(column)
-        Next
-        Return Rows("CRMSearch", From row In found
-                                 Select {row.Account.@Name, row.Contact.@LastName}.Concat(columns.Select(
-                                     Function(column)
-                                         Select Case column
-                                             Case "colaccountid" : Return row.Account.@ID
-                                             Case "colaccountcode" : Return row.Account.@Code
-                                             Case "colaccountname" : Return row.Account.@Name
-                                             Case "colcontactguid" : Return row.Contact.@ID
-                                             Case "colcontactfullname" : Return FullName(row.Contact)
-                                             Case Else : Return row.Contact.@Email
-                                         End Select
-                                     End Function)).ToArray())
+        Return SearchRows("CRMSearch", query, found, 3, Function(row) {row.Account.@Name, row.Contact.@LastName},
+                          Function(column, row) ContactColumns(column)(row.Contact, row.Account), ContactColumns.Keys)
+    End Function
+
+    ''' <summary>
+    ''' HRMResourceSearch.aspx: with XMLOutput=1 the resources that match ResID, Name (contained in
+    ''' the full name) and Gender, as rows of the XML_ColN columns asked for.
+    ''' </summary>
+    Public Function ResourceSearch(ByVal server As DocumentServer, ByVal query As Specialized.NameValueCollection) As PageReply
+        If query("XMLOutput") <> "1" Then Return Html("HRM search", "")
+        Dim found = From r In Crm(server, "resources")
+                    Where (String.IsNullOrEmpty(query("ResID")) OrElse r.@ID = query("ResID")) AndAlso
+                          Matches(query("Name"), FullName(r), True) AndAlso (String.IsNullOrEmpty(query("Gender")) OrElse r.@Gender = query("Gender"))
+        Return SearchRows("HRMResourceSearch", query, found, 1, Function(r) New String() {}, Function(column, r) ResourceColumns(column)(r), ResourceColumns.Keys)
     End Function
 
     ''' <summary>

@@ -11,5 +11,10 @@ Namespace Common
 
         'Resource----------------------------------------------
         ViewRestrictedHRMItemsInSearch = 153
+
+        'Mail merge groups --------------------------------------
+        HRM
+        CRM
+        Mobile
     End Enum
 End Namespace

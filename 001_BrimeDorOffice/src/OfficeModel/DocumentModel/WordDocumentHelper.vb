@@ -619,6 +619,56 @@ Namespace OfficeModel.DocumentModel
         End Sub
 
         ''' <summary>
+        ''' Lets the user search the accounts (CRM) or employees (HRM) of the server, or pick a
+        ''' template, and attaches the records found to the active document as its data source: a
+        ''' tab-separated file whose first row names the merge fields. A document with fields of
+        ''' the other group is refused.
+        ''' </summary>
+        Public Shared Sub MailMergeSelectTargetGroup(ByVal uiHelperType As Type, ByVal mailMergeGroup As MailMergeGroups, ByVal useTemplate As Boolean)
+            Dim uiHelper As OfficeUIHelper = CType(Activator.CreateInstance(uiHelperType), OfficeUIHelper)
+
+            If Not DocumentHelper.DoLogIn(uiHelper) OrElse Not DocumentHelper.CheckESSLicense(uiHelper) Then
+                Return
+            End If
+
+            If Not MailMergeHasInvalidTags(uiHelper, mailMergeGroup) Then
+                OfficeUIHelper.ShowMessage(OfficeCore.Term.String(7226, "Document") + ": " + OfficeCore.Term.String(10822, "Not") + " " + OfficeCore.Term.String(204, "Mail merge") + " " + OfficeCore.Term.String(7226, "Document"),
+                                           OfficeUIHelper.MessageType.Error)
+                Return
+            End If
+
+            Dim mailMergeFields As String = String.Empty
+            Dim xmlRequest As String = String.Empty
+            Dim xmlRequestCount As Integer
+            SetMailMergeFieldsAndXmlRequest(uiHelper, mailMergeGroup, mailMergeFields, xmlRequest, xmlRequestCount)
+
+            Dim searchForm As New MailMergeSearchForm With {.SearchType = mailMergeGroup, .UseTemplate = useTemplate,
+                .DomainName = OfficeCore.Setting.DefaultWebSite(True), .Language = OfficeCore.Setting.Language,
+                .PageSize = CStr(OfficeCore.Setting.Value(Constants.SETTING_MSWORD_PAGESIZE, "")),
+                .AddressType = CStr(OfficeCore.Setting.Value(Constants.SETTING_MSWORD_ADDRESS_TYPE, "")),
+                .MailMergeFields = mailMergeFields, .XmlRequest = xmlRequest}
+            If OfficeUIHelper.ShowFormDialog(searchForm) <> DialogResult.OK Then
+                Return
+            End If
+
+            Dim records As New StringBuilder(mailMergeFields)
+            Dim currentAccount As String = String.Empty
+            For Each row As System.Xml.XmlNode In WebUtil.RetrieveXml(searchForm.CompleteUrl).SelectNodes("/*/Rows/Row")
+                Dim values As String = MailMergeParseXml(row, currentAccount, xmlRequestCount)
+                If values <> PARSE_XML_ERROR Then
+                    records.Append(vbCrLf).Append(values)
+                End If
+            Next
+
+            Dim mergeDocument As Document = uiHelper.GetActiveItem()
+            Dim dataSource As String = Path.Combine(OfficeCore.GetDocumentTemporarySavePath("MailMerge"), Path.GetFileNameWithoutExtension(mergeDocument.Name) & "_Data.txt")
+            File.WriteAllText(dataSource, records.ToString)
+            mergeDocument.MailMerge.OpenDataSource(dataSource)
+            uiHelper(By.Index, DataFields.MailMergeDataSource) = dataSource
+            uiHelper(By.Index, DataFields.MailMergeGroup) = mailMergeGroup
+        End Sub
+
+        ''' <summary>
         ''' Show MailMergeSettings form based on SynergyOutlookUIHelperType
         ''' </summary>
         ''' <param name="mailMergeDestination"></param>
