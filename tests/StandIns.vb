@@ -51,17 +51,12 @@ Public Module StandIns
         End Get
     End Property
 
-    ''' <summary>
-    ''' Signs in and starts the add-in of the application (PowerPoint, Excel, Word) in the host,
-    ''' its ribbon loaded, as Office loads it before any document opens.
-    ''' </summary>
+    ''' <summary>Signs in and starts the add-in of the application (PowerPoint, Excel, Word) in the host.</summary>
     Public Function StartAddIn(ByVal application As String) As BrimeDor.Office.Host.AddInHost
         CoreTests.SignIn()
         WriteSettings("OA_ClientPreRequisites", "1")
         BrimeDor.Office.OfficeCore.Setting.Load(BrimeDor.Office.Personalization.GetUserSettingsFrom.Smart, True)
-        Dim host As New BrimeDor.Office.Host.AddInHost(application)
-        Dim ribbon As New BrimeDor.Office.Host.RibbonView(host)
-        Return host
+        Return New BrimeDor.Office.Host.AddInHost(application)
     End Function
 
     ''' <summary>

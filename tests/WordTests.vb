@@ -10,18 +10,26 @@ Public Class WordTests
     Inherits StandInTests
 
     ''' <summary>The add-in may start once a process, as in Word.</summary>
-    Private Shared ReadOnly Started As New Lazy(Of AddInHost)(Function() StartAddIn("Word"))
+    Private Shared ReadOnly Started As New Lazy(Of AddInHost)(
+        Function()
+            Dim host As AddInHost = StartAddIn("Word")
+            ' As in Word, the ribbon is loaded before any document opens: the add-in refreshes it.
+            Dim ribbon As New RibbonView(host)
+            Return host
+        End Function)
 
-    ''' <summary>Runs action; in the first window of type T that it shows, the button is clicked.</summary>
+    ''' <summary>Runs action; in the first window of type T that it shows, the button is clicked once the window has loaded.</summary>
     Private Shared Sub Press(Of T As Form)(ByVal action As Action, ByVal button As String)
         Dim pressed As Boolean = False
+        Dim loading As T = Nothing
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                   If shown IsNot Nothing AndAlso Not pressed Then
+                                   If shown IsNot Nothing AndAlso shown Is loading AndAlso Not pressed Then
                                        pressed = True
                                        DirectCast(shown.Controls.Find(button, True).Single(), Button).PerformClick()
                                    End If
+                                   loading = shown
                                End Sub
         timer.Start()
         action()
@@ -70,18 +78,55 @@ Public Class WordTests
         Assert.Equal("Offer for the new year", opened.Content.Text)
     End Sub
 
-    <Fact>
-    Public Sub MergesTheAccountsFoundIntoANewDocument()
+    ''' <summary>A letter with two merge fields, its data source the accounts that the merge search finds.</summary>
+    Private Shared Function LetterToTheAccountsFound() As WordInterop.Document
         Dim host As AddInHost = Started.Value
         Dim letter As WordInterop.Document = NewDocument("Dear «CRM_ContactPerson_LastName» of «CRM_Company_Code»")
         ' Making a merge document shows the CRM fields in the task pane.
         host.Callback("WordMakeMergeDocument_CRM_RibbonButton_Click", "WordMakeMergeDocument_CRM_RibbonButton")
         Press(Of MailMergeSearchForm)(Sub() host.Callback("WordSelectGroup_CRM_Search_RibbonButton_Click", "WordSelectGroup_CRM_Search_RibbonButton"), "btnDownload")
-        Press(Of MailMergeSettings)(Sub() host.Callback("WordPerformMerge_NewDocument_RibbonButton_Click", "WordPerformMerge_NewDocument_RibbonButton"), "btnMerge")
+        Return letter
+    End Function
 
-        Dim merged As WordInterop.Document = host.Application.ActiveDocument
+    <Fact>
+    Public Sub MergesTheAccountsFoundIntoANewDocument()
+        Dim letter As WordInterop.Document = LetterToTheAccountsFound()
+        Press(Of MailMergeSettings)(Sub() Started.Value.Callback("WordPerformMerge_NewDocument_RibbonButton_Click", "WordPerformMerge_NewDocument_RibbonButton"), "btnMerge")
+
+        Dim merged As WordInterop.Document = Started.Value.Application.ActiveDocument
         Assert.NotSame(letter, merged)
         Assert.Equal("Dear Vos of ACME" & vbFormFeed & "Dear Peeters of GLOBEX", merged.Content.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SavesEachMergedCopyOnTheServerWithItsAccount()
+        LetterToTheAccountsFound()
+        Dim documents As String = Path.Combine(Home, "server", "documents")
+        Dim before As Integer = Directory.CreateDirectory(documents).GetDirectories().Length
+        Press(Of MailMergeSettings)(Sub() Press(Of SaveAsDocument)(Sub() Started.Value.Callback("WordPerformMerge_Synergy_RibbonButton_Click", "WordPerformMerge_Synergy_RibbonButton"), "btnSave"), "btnMerge")
+
+        Dim saved = Directory.GetDirectories(documents).Select(Function(folder) XDocument.Load(Path.Combine(folder, "1.xml"))).ToList()
+        Assert.Equal(before + 2, saved.Count)
+        Dim accounts = saved.Select(Function(d) d.Descendants().First(Function(e) e.Name.LocalName = "AccountID").Elements().Last().Value).ToList()
+        Assert.Contains("3f2b8c1a-5d4e-4f60-9a7b-1c2d3e4f5a01", accounts)
+        Assert.Contains("7a9c0e2b-6f1d-4b83-8c5e-2d3e4f5a6b02", accounts)
+        Dim contents = Directory.GetFiles(Path.Combine(Home, "server", "binaries"), "*.bin", SearchOption.AllDirectories).Select(AddressOf File.ReadAllText).ToList()
+        Assert.Contains(contents, Function(c) c.Contains("Dear Vos of ACME"))
+        Assert.Contains(contents, Function(c) c.Contains("Dear Peeters of GLOBEX"))
+    End Sub
+
+    <Fact>
+    Public Sub InsertsALinkToTheRequestTheRequestFormDescribes()
+        Dim letter As WordInterop.Document = NewDocument("")
+        Started.Value.Callback("WordRequestRibbonButton_Click", "WordRequestRibbonButton")
+        Dim request As BrimeDor.Office.Word.RequestForm = Application.OpenForms.OfType(Of BrimeDor.Office.Word.RequestForm)().Single()
+        request.Controls.Find("txtDescription", True).Single().Text = "New laptop"
+        Press(Of BrimeDor.Office.Word.UrlForm)(Sub() DirectCast(request.Controls.Find("btnCreate", True).Single(), Button).PerformClick(), "cmdLink")
+
+        Dim link As WordInterop.Hyperlink = letter.Hyperlinks.Cast(Of WordInterop.Hyperlink)().Single()
+        Assert.Equal("Request: New laptop", link.TextToDisplay)
+        Assert.Equal(Server.BaseUrl & "docs/WFLRequestTypes.aspx?BCAction=1&Description=New laptop", link.Address)
+        Assert.Equal("Request: New laptop", letter.Content.Text)
     End Sub
 
 End Class

@@ -45,6 +45,8 @@ Public Class SynergyRibbon
     Private wordDocHelper As OfficeModel.DocumentModel.WordDocumentHelper
 
     Private uiHelper As OfficeUIHelper
+    Private frmLink As HyperLinkForm
+    Private frmReq As RequestForm
 
     ''' <summary>
     ''' Shared flags are read by the ribbon callbacks and can be set from elsewhere in the
@@ -578,6 +580,24 @@ Public Class SynergyRibbon
     ''' </summary>
     Public Sub LoginRibbonButton_Click(control As IRibbonControl)
         GenericController.Current.IsUserLogin(GetType(WordUIHelper), False)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the portal (HyperLinkForm); a link clicked in it is offered for the document
+    ''' (UrlForm). An open one is shown again.
+    ''' </summary>
+    Public Sub WordHyperLinkRibbonButton_Click(control As IRibbonControl)
+        If frmLink Is Nothing OrElse Not frmLink.bFormIsRunning Then frmLink = New HyperLinkForm
+        frmLink.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the request form (RequestForm); the link to the request it describes is offered for
+    ''' the document (UrlForm). An open one is shown again.
+    ''' </summary>
+    Public Sub WordRequestRibbonButton_Click(control As IRibbonControl)
+        If frmReq Is Nothing OrElse Not frmReq.bFormIsRunning Then frmReq = New RequestForm
+        frmReq.Show()
     End Sub
 
     Public Sub WordHomeQuickSaveRibbonSplitButton_btn_Click(control As IRibbonControl)

@@ -1075,8 +1075,10 @@ Namespace OfficeModel.DocumentModel
                         Dim fileName As String = baseName & "_" & record & extension
                         Dim fullName As Object = Path.Combine(folder, fileName)
                         merged.SaveAs(fullName)
+                        ' Word adds its default extension to a name without one.
+                        fileName = merged.Name
                         merged.Close(doNotSave)
-                        _mailMergeDocumentDictionary.Add(record, New FileDetail With {.Filename = fileName, .FilePath = folder, .FileExtension = extension, .MailMergeAcctResID = key})
+                        _mailMergeDocumentDictionary.Add(record, New FileDetail With {.Filename = fileName, .FilePath = folder, .FileExtension = Path.GetExtension(fileName), .MailMergeAcctResID = key})
                     Next
                 Finally
                     .DataSource.FirstRecord = firstRecord
@@ -1084,6 +1086,8 @@ Namespace OfficeModel.DocumentModel
                 End Try
             End With
             mergeDocument.Activate()
+            ' Each copy is saved from its merged file, not from the active document.
+            saveDocumentParameters.DocumentAttachmentDataPreparedEarly = True
         End Sub
 
         ''' <summary>
