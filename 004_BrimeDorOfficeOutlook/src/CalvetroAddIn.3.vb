@@ -16,7 +16,6 @@ Imports BrimeDor.Office.PlugInModel
 ''' <summary>
 ''' Calvetro Synergy Add In
 ''' </summary>
-<Global.Microsoft.VisualStudio.Tools.Applications.Runtime.StartupObjectAttribute(0)>
 <Global.System.Security.Permissions.PermissionSet(Global.System.Security.Permissions.SecurityAction.Demand, Name:="FullTrust")>
 Partial Public NotInheritable Class CalvetroAddIn
     Inherits Global.Microsoft.Office.Tools.Outlook.OutlookAddInBase

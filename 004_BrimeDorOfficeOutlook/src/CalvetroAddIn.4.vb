@@ -7,7 +7,6 @@ Imports BrimeDor.Office.Controls
 Imports Microsoft.Office.Interop.Outlook
 Imports Microsoft.Office.Interop
 
-<Global.Microsoft.VisualStudio.Tools.Applications.Runtime.StartupObjectAttribute(0)>
 <Global.System.Security.Permissions.PermissionSet(Global.System.Security.Permissions.SecurityAction.Demand, Name:="FullTrust")>
 Partial Public NotInheritable Class CalvetroAddIn
     Inherits Global.Microsoft.Office.Tools.Outlook.OutlookAddInBase

@@ -196,7 +196,7 @@ Public Class OutlookUIHelper
         SynergyRibbon.RibbonX_Inspector_Activate()
     End Sub
 
-    Protected Overrides Function BeforeSaveDocument(Optional ByVal method As SaveMethod = BrimeDor.Office.Common.SaveMethod.None) As Boolean
+    Protected Overrides Function BeforeSaveDocument(Optional ByVal method As SaveMethod = BrimeDor.Office.Common.SaveMethod.QuickSave) As Boolean
         ' The method argument is not passed on; the base always runs with its default.
         Return MyBase.BeforeSaveDocument()
     End Function

@@ -147,3 +147,72 @@ namespace Microsoft.Office.StandIn
         }
     }
 }
+
+namespace Microsoft.Office.Core
+{
+    public enum MsoControlType { msoControlButton = 1, msoControlEdit = 2, msoControlDropdown = 3, msoControlComboBox = 4, msoControlPopup = 10, msoControlAutoCompleteCombo = 26 }
+    public enum MsoButtonStyle { msoButtonAutomatic = 0, msoButtonIcon = 1, msoButtonCaption = 2, msoButtonIconAndCaption = 3 }
+
+    public delegate void _CommandBarButtonEvents_ClickEventHandler(CommandBarButton Ctrl, ref bool CancelDefault);
+
+    /// <summary>The menus and tool bars of an Outlook window before the ribbon (Outlook 2007 and earlier).</summary>
+    public interface CommandBars : IEnumerable
+    {
+        CommandBar ActiveMenuBar { get; }
+        CommandBar this[object Index] { get; }
+        CommandBar Add(object Name, object Position, object MenuBar, object Temporary);
+        CommandBarControl FindControl(object Type, object Id, object Tag, object Visible);
+        void ExecuteMso(string idMso);
+    }
+
+    public interface CommandBar
+    {
+        string Name { get; }
+        bool Visible { get; set; }
+        CommandBarControls Controls { get; }
+        void Delete();
+    }
+
+    public interface CommandBarControls : IEnumerable
+    {
+        int Count { get; }
+        CommandBarControl this[object Index] { get; }
+        CommandBarControl Add(object Type, object Id, object Parameter, object Before, object Temporary);
+    }
+
+    public interface CommandBarControl
+    {
+        string Caption { get; set; }
+        string Tag { get; set; }
+        string TooltipText { get; set; }
+        bool Visible { get; set; }
+        bool Enabled { get; set; }
+        bool BeginGroup { get; set; }
+        void Delete(object Temporary);
+    }
+
+    public interface CommandBarButton : CommandBarControl
+    {
+        MsoButtonStyle Style { get; set; }
+        int FaceId { get; set; }
+        stdole.IPictureDisp Picture { get; set; }
+        stdole.IPictureDisp Mask { get; set; }
+        event _CommandBarButtonEvents_ClickEventHandler Click;
+    }
+
+    public interface CommandBarPopup : CommandBarControl
+    {
+        CommandBarControls Controls { get; }
+    }
+
+    public interface CommandBarComboBox : CommandBarControl
+    {
+        string Text { get; set; }
+    }
+}
+
+namespace stdole
+{
+    /// <summary>A picture handed to a command bar button or a ribbon callback.</summary>
+    public interface IPictureDisp { }
+}

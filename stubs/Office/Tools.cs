@@ -298,3 +298,28 @@ namespace Microsoft.Office.Tools.Ribbon
         public void PerformLayout() { }
     }
 }
+
+namespace Microsoft.Office.Tools.Outlook
+{
+    /// <summary>Outlook's factory: the host's factory, with Outlook's form regions.</summary>
+    public class Factory : Microsoft.Office.Tools.Factory { }
+
+    /// <summary>A form region in an Outlook window.</summary>
+    public interface IFormRegion { }
+
+    /// <summary>The base of an Outlook add-in's start class; it has no form regions of its own.</summary>
+    public abstract class OutlookAddInBase : AddInBase
+    {
+        protected OutlookAddInBase(Factory factory, IServiceProvider serviceProvider, string primaryCookie, string identifier)
+            : base(factory, serviceProvider, primaryCookie, identifier) { }
+
+        public IList<IFormRegion> GetFormRegions() => new List<IFormRegion>();
+        public object GetFormRegions(object window, Type collectionType) => Activator.CreateInstance(collectionType, new List<IFormRegion>());
+    }
+
+    /// <summary>The form regions of the add-in or of one window.</summary>
+    public class FormRegionCollectionBase : System.Collections.ObjectModel.ReadOnlyCollection<IFormRegion>
+    {
+        public FormRegionCollectionBase(IList<IFormRegion> list) : base(list) { }
+    }
+}
