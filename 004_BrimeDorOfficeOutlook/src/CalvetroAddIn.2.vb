@@ -119,7 +119,7 @@ Partial Public NotInheritable Class CalvetroAddIn
     End Sub
 
     Private Sub SearchDocumentClick(ctrl As CommandBarButton, ByRef cancel As Boolean)
-        _selectedSearchEntity = SearchEntity.Document
+        _selectedSearchEntity = SearchEntity.Documents
         ' Picture and Mask are copied as a pair so the entity button shows the chosen icon
         ' with the same transparency as the clicked button.
         _searchEntityButton.Picture = ctrl.Picture
@@ -127,109 +127,109 @@ Partial Public NotInheritable Class CalvetroAddIn
     End Sub
 
     Private Sub SearchResourceClick(ctrl As CommandBarButton, ByRef cancel As Boolean)
-        _selectedSearchEntity = SearchEntity.HrmResource
+        _selectedSearchEntity = SearchEntity.Resources
         _searchEntityButton.Picture = ctrl.Picture
         _searchEntityButton.Mask = ctrl.Mask
     End Sub
 
     Private Sub SearchItemClick(ctrl As CommandBarButton, ByRef cancel As Boolean)
-        _selectedSearchEntity = SearchEntity.Item
+        _selectedSearchEntity = SearchEntity.Items
         _searchEntityButton.Picture = ctrl.Picture
         _searchEntityButton.Mask = ctrl.Mask
     End Sub
 
     Private Sub SearchRequestClick(ctrl As CommandBarButton, ByRef cancel As Boolean)
-        _selectedSearchEntity = SearchEntity.Request
+        _selectedSearchEntity = SearchEntity.Requests
         _searchEntityButton.Picture = ctrl.Picture
         _searchEntityButton.Mask = ctrl.Mask
     End Sub
 
     Private Sub SearchProjectClick(ctrl As CommandBarButton, ByRef cancel As Boolean)
-        _selectedSearchEntity = SearchEntity.Project
+        _selectedSearchEntity = SearchEntity.Projects
         _searchEntityButton.Picture = ctrl.Picture
         _searchEntityButton.Mask = ctrl.Mask
     End Sub
 
     Private Sub SearchAccountClick(ctrl As CommandBarButton, ByRef cancel As Boolean)
-        _selectedSearchEntity = SearchEntity.Account
+        _selectedSearchEntity = SearchEntity.Accounts
         _searchEntityButton.Picture = ctrl.Picture
         _searchEntityButton.Mask = ctrl.Mask
     End Sub
 
     Private Sub SearchInvoiceClick(ctrl As CommandBarButton, ByRef cancel As Boolean)
-        _selectedSearchEntity = SearchEntity.FinTransaction
+        _selectedSearchEntity = SearchEntity.Invoices
         _searchEntityButton.Picture = ctrl.Picture
         _searchEntityButton.Mask = ctrl.Mask
     End Sub
 
     Private Sub SearchAssetClick(ctrl As CommandBarButton, ByRef cancel As Boolean)
-        _selectedSearchEntity = SearchEntity.Asset
+        _selectedSearchEntity = SearchEntity.Assets
         _searchEntityButton.Picture = ctrl.Picture
         _searchEntityButton.Mask = ctrl.Mask
     End Sub
 
     Private Sub SearchOpportunityClick(ctrl As CommandBarButton, ByRef cancel As Boolean)
-        _selectedSearchEntity = SearchEntity.Opportunity
+        _selectedSearchEntity = SearchEntity.Opportunities
         _searchEntityButton.Picture = ctrl.Picture
         _searchEntityButton.Mask = ctrl.Mask
     End Sub
 
     Private Sub SearchQuotationClick(ctrl As CommandBarButton, ByRef cancel As Boolean)
-        _selectedSearchEntity = SearchEntity.Quotation
+        _selectedSearchEntity = SearchEntity.Quotations
         _searchEntityButton.Picture = ctrl.Picture
         _searchEntityButton.Mask = ctrl.Mask
     End Sub
 
 #Region "Search Control Ribbon"
     Public Sub SearchResourceRibbonClick(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        _selectedSearchEntity = SearchEntity.HrmResource
+        _selectedSearchEntity = SearchEntity.Resources
         ' The ribbon dropdown shows the chosen entity by copying the label of the clicked
         ' ribbon button, so both labels must stay in step.
         _searchTypeRibbon.Label = _searchResourceRibbon.Label
     End Sub
 
     Public Sub SearchAccountsRibbonClick(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        _selectedSearchEntity = SearchEntity.Account
+        _selectedSearchEntity = SearchEntity.Accounts
         _searchTypeRibbon.Label = _searchAccountsRibbon.Label
     End Sub
 
     Public Sub SearchItemsRibbonClick(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        _selectedSearchEntity = SearchEntity.Item
+        _selectedSearchEntity = SearchEntity.Items
         _searchTypeRibbon.Label = _searchItemsRibbon.Label
     End Sub
 
     Public Sub SearchDocumentsRibbonClick(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        _selectedSearchEntity = SearchEntity.Document
+        _selectedSearchEntity = SearchEntity.Documents
         _searchTypeRibbon.Label = _searchDocumentsRibbon.Label
     End Sub
 
     Public Sub SearchProjectsRibbonClick(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        _selectedSearchEntity = SearchEntity.Project
+        _selectedSearchEntity = SearchEntity.Projects
         _searchTypeRibbon.Label = _searchProjectsRibbon.Label
     End Sub
 
     Public Sub SearchRequestsRibbonClick(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        _selectedSearchEntity = SearchEntity.Request
+        _selectedSearchEntity = SearchEntity.Requests
         _searchTypeRibbon.Label = _searchRequestsRibbon.Label
     End Sub
 
     Public Sub SearchAssetsRibbonClick(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        _selectedSearchEntity = SearchEntity.Asset
+        _selectedSearchEntity = SearchEntity.Assets
         _searchTypeRibbon.Label = _searchAssetsRibbon.Label
     End Sub
 
     Public Sub SearchInvoicesRibbonClick(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        _selectedSearchEntity = SearchEntity.FinTransaction
+        _selectedSearchEntity = SearchEntity.Invoices
         _searchTypeRibbon.Label = _searchInvoicesRibbon.Label
     End Sub
 
     Public Sub SearchOpportunitiesRibbonClick(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        _selectedSearchEntity = SearchEntity.Opportunity
+        _selectedSearchEntity = SearchEntity.Opportunities
         _searchTypeRibbon.Label = _searchOpportunitiesRibbon.Label
     End Sub
 
     Public Sub SearchQuotationsRibbonClick(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        _selectedSearchEntity = SearchEntity.Quotation
+        _selectedSearchEntity = SearchEntity.Quotations
         _searchTypeRibbon.Label = _searchQuotationsRibbon.Label
     End Sub
 
@@ -282,7 +282,7 @@ Partial Public NotInheritable Class CalvetroAddIn
         ' further clicks do nothing until something else resets _isLaunched.
         If Not _isLaunched Then
             _isLaunched = True
-            Controller.LaunchPreference(GetType(OutlookUIHelper), OfficeApplication.Outlook, PreferenceTab.Email)
+            Controller.LaunchPreference(GetType(OutlookUIHelper), OfficeApplication.MSOutlook, PreferenceTab.OfficeAddIn)
             ' The timer is switched on only after LaunchPreference returns, never on a click
             ' ignored by the guard.
             DelayedActionTimer.Enabled = True
@@ -438,7 +438,7 @@ Partial Public NotInheritable Class CalvetroAddIn
         _loginMenuButton.Enabled = False
 
         ' Log in
-        OfficeCore.DoLogIn(LoginMode.LoginCachedCredentials)
+        OfficeCore.DoLogIn(LoginMode.LoginInSilent)
 
         ' ThreadComplete is raised only after DoLogIn returns, so its handlers run once the
         ' login attempt has finished.

@@ -150,19 +150,19 @@ Partial Public NotInheritable Class CalvetroAddIn
 
       ' Documents is the default when no last-used type is stored. The stored type only applies if
       ' its dropdown item was filled with a label in this refresh.
-      _selectedSearchEntity = OfficeCore.Setting.MSOutlook.LastUsedSearchEntity(SearchEntity.Document)
+      _selectedSearchEntity = OfficeCore.Setting.MSOutlook.LastUsedSearchEntity(SearchEntity.Documents)
       Dim ddi As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = GetSearchEntityRibbonDDI(_selectedSearchEntity)
       If ddi IsNot Nothing AndAlso Not String.IsNullOrEmpty(ddi.Label) Then
         _searchTypeRibbon.Label = ddi.Label
       Else
 
         ' If the stored type had no usable item, Documents is tried next.
-        If _selectedSearchEntity <> SearchEntity.Document Then
-          ddi = GetSearchEntityRibbonDDI(SearchEntity.Document)
+        If _selectedSearchEntity <> SearchEntity.Documents Then
+          ddi = GetSearchEntityRibbonDDI(SearchEntity.Documents)
         End If
 
         If ddi IsNot Nothing AndAlso Not String.IsNullOrEmpty(ddi.Label) Then
-          _selectedSearchEntity = SearchEntity.Document
+          _selectedSearchEntity = SearchEntity.Documents
           _searchTypeRibbon.Label = ddi.Label
         Else
           ' The last fallback is the first configured type, skipping a leading Quotations entry.
@@ -179,20 +179,20 @@ Partial Public NotInheritable Class CalvetroAddIn
             ' There is no case 6: Documents was already tried above.
             Select Case arrSearch(ind)
               Case 1
-                ddi = GetSearchEntityRibbonDDI(SearchEntity.Resource)
-                _selectedSearchEntity = SearchEntity.Resource
+                ddi = GetSearchEntityRibbonDDI(SearchEntity.Resources)
+                _selectedSearchEntity = SearchEntity.Resources
               Case 2
-                ddi = GetSearchEntityRibbonDDI(SearchEntity.Account)
-                _selectedSearchEntity = SearchEntity.Account
+                ddi = GetSearchEntityRibbonDDI(SearchEntity.Accounts)
+                _selectedSearchEntity = SearchEntity.Accounts
               Case 3
-                ddi = GetSearchEntityRibbonDDI(SearchEntity.Request)
-                _selectedSearchEntity = SearchEntity.Request
+                ddi = GetSearchEntityRibbonDDI(SearchEntity.Requests)
+                _selectedSearchEntity = SearchEntity.Requests
               Case 4
-                ddi = GetSearchEntityRibbonDDI(SearchEntity.Item)
-                _selectedSearchEntity = SearchEntity.Item
+                ddi = GetSearchEntityRibbonDDI(SearchEntity.Items)
+                _selectedSearchEntity = SearchEntity.Items
               Case 5
-                ddi = GetSearchEntityRibbonDDI(SearchEntity.Project)
-                _selectedSearchEntity = SearchEntity.Project
+                ddi = GetSearchEntityRibbonDDI(SearchEntity.Projects)
+                _selectedSearchEntity = SearchEntity.Projects
               Case 7
                 ddi = GetSearchEntityRibbonDDI(SearchEntity.Assets)
                 _selectedSearchEntity = SearchEntity.Assets
@@ -203,8 +203,8 @@ Partial Public NotInheritable Class CalvetroAddIn
                 ddi = GetSearchEntityRibbonDDI(SearchEntity.Opportunities)
                 _selectedSearchEntity = SearchEntity.Opportunities
               Case 10
-                ddi = GetSearchEntityRibbonDDI(SearchEntity.Quotation)
-                _selectedSearchEntity = SearchEntity.Quotation
+                ddi = GetSearchEntityRibbonDDI(SearchEntity.Quotations)
+                _selectedSearchEntity = SearchEntity.Quotations
             End Select
 
             _searchTypeRibbon.Label = ddi.Label
@@ -255,7 +255,7 @@ Partial Public NotInheritable Class CalvetroAddIn
   End Sub
 
   Public Sub PreferencesMenuClick(ByVal ctrl As Microsoft.Office.Core.CommandBarButton, ByRef cancel As Boolean)
-    Controller.LaunchPreference(GetType(OutlookUIHelper), OfficeApplication.msoutlook, PreferenceTab.Settings)
+    Controller.LaunchPreference(GetType(OutlookUIHelper), OfficeApplication.msoutlook, PreferenceTab.Menu)
   End Sub
 
   Public Sub PreferencesSaveOptionsClick()

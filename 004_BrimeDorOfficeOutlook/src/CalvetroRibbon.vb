@@ -32,7 +32,7 @@ Partial Public Class CalvetroRibbon
             ' before the load so the load reads the updated data.
             If Not Globals.CalvetroAddin._isSettingsLoaded Then
                 OfficeCore.UpdateRoamingLocal()
-                OfficeCore.Setting.Load(GetUserSettingsFrom.GSFAllAvailable, True)
+                OfficeCore.Setting.Load(GetUserSettingsFrom.Smart, True)
                 ' This is set only after Load returns. If Load throws, the flag stays False and
                 ' the next window tries again.
                 Globals.CalvetroAddin._isSettingsLoaded = True
@@ -536,7 +536,7 @@ Partial Public Class CalvetroRibbon
 
         ' ESP users get no report entries. The gallery keeps its designer state, but its reference
         ' is still stored on the add-in.
-        If OfficeCore.Resource.UserLicenseType = Office.Personalization.UserLicenseType.ESP Then
+        If OfficeCore.Resource.UserLicenseType = Office.Personalization.UserLicenseType.EmployeeSelfService Then
             'Reports ribbonbuttons not supported for ESP
             Globals.CalvetroAddin._reportRibbon = GALNENIXReportsRibbon
             Exit Sub
@@ -670,12 +670,12 @@ Partial Public Class CalvetroRibbon
         ' Clicking the main part of the split button does the same quiet save as its Save item.
         ' Type.GetType resolves the type from its name, and passes Nothing if the name does not
         ' resolve.
-        Controller.SaveDocument(Type.GetType(OutlookUIHelper.GetTypeName), SaveMethod.Quiet, True)
+        Controller.SaveDocument(Type.GetType(OutlookUIHelper.GetTypeName), SaveMethod.QuickSave, True)
     End Sub
 
     Private Sub MailQuickSaveRibbonButton_Click(ByVal sender As Object, ByVal e As RibbonControlEventArgs) _
          Handles MailQuickSaveRibbonButton.Click
-        Controller.SaveDocument(Type.GetType(OutlookUIHelper.GetTypeName), SaveMethod.Quiet, True)
+        Controller.SaveDocument(Type.GetType(OutlookUIHelper.GetTypeName), SaveMethod.QuickSave, True)
     End Sub
 
     Private Sub MailSaveAsRibbonButton_Click(ByVal sender As Object, ByVal e As RibbonControlEventArgs) _

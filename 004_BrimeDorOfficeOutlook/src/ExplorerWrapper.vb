@@ -151,7 +151,7 @@ Partial Friend Class ExplorerWrapper
             ' In a table view, the column labelled with the Saved custom property name is
             ' relabelled, formatted and centred. The view is saved on every selection change that
             ' finds it.
-            Dim atts() As Object = CustomPropertiesHelper.ReadCustomPropertyAttributes(DocumentCustomProperties.Saved)
+            Dim atts() As Object = CustomPropertiesHelper.ReadCustomPropertyAttributes(DocumentCustomProperties.SavedToSynergy)
             If Not atts Is Nothing AndAlso atts.Count > 0 AndAlso TypeOf atts(0) Is CustomPropertyAttribute Then
                 targetColumnName = atts(0).CustomPropertyName
                 Dim currView As Microsoft.Office.Interop.Outlook.View = Globals.CalvetroAddin.Application.ActiveExplorer().CurrentView

@@ -21,7 +21,7 @@ Public Class OutlookUIHelper
 
     Public Sub New()
         MyBase.New()
-        _officeApplicationType = OfficeApplicationType.Outlook
+        _officeApplicationType = OfficeApplicationType.OutlookMail
 
         Try
             GetActiveItem()

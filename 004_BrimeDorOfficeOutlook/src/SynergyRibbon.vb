@@ -100,7 +100,7 @@ Public Class SynergyRibbon
     ''' </summary>
     Public Sub Ribbon_Load(ByVal ribbonUI As Microsoft.Office.Core.IRibbonUI)
         ribbon = ribbonUI
-        Globals.CalvetroAddin._selectedSearchEntity = OfficeCore.Setting.MSOutlook.LastUsedSearchEntity(SearchEntity.MSOutlook_Documents)
+        Globals.CalvetroAddin._selectedSearchEntity = OfficeCore.Setting.MSOutlook.LastUsedSearchEntity(SearchEntity.Documents)
         saveatsend_isDirty = False
     End Sub
 
@@ -112,7 +112,7 @@ Public Class SynergyRibbon
     ''' <param name="control"></param>
     ''' <remarks></remarks>
     Public Sub MailSaveRibbonSplitButton_btn_Click(ByVal control As IRibbonControl)
-        DocumentController.Current.SaveDocument(Type.GetType(OutlookUIHelper.GetTypeName()), SaveMethod.Save, True)
+        DocumentController.Current.SaveDocument(Type.GetType(OutlookUIHelper.GetTypeName()), SaveMethod.QuickSave, True)
     End Sub
 
     ''' <summary>
@@ -785,35 +785,35 @@ Public Class SynergyRibbon
     Public Sub GALNENIXSearchTypeRibbon_Click(ByVal control As IRibbonControl, ByVal selectedId As String, ByVal selectedIndex As Integer)
         Select Case allSearchPreferences(selectedIndex)
             Case "1"
-                selectedSearchEntity = SearchEntity.MSOutlook_People
-                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.MSOutlook_People
+                selectedSearchEntity = SearchEntity.Resources
+                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.Resources
             Case "2"
-                selectedSearchEntity = SearchEntity.MSOutlook_Accounts
-                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.MSOutlook_Accounts
+                selectedSearchEntity = SearchEntity.Accounts
+                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.Accounts
             Case "3"
-                selectedSearchEntity = SearchEntity.MSOutlook_Requests
-                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.MSOutlook_Requests
+                selectedSearchEntity = SearchEntity.Requests
+                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.Requests
             Case "4"
-                selectedSearchEntity = SearchEntity.MSOutlook_Items
-                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.MSOutlook_Items
+                selectedSearchEntity = SearchEntity.Items
+                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.Items
             Case "5"
-                selectedSearchEntity = SearchEntity.MSOutlook_Projects
-                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.MSOutlook_Projects
+                selectedSearchEntity = SearchEntity.Projects
+                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.Projects
             Case "6"
-                selectedSearchEntity = SearchEntity.MSOutlook_Documents
-                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.MSOutlook_Documents
+                selectedSearchEntity = SearchEntity.Documents
+                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.Documents
             Case "7"
-                selectedSearchEntity = SearchEntity.MSOutlook_Assets
-                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.MSOutlook_Assets
+                selectedSearchEntity = SearchEntity.Assets
+                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.Assets
             Case "8"
-                selectedSearchEntity = SearchEntity.MSOutlook_Invoices
-                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.MSOutlook_Invoices
+                selectedSearchEntity = SearchEntity.Invoices
+                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.Invoices
             Case "9"
-                selectedSearchEntity = SearchEntity.MSOutlook_Opportunities
-                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.MSOutlook_Opportunities
+                selectedSearchEntity = SearchEntity.Opportunities
+                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.Opportunities
             Case "10"
-                selectedSearchEntity = SearchEntity.MSOutlook_Quotations
-                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.MSOutlook_Quotations
+                selectedSearchEntity = SearchEntity.Quotations
+                Globals.CalvetroAddin._selectedSearchEntity = SearchEntity.Quotations
         End Select
 
         ' Invalidating makes Office call GetLabel again, so the split button shows the new entity.
@@ -830,7 +830,7 @@ Public Class SynergyRibbon
         Globals.CalvetroAddin.GetSynergySearchTextRibbon(searchBoxText)
 
         OfficeCore.Setting.MSOutlook.LastUsedSearchEntity( _
-               SearchEntity.MSOutlook_Documents) = Globals.CalvetroAddin._selectedSearchEntity
+               SearchEntity.Documents) = Globals.CalvetroAddin._selectedSearchEntity
 
         ' Re-queries GetText so the box shows the typed text instead of the placeholder.
         ribbon.InvalidateControl("GALNENIXSearchBox")
@@ -843,7 +843,7 @@ Public Class SynergyRibbon
         Globals.CalvetroAddin.GetSynergySearchTextRibbon(searchBoxText)
 
         OfficeCore.Setting.MSOutlook.LastUsedSearchEntity( _
-               SearchEntity.MSOutlook_Documents) = Globals.CalvetroAddin._selectedSearchEntity
+               SearchEntity.Documents) = Globals.CalvetroAddin._selectedSearchEntity
     End Sub
 
     Public Sub GALNENIXMailSaveRibbon_btn_Click(ByVal control As IRibbonControl)
@@ -1452,25 +1452,25 @@ Public Class SynergyRibbon
     Private Function GetSelectedSearchEntityLabel() As String
 
         Select Case Globals.CalvetroAddin._selectedSearchEntity
-            Case SearchEntity.MSOutlook_People
+            Case SearchEntity.Resources
                 Return OfficeCore.Term.String(13, "People")
-            Case SearchEntity.MSOutlook_Accounts
+            Case SearchEntity.Accounts
                 Return OfficeCore.Term.String(9, "Accounts")
-            Case SearchEntity.MSOutlook_Requests
+            Case SearchEntity.Requests
                 Return OfficeCore.Term.String(17, "Requests")
-            Case SearchEntity.MSOutlook_Items
+            Case SearchEntity.Items
                 Return OfficeCore.Term.String(9889, "Items")
-            Case SearchEntity.MSOutlook_Projects
+            Case SearchEntity.Projects
                 Return OfficeCore.Term.String(8671, "Projects")
-            Case SearchEntity.MSOutlook_Documents
+            Case SearchEntity.Documents
                 Return OfficeCore.Term.String(8550, "Documents")
-            Case SearchEntity.MSOutlook_Assets
+            Case SearchEntity.Assets
                 Return OfficeCore.Term.String(2264, "Assets")
-            Case SearchEntity.MSOutlook_Invoices
+            Case SearchEntity.Invoices
                 Return OfficeCore.Term.String(8699, "Invoices")
-            Case SearchEntity.MSOutlook_Opportunities
+            Case SearchEntity.Opportunities
                 Return OfficeCore.Term.String(34680, "Opportunities")
-            Case SearchEntity.MSOutlook_Quotations
+            Case SearchEntity.Quotations
                 Return OfficeCore.Term.String(3818, "Quotations")
             Case Else
                 ' LastUsedSearchEntityLabel also overwrites the add-in's selected entity with the
@@ -1500,28 +1500,28 @@ Public Class SynergyRibbon
     ''' </summary>
     Private Function LastUsedSearchEntityLabel() As String
 
-        Globals.CalvetroAddin._selectedSearchEntity = OfficeCore.Setting.MSOutlook.LastUsedSearchEntity(SearchEntity.MSOutlook_Documents)
+        Globals.CalvetroAddin._selectedSearchEntity = OfficeCore.Setting.MSOutlook.LastUsedSearchEntity(SearchEntity.Documents)
 
         Select Case Globals.CalvetroAddin._selectedSearchEntity
-            Case SearchEntity.MSOutlook_People
+            Case SearchEntity.Resources
                 Return OfficeCore.Term.String(13, "People")
-            Case SearchEntity.MSOutlook_Accounts
+            Case SearchEntity.Accounts
                 Return OfficeCore.Term.String(9, "Accounts")
-            Case SearchEntity.MSOutlook_Requests
+            Case SearchEntity.Requests
                 Return OfficeCore.Term.String(17, "Requests")
-            Case SearchEntity.MSOutlook_Items
+            Case SearchEntity.Items
                 Return OfficeCore.Term.String(9889, "Items")
-            Case SearchEntity.MSOutlook_Projects
+            Case SearchEntity.Projects
                 Return OfficeCore.Term.String(8671, "Projects")
-            Case SearchEntity.MSOutlook_Documents
+            Case SearchEntity.Documents
                 Return OfficeCore.Term.String(8550, "Documents")
-            Case SearchEntity.MSOutlook_Assets
+            Case SearchEntity.Assets
                 Return OfficeCore.Term.String(2264, "Assets")
-            Case SearchEntity.MSOutlook_Invoices
+            Case SearchEntity.Invoices
                 Return OfficeCore.Term.String(8699, "Invoices")
-            Case SearchEntity.MSOutlook_Opportunities
+            Case SearchEntity.Opportunities
                 Return OfficeCore.Term.String(34680, "Opportunities")
-            Case SearchEntity.MSOutlook_Quotations
+            Case SearchEntity.Quotations
                 Return OfficeCore.Term.String(3818, "Quotations")
             Case Else
                 Return Nothing

@@ -14,7 +14,7 @@ Public Partial Class SynergyWebAddress
         ' Invalid input keeps the dialog open and selects the text for retyping. Nothing is
         ' written to the settings file.
         If Not ValidURL() Then
-            OfficeUIHelper.ShowMessage(OfficeCore.Term.String(40185, "Invalid web address."), OfficeUIHelper.MessageType.Exclamation, False)
+            OfficeUIHelper.ShowMessage(OfficeCore.Term.String(40185, "Invalid web address."), OfficeUIHelper.MessageType.Information, False)
             Me.txtSynergyUrl.SelectAll()
             Me.txtSynergyUrl.Focus()
         ElseIf StoreWebaddress() Then
@@ -68,7 +68,7 @@ Public Partial Class SynergyWebAddress
 			'Save the file back to disk
 			outlookSettings.Save(fileName)
 		Catch ex As Exception
-			OfficeUIHelper.ShowMessage(OfficeCore.Term.String(40186, "Error occured while trying to save the web address."), OfficeUIHelper.MessageType.Exclamation, False)
+			OfficeUIHelper.ShowMessage(OfficeCore.Term.String(40186, "Error occured while trying to save the web address."), OfficeUIHelper.MessageType.Information, False)
 			Return False
 		End Try
 		Return True
