@@ -80,6 +80,11 @@ Public Module StandIns
         doc.Save(Path.Combine(ClientDataFolder, "BrimeDor.Office.Settings.xml"))
     End Sub
 
+    ''' <summary>Clicks the button of the shown form.</summary>
+    Public Sub Click(ByVal form As Control, ByVal button As String)
+        DirectCast(form.Controls.Find(button, True).Single(), Button).PerformClick()
+    End Sub
+
     ''' <summary>
     ''' Runs action; every dialog that it shows, other than keepOpen, is recorded by caption (and
     ''' a message box's text after a colon) and answered with answer.

@@ -13,11 +13,6 @@ Public Class TaskPaneTests
         Return New PowerPointUIHelper().GetCalvetroTaskPaneManager()
     End Function
 
-    ''' <summary>Clicks the button of the shown form.</summary>
-    Private Shared Sub Click(ByVal form As Control, ByVal button As String)
-        DirectCast(form.Controls.Find(button, True).Single(), Button).PerformClick()
-    End Sub
-
     <Fact>
     Public Sub NavigatesToAPlugInByLongNameAndBack()
         Dim manager As CalvetroTaskPaneManager = Pane()

@@ -27,7 +27,7 @@ Public Class WordTests
                                    Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
                                    If shown IsNot Nothing AndAlso shown Is loading AndAlso Not pressed Then
                                        pressed = True
-                                       DirectCast(shown.Controls.Find(button, True).Single(), Button).PerformClick()
+                                       Click(shown, button)
                                    End If
                                    loading = shown
                                End Sub
@@ -121,7 +121,7 @@ Public Class WordTests
         Started.Value.Callback("WordRequestRibbonButton_Click", "WordRequestRibbonButton")
         Dim request As BrimeDor.Office.Word.RequestForm = Application.OpenForms.OfType(Of BrimeDor.Office.Word.RequestForm)().Single()
         request.Controls.Find("txtDescription", True).Single().Text = "New laptop"
-        Press(Of BrimeDor.Office.Word.UrlForm)(Sub() DirectCast(request.Controls.Find("btnCreate", True).Single(), Button).PerformClick(), "cmdLink")
+        Press(Of BrimeDor.Office.Word.UrlForm)(Sub() Click(request, "btnCreate"), "cmdLink")
 
         Dim link As WordInterop.Hyperlink = letter.Hyperlinks.Cast(Of WordInterop.Hyperlink)().Single()
         Assert.Equal("Request: New laptop", link.TextToDisplay)
