@@ -618,6 +618,12 @@ Namespace OfficeModel.DocumentModel
             End If
         End Sub
 
+        ''' <summary>Tells the user that the active document is no mail merge document.</summary>
+        Private Shared Sub ShowNotMailMergeDocument()
+            OfficeUIHelper.ShowMessage(OfficeCore.Term.String(7226, "Document") + ": " + OfficeCore.Term.String(10822, "Not") + " " + OfficeCore.Term.String(204, "Mail merge") + " " + OfficeCore.Term.String(7226, "Document"),
+                                       OfficeUIHelper.MessageType.Error)
+        End Sub
+
         ''' <summary>
         ''' Lets the user search the accounts (CRM) or employees (HRM) of the server, or pick a
         ''' template, and attaches the records found to the active document as its data source: a
@@ -632,8 +638,7 @@ Namespace OfficeModel.DocumentModel
             End If
 
             If Not MailMergeHasInvalidTags(uiHelper, mailMergeGroup) Then
-                OfficeUIHelper.ShowMessage(OfficeCore.Term.String(7226, "Document") + ": " + OfficeCore.Term.String(10822, "Not") + " " + OfficeCore.Term.String(204, "Mail merge") + " " + OfficeCore.Term.String(7226, "Document"),
-                                           OfficeUIHelper.MessageType.Error)
+                ShowNotMailMergeDocument()
                 Return
             End If
 
@@ -700,8 +705,7 @@ Namespace OfficeModel.DocumentModel
                     ' A document with no attached data source has an empty DataSource.Name and is
                     ' refused the same way as one with no server merge fields.
                     If Not MailMergeHasValidTags(uiHelper) OrElse uiHelper.GetActiveItem.MailMerge.DataSource.Name.Length = 0 Then
-                        OfficeUIHelper.ShowMessage(OfficeCore.Term.String(7226, "Document") + ": " + OfficeCore.Term.String(10822, "Not") + " " + OfficeCore.Term.String(204, "Mail merge") + " " + OfficeCore.Term.String(7226, "Document"),
-                                                   OfficeUIHelper.MessageType.Error)
+                        ShowNotMailMergeDocument()
                         Return False
                     End If
 
