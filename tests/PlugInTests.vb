@@ -6,6 +6,7 @@ Imports BrimeDor.Office
 Imports BrimeDor.Office.Controls
 Imports BrimeDor.Office.PlugIns
 Imports Microsoft.Office.Interop
+Imports OutlookInterop = Microsoft.Office.Interop.Outlook
 Imports WordInterop = Microsoft.Office.Interop.Word
 
 ''' <summary>007: the task-pane plug-ins, against the server and Office stand-ins.</summary>
@@ -31,13 +32,13 @@ Public Class PlugInTests
     <Fact>
     Public Sub DownloadedContactsLandInOutlooksContactsOnce()
         CoreTests.SignIn()
-        Dim mailbox As New Outlook.Application()
+        Dim mailbox As New OutlookInterop.Application()
         Dim plugIn = Started(Of ContactPerson)(New OutlookWrapper(mailbox), "Action", "DownloadContacts")
         Dim find = Function(name As String) plugIn.Controls.Find(name, True).Single()
         DirectCast(find("optMyContacts"), RadioButton).Checked = True
         For run As Integer = 1 To 2
             AnswerDialogs(Sub() DirectCast(find("btnOk"), Button).PerformClick(), DialogResult.OK)
-            Dim contacts = mailbox.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderContacts).Items.Cast(Of Outlook.ContactItem)().ToList()
+            Dim contacts = mailbox.GetNamespace("MAPI").GetDefaultFolder(OutlookInterop.OlDefaultFolders.olFolderContacts).Items.Cast(Of OutlookInterop.ContactItem)().ToList()
             Assert.Equal({"Karel Bakker", "Maria Vos"}, contacts.Select(Function(c) c.FullName).OrderBy(Function(n) n))
             Dim maria = contacts.Single(Function(c) c.LastName = "Vos")
             Assert.Equal("maria.vos@acme.example", maria.Email1Address)

@@ -3,7 +3,7 @@ Imports BrimeDor.Office.PlugInModel
 Imports WordInterop = Microsoft.Office.Interop.Word
 Imports ExcelInterop = Microsoft.Office.Interop.Excel
 Imports PowerPointInterop = Microsoft.Office.Interop.PowerPoint
-Imports Outlook = Microsoft.Office.Interop.Outlook
+Imports OutlookInterop = Microsoft.Office.Interop.Outlook
 
 ''' <summary>005: the Office wrappers over each application, and the plug-in manager.</summary>
 Public Class WrapperTests
@@ -58,11 +58,11 @@ Public Class WrapperTests
 
     <Fact>
     Public Sub OutlookWrapperFollowsTheOpenMail()
-        Dim mailApplication As New Outlook.Application()
+        Dim mailApplication As New OutlookInterop.Application()
         Dim wrapper As New OutlookWrapper(mailApplication)
         Assert.Equal({False, False, False, True}, Kinds(wrapper))
         Assert.False(wrapper.HasActiveDocument)
-        Dim mail As Outlook.MailItem = mailApplication.CreateItem(Outlook.OlItemType.olMailItem)
+        Dim mail As OutlookInterop.MailItem = mailApplication.CreateItem(OutlookInterop.OlItemType.olMailItem)
         mail.Subject = "Quotation"
         mail.Display(False)
         AssertSavedOnlyAfterSave(wrapper, "Quotation", Sub() mail.Save(), "Quotation")

@@ -130,6 +130,19 @@ Partial Public Class AgendaManagement
     End Enum
 #End Region
 
+#Region "Constructor"
+
+    ''' <summary>The appointment pane of the inspector: account, contact and project, kept on the appointment's user properties.</summary>
+    Public Sub New(ByVal inspector As Microsoft.Office.Interop.Outlook.Inspector)
+        InitializeComponent()
+        Me.inspector = inspector
+        appointmentItem = CType(inspector.CurrentItem, Microsoft.Office.Interop.Outlook.AppointmentItem)
+        CreateUserProperties()
+        SetFields()
+    End Sub
+
+#End Region
+
 #Region "Account BrowserField"
 
     ''' <summary>

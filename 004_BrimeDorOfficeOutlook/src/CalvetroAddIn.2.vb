@@ -282,7 +282,7 @@ Partial Public NotInheritable Class CalvetroAddIn
         ' further clicks do nothing until something else resets _isLaunched.
         If Not _isLaunched Then
             _isLaunched = True
-            Controller.LaunchPreference(GetType(OutlookUIHelper), OfficeApplication.MSOutlook, PreferenceTab.OfficeAddIn)
+            Controller.LaunchPreference(GetType(OutlookUIHelper), OfficeModel.GenericModel.OfficeApplication.MSOutlook, PreferenceTab.OfficeAddIn)
             ' The timer is switched on only after LaunchPreference returns, never on a click
             ' ignored by the guard.
             DelayedActionTimer.Enabled = True

@@ -28,7 +28,7 @@ Partial Public NotInheritable Class CalvetroAddIn
         ' On reset the preference is looked up with False whatever visible is, while the
         ' buttons still get both visible and reset. Example: visible True with reset True
         ' looks up with False, yet the popup is still shown and the buttons rendered.
-        Dim aryNormalPref() As String = GetMyWorkNormalPreference(IIf(reset, False, visible))
+        Dim aryNormalPref() As String = GetPreference(IIf(reset, False, visible))
         Dim aryLowerPref() As String = GetLowerPreference(IIf(reset, False, visible))
         Dim cnt As Integer
 
@@ -134,7 +134,7 @@ Partial Public NotInheritable Class CalvetroAddIn
         ' The report popup needs a non-Basic licence as well as the caller's flag. Example: a
         ' Basic licence with visible True gives isVisible False, so the preference lookup gets
         ' False, the popup is hidden and RenderReportMenuButtons is skipped.
-        Dim isVisible As Boolean = (Not OfficeCore.Resource.UserLicenseType = UserLicenseType.Basic) AndAlso visible
+        Dim isVisible As Boolean = (Not OfficeCore.Resource.UserLicenseType = UserLicenseType.EmployeeSelfService) AndAlso visible
         Dim aryPref() As String = GetMenuModulesPreference(IIf(reset, False, isVisible))
 
         If Not aryPref Is Nothing Then

@@ -242,11 +242,11 @@ Partial Public NotInheritable Class CalvetroAddIn
 
         ' This is the slot count for this menu. It is used both for padding and as the trimming
         ' bound below.
-        Dim reqItercount As Integer = 9
+        Dim reqItercount As Integer = 10
         Dim previousItemCount As Integer = Me._menuCreateRibbon.Items.Count
         For i As Integer = previousItemCount To reqItercount - 1
             ' Pads the collection up to reqItercount blank items, so the slots can be written by
-            ' index. A previously trimmed menu of 3 items gains 6.
+            ' index. A previously trimmed menu of 3 items gains 7.
             Me._menuCreateRibbon.Items.Add(Globals.Factory.GetRibbonFactory().CreateRibbonDropDownItem())
         Next
 
@@ -330,8 +330,8 @@ Partial Public NotInheritable Class CalvetroAddIn
                 End If
             Next
 
-            ' Trims trailing unused slots. For example, with 9 slots and 4 filled entries, index 4
-            ' is removed 5 times, leaving 4 items.
+            ' Trims trailing unused slots. For example, with 10 slots and 4 filled entries, index 4
+            ' is removed 6 times, leaving 4 items.
             If arrcounter < reqItercount Then
                 For i As Integer = arrcounter To reqItercount - 1
                     Me._menuCreateRibbon.Items.RemoveAt(arrcounter)

@@ -112,9 +112,9 @@ Partial Public Class CalvetroRibbon
                     ' hidden state set in the designer.
                     Select Case True
                         Case TypeOf item Is Microsoft.Office.Interop.Outlook.MailItem
-                            SetRibbonControlsVisibleProperties(Me, True, "Mail", Nothing)
-                            SetRibbonControlsVisibleProperties(Me, True, "NewMail", Nothing)
-                            SetRibbonControlsVisibleProperties(Me, True, "HomeMail", Nothing)
+                            Tools.SetRibbonControlsVisibleProperties(Me, True, "Mail", Nothing)
+                            Tools.SetRibbonControlsVisibleProperties(Me, True, "NewMail", Nothing)
+                            Tools.SetRibbonControlsVisibleProperties(Me, True, "HomeMail", Nothing)
                             OutlookUIHelper.EnabledRibbonButtonRules(wrappedInspector.Inspector)
 
                     End Select
@@ -226,7 +226,7 @@ Partial Public Class CalvetroRibbon
         ' no matching case are skipped and use no slot. The recognised codes in both arrays
         ' together must not exceed the slots available (23 from the designer), or Items.Item(j)
         ' throws.
-        Dim lowerPreferences() As String = Globals.CalvetroAddin(True)
+        Dim lowerPreferences() As String = Globals.CalvetroAddin.GetPreference(True)
         Dim upperPreferences() As String = Globals.CalvetroAddin.GetLowerPreference(True)
         Dim j As Integer
         Dim itemsCount As Integer

@@ -222,4 +222,21 @@ Partial Friend Class ExplorerWrapper
 	Private Sub ExplorerWrapper_BeforeItemCopy(ByRef Cancel As Boolean)
 	End Sub
 
+	''' <summary>Joins the explorer's events that the wrapper handles.</summary>
+	Private Sub ConnectEvents()
+		Dim events As Microsoft.Office.Interop.Outlook.ExplorerEvents_10_Event = Explorer
+		AddHandler events.SelectionChange, AddressOf ExplorerWrapper_SelectionChange
+		AddHandler events.FolderSwitch, AddressOf ExplorerWrapper_FolderSwitch
+		AddHandler events.Activate, AddressOf ExplorerWrapper_Activate
+		AddHandler events.Close, AddressOf ExplorerWrapper_Close
+	End Sub
+
+	Private Sub DisconnectEvents()
+		Dim events As Microsoft.Office.Interop.Outlook.ExplorerEvents_10_Event = Explorer
+		RemoveHandler events.SelectionChange, AddressOf ExplorerWrapper_SelectionChange
+		RemoveHandler events.FolderSwitch, AddressOf ExplorerWrapper_FolderSwitch
+		RemoveHandler events.Activate, AddressOf ExplorerWrapper_Activate
+		RemoveHandler events.Close, AddressOf ExplorerWrapper_Close
+	End Sub
+
 End Class

@@ -25,6 +25,19 @@ Public Class FolderManager
     Public Queue As STAQueueManager(Of Microsoft.Office.Interop.Outlook.MailItem)
 
     ''' <summary>
+    ''' The queue saves each mail on its own thread; the folders of the saved list are watched from
+    ''' the start.
+    ''' </summary>
+    Private Sub New()
+        application = Globals.CalvetroAddin.Application
+        folderWrappers = New Collections.Hashtable
+        DummyUIHelper = New OutlookUIHelper(Nothing)
+        Queue = New STAQueueManager(Of Microsoft.Office.Interop.Outlook.MailItem)(1000)
+        AddHandler Queue.Process, AddressOf ProcessQueue
+        LoadSettingList()
+    End Sub
+
+    ''' <summary>
     ''' initalize
     ''' </summary>
     ''' <remarks></remarks>
@@ -46,7 +59,7 @@ Public Class FolderManager
                 Dim settings = Setting.Data(folder.EntryID).Clone
                 If IsNothing(settings.UIHelperType) Then settings.UIHelperType = uiHelper.GetType
                 Dim docCtrl = DocumentController.Current(uiHelper, settings)
-                docCtrl.SaveDocument()
+                docCtrl.SaveDocument(settings.UIHelperType, SaveMethod.QuickSave, True)
             End If
         Catch ex As LoginException
             Exit Sub
@@ -79,7 +92,7 @@ Public Class FolderManager
                 If Not IsNothing(folder) Then AttachFolderWrapper(folder)
             Next
         Catch ex As Exception
-            OfficeUIHelper.ShowMessage("Load folder settings failed." & vbCrLf & ex.Message)
+            OfficeUIHelper.ShowMessage("Load folder settings failed." & vbCrLf & ex.Message, OfficeUIHelper.MessageType.Error)
         End Try
     End Sub
 

@@ -25,6 +25,22 @@ Partial Friend Class FolderWrapper
 		End Try
 	End Sub
 
+	''' <summary>Watches the folder's items; each mail added goes into the FolderManager's queue.</summary>
+	Public Sub New(ByVal folder As Microsoft.Office.Interop.Outlook.Folder)
+		Me.folder = folder
+		items = folder.Items
+		AddHandler items.ItemAdd, AddressOf Items_ItemAdd
+	End Sub
+
+	Protected Overridable Sub Dispose(ByVal disposing As Boolean)
+		If Not Me.disposedValue AndAlso disposing Then
+			RemoveHandler items.ItemAdd, AddressOf Items_ItemAdd
+			items = Nothing
+			folder = Nothing
+		End If
+		Me.disposedValue = True
+	End Sub
+
 #Region "IDisposable Support"
 	Private disposedValue As Boolean ' To detect redundant calls
 

@@ -6,6 +6,10 @@ Partial Friend NotInheritable Class Globals
 
     Private Shared _ThisFormRegionCollection As ThisFormRegionCollection
 
+    Private Shared _ThisAddIn As CalvetroAddIn
+
+    Private Shared _ThisRibbonCollection As ThisRibbonCollection
+
     Private Sub New()
         MyBase.New()
     End Sub

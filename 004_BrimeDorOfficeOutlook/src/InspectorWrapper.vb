@@ -16,6 +16,8 @@ Partial Friend Class InspectorWrapper
 
 	Private _Inspector As Microsoft.Office.Interop.Outlook.Inspector
 	Private _MailManager As MailManager
+	Private _CalvetroTaskPaneManager As CalvetroTaskPaneManager
+	Private _OlItem As OutlookItem
 
 	Public Sub New(ByVal inspector__1 As Microsoft.Office.Interop.Outlook.Inspector)
 		_Inspector = inspector__1
@@ -233,5 +235,17 @@ Partial Friend Class InspectorWrapper
 	End Sub
 #End Region
 
+	''' <summary>Joins the inspector's events that the wrapper handles.</summary>
+	Private Sub ConnectEvents()
+		Dim events As Microsoft.Office.Interop.Outlook.InspectorEvents_10_Event = _Inspector
+		AddHandler events.Close, AddressOf InspectorWrapper_Close
+		AddHandler events.Activate, AddressOf InspectorWrapper_Activate
+	End Sub
+
+	Private Sub DisconnectEvents()
+		Dim events As Microsoft.Office.Interop.Outlook.InspectorEvents_10_Event = _Inspector
+		RemoveHandler events.Close, AddressOf InspectorWrapper_Close
+		RemoveHandler events.Activate, AddressOf InspectorWrapper_Activate
+	End Sub
 
 End Class

@@ -30,6 +30,12 @@ Public Class MailManager
 
    
 
+    ''' <summary>Holds the mail of the compose window; SaveOnSend starts as the AskUserToSaveEmail setting says.</summary>
+    Public Sub New(ByVal inspector As Inspector)
+        _mail = CType(inspector.CurrentItem, MailItem)
+        _saveOnSend = (OfficeCore.Setting.MSOutlook.EmailManagement.AskUserToSaveEmail = 1)
+    End Sub
+
 #Region " IDisposable Support "
     Private disposedValue As Boolean ' To detect redundant calls
 

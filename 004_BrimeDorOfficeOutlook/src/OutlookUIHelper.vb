@@ -18,6 +18,7 @@ Public Class OutlookUIHelper
     Private _activeItem As Object = Nothing
     Private _useSpecifiedActiveItem As Boolean = False
     Private _currentItemIndex As Integer
+    Private _dataEnumType As OutlookDocumentHelper.DataFields
 
     Public Sub New()
         MyBase.New()

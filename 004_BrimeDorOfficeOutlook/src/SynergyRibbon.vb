@@ -418,7 +418,7 @@ Public Class SynergyRibbon
 
         Select Case control.Id
             Case "GALNENIXMyWorkRibbon"
-                buttonsPreference = Globals.CalvetroAddin(True)
+                buttonsPreference = Globals.CalvetroAddin.GetPreference(True)
                 searchLinksPreference = Globals.CalvetroAddin.GetLowerPreference(True)
 
                 If buttonsPreference Is Nothing AndAlso searchLinksPreference Is Nothing Then
@@ -991,7 +991,7 @@ Public Class SynergyRibbon
     ''' refreshes both lists.
     ''' </summary>
     Private Function GALNENIXMyWorkRibbonVisible() As Boolean
-        buttonsPreference = Globals.CalvetroAddin(True)
+        buttonsPreference = Globals.CalvetroAddin.GetPreference(True)
         searchLinksPreference = Globals.CalvetroAddin.GetLowerPreference(True)
 
         If buttonsPreference Is Nothing OrElse buttonsPreference.Length <= 0 Then
@@ -1320,7 +1320,7 @@ Public Class SynergyRibbon
     End Function
 
     Private Sub CreateItemClick(ByVal index As Integer)
-        Select Case createPreferences(index)
+        Select Case allCreatePreferences(index)
             Case "1"
                 Globals.CalvetroAddin.NavigateUrlCustomFolder("/HRMResource.aspx?BCAction=0", "") 'Resource
             Case "2"

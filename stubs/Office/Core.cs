@@ -208,6 +208,132 @@ namespace Microsoft.Office.Core
     public interface CommandBarComboBox : CommandBarControl
     {
         string Text { get; set; }
+        int ListCount { get; }
+        /// <summary>The entries, from 1 as Office counts them.</summary>
+        CommandBarList List { get; }
+    }
+}
+
+namespace Microsoft.Office.Core
+{
+    /// <summary>An Outlook window's menus and tool bars: a menu bar to begin with, and the bars added.</summary>
+    public class CommandBarsClass : CommandBars
+    {
+        private readonly System.Collections.Generic.List<CommandBar> _bars = new System.Collections.Generic.List<CommandBar>();
+        public CommandBarsClass() { _bars.Add(new CommandBarClass("Menu Bar")); }
+        public CommandBar ActiveMenuBar => _bars[0];
+        public CommandBar this[object Index] => Index is int i ? _bars[i - 1] : _bars.Find(b => b.Name == (string)Index);
+        public CommandBar Add(object Name, object Position, object MenuBar, object Temporary)
+        {
+            var bar = new CommandBarClass(Name as string ?? "Custom " + _bars.Count);
+            _bars.Add(bar);
+            return bar;
+        }
+
+        /// <summary>The first control of the given type, id or tag, on any bar or in any menu.</summary>
+        public CommandBarControl FindControl(object Type, object Id, object Tag, object Visible)
+        {
+            foreach (CommandBarClass bar in _bars)
+                foreach (var control in bar.Items.All())
+                    if ((Type is MsoControlType t ? control.Type == t : true) && (Id is int id ? control.Id == id : true) && (Tag is string tag ? control.Tag == tag : true))
+                        return control;
+            return null;
+        }
+
+        public void ExecuteMso(string idMso) { }
+        public IEnumerator GetEnumerator() => _bars.GetEnumerator();
+    }
+
+    public class CommandBarClass : CommandBar
+    {
+        internal readonly CommandBarControlsClass Items = new CommandBarControlsClass();
+        internal CommandBarClass(string name) { Name = name; }
+        public string Name { get; }
+        public bool Visible { get; set; }
+        public CommandBarControls Controls => Items;
+        public void Delete() { }
+    }
+
+    public class CommandBarControlsClass : CommandBarControls
+    {
+        internal readonly System.Collections.Generic.List<CommandBarControlClass> List = new System.Collections.Generic.List<CommandBarControlClass>();
+        public int Count => List.Count;
+        public CommandBarControl this[object Index] => Index is int i ? List[i - 1] : List.Find(c => c.Caption == (string)Index);
+
+        /// <summary>A button, a menu or a combo box, as Type says; Before puts it at that position (from 1).</summary>
+        public CommandBarControl Add(object Type, object Id, object Parameter, object Before, object Temporary)
+        {
+            var type = Type is MsoControlType t ? t : MsoControlType.msoControlButton;
+            CommandBarControlClass control = type == MsoControlType.msoControlPopup ? new CommandBarPopupClass()
+                : type == MsoControlType.msoControlButton ? new CommandBarButtonClass() : (CommandBarControlClass)new CommandBarComboBoxClass();
+            control.Type = type;
+            control.Id = Id is int id ? id : 1;
+            control.Parent = this;
+            if (Before is int before) List.Insert(before - 1, control); else List.Add(control);
+            return control;
+        }
+
+        internal System.Collections.Generic.IEnumerable<CommandBarControlClass> All()
+        {
+            foreach (var control in List.ToArray())
+            {
+                yield return control;
+                if (control is CommandBarPopupClass popup)
+                    foreach (var inner in popup.Items.All()) yield return inner;
+            }
+        }
+
+        public IEnumerator GetEnumerator() => List.ToArray().GetEnumerator();
+    }
+
+    public abstract class CommandBarControlClass : CommandBarControl
+    {
+        internal MsoControlType Type;
+        internal int Id;
+        internal CommandBarControlsClass Parent;
+        public string Caption { get; set; }
+        public string Tag { get; set; }
+        public string TooltipText { get; set; }
+        public bool Visible { get; set; } = true;
+        public bool Enabled { get; set; } = true;
+        public bool BeginGroup { get; set; }
+        public void Delete(object Temporary) => Parent.List.Remove(this);
+    }
+
+    public class CommandBarButtonClass : CommandBarControlClass, CommandBarButton
+    {
+        public MsoButtonStyle Style { get; set; }
+        public int FaceId { get; set; }
+        public stdole.IPictureDisp Picture { get; set; }
+        public stdole.IPictureDisp Mask { get; set; }
+        public event _CommandBarButtonEvents_ClickEventHandler Click;
+
+        /// <summary>What Office does when the button is clicked.</summary>
+        public void Execute()
+        {
+            bool cancel = false;
+            Click?.Invoke(this, ref cancel);
+        }
+    }
+
+    public class CommandBarPopupClass : CommandBarControlClass, CommandBarPopup
+    {
+        internal readonly CommandBarControlsClass Items = new CommandBarControlsClass();
+        public CommandBarControls Controls => Items;
+    }
+
+    public class CommandBarComboBoxClass : CommandBarControlClass, CommandBarComboBox
+    {
+        public string Text { get; set; }
+        public int ListCount => List.Entries.Count;
+        public CommandBarList List { get; } = new CommandBarList();
+    }
+
+    /// <summary>A combo box's entries, read from 1.</summary>
+    public class CommandBarList
+    {
+        internal readonly System.Collections.Generic.List<string> Entries = new System.Collections.Generic.List<string>();
+        public string this[int Index] => Entries[Index - 1];
     }
 }
 

@@ -13,7 +13,7 @@ using System.Text.RegularExpressions;
 namespace Microsoft.Office.Interop.Outlook
 {
     public enum OlItemType { olMailItem = 0, olAppointmentItem = 1, olContactItem = 2, olTaskItem = 3, olJournalItem = 4, olNoteItem = 5, olPostItem = 6, olDistributionListItem = 7 }
-    public enum OlObjectClass { olApplication = 0, olNamespace = 1, olFolder = 2, olRecipient = 4, olAttachment = 5, olAppointment = 26, olContact = 40, olMail = 43, olTask = 48, olExplorer = 34, olInspector = 35, olMeetingRequest = 53 }
+    public enum OlObjectClass { olApplication = 0, olNamespace = 1, olFolder = 2, olRecipient = 4, olAttachment = 5, olAppointment = 26, olContact = 40, olMail = 43, olTask = 48, olExplorer = 34, olInspector = 35, olMeetingRequest = 53, olPost = 45 }
     public enum OlBodyFormat { olFormatUnspecified = 0, olFormatPlain = 1, olFormatHTML = 2, olFormatRichText = 3 }
     public enum OlImportance { olImportanceLow = 0, olImportanceNormal = 1, olImportanceHigh = 2 }
     public enum OlFlagIcon { olNoFlagIcon = 0, olPurpleFlagIcon = 1, olOrangeFlagIcon = 2, olGreenFlagIcon = 3, olYellowFlagIcon = 4, olBlueFlagIcon = 5, olRedFlagIcon = 6 }
@@ -26,6 +26,8 @@ namespace Microsoft.Office.Interop.Outlook
     public enum OlUserPropertyType { olOutlookInternal = 0, olText = 1, olNumber = 3, olDateTime = 5, olYesNo = 6, olDuration = 7, olKeywords = 11, olPercent = 12, olCurrency = 14, olFormula = 18, olCombination = 19, olInteger = 20 }
     public enum OlDisplayType { olUser = 0, olDistList = 1, olForum = 2, olAgent = 3, olOrganization = 4, olPrivateDistList = 5, olRemoteUser = 6 }
     public enum OlSaveAsType { olTXT = 0, olRTF = 1, olTemplate = 2, olMSG = 3, olDoc = 4, olHTML = 5, olVCard = 6, olVCal = 7, olICal = 8, olMSGUnicode = 9 }
+    public enum OlViewType { olTableView = 0, olCardView = 1, olCalendarView = 2, olIconView = 3, olTimelineView = 4 }
+    public enum OlAlign { olAlignLeft = 0, olAlignCenter = 1, olAlignRight = 2 }
     public enum OlAttachmentType { olByValue = 1, olByReference = 4, olEmbeddeditem = 5, olOLE = 6 }
 
     [ComImport, Guid("00063001-0000-0000-C000-000000000046"), CoClass(typeof(ApplicationClass))]
@@ -39,6 +41,23 @@ namespace Microsoft.Office.Interop.Outlook
         object ActiveWindow();
         dynamic CreateItem(OlItemType ItemType);
         void Quit();
+        Explorers Explorers { get; }
+        Inspectors Inspectors { get; }
+    }
+
+    public delegate void ExplorersEvents_NewExplorerEventHandler(Explorer Explorer);
+    public delegate void InspectorsEvents_NewInspectorEventHandler(Inspector Inspector);
+
+    public interface Explorers : IEnumerable
+    {
+        int Count { get; }
+        event ExplorersEvents_NewExplorerEventHandler NewExplorer;
+    }
+
+    public interface Inspectors : IEnumerable
+    {
+        int Count { get; }
+        event InspectorsEvents_NewInspectorEventHandler NewInspector;
     }
 
     public interface NameSpace
@@ -49,6 +68,7 @@ namespace Microsoft.Office.Interop.Outlook
         Folders Folders { get; }
         MAPIFolder GetDefaultFolder(OlDefaultFolders FolderType);
         dynamic GetItemFromID(string EntryIDItem, [Optional] object EntryIDStore);
+        MAPIFolder GetFolderFromID(string EntryIDFolder, [Optional] object EntryIDStore);
     }
 
     public interface MAPIFolder
@@ -59,9 +79,64 @@ namespace Microsoft.Office.Interop.Outlook
         Items Items { get; }
         Folders Folders { get; }
         OlItemType DefaultItemType { get; }
+        object Parent { get; }
+        string StoreID { get; }
+        Store Store { get; }
+        /// <summary>Whether the folder shows the page at WebViewURL instead of its items.</summary>
+        bool WebViewOn { get; set; }
+        string WebViewURL { get; set; }
+        Views Views { get; }
+        View CurrentView { get; }
+        UserProperties UserDefinedProperties { get; }
+        PropertyAccessor PropertyAccessor { get; }
     }
 
     public interface Folder : MAPIFolder { }
+
+    public interface Store
+    {
+        string StoreID { get; }
+        string DisplayName { get; }
+    }
+
+    public interface Views : IEnumerable
+    {
+        int Count { get; }
+        View this[object Index] { get; }
+    }
+
+    public interface View
+    {
+        string Name { get; }
+        OlViewType ViewType { get; }
+        void Apply();
+        void Save();
+    }
+
+    public interface TableView : View
+    {
+        ViewFields ViewFields { get; }
+    }
+
+    public interface ViewFields : IEnumerable
+    {
+        int Count { get; }
+        ViewField this[object Index] { get; }
+        ViewField Insert(string PropertyName, [Optional] object Index);
+    }
+
+    public interface ViewField
+    {
+        string ViewXMLSchemaName { get; }
+        ColumnFormat ColumnFormat { get; }
+    }
+
+    public interface ColumnFormat
+    {
+        string Label { get; set; }
+        int FieldFormat { get; set; }
+        OlAlign Align { get; set; }
+    }
 
     public interface Folders : IEnumerable
     {
@@ -83,8 +158,34 @@ namespace Microsoft.Office.Interop.Outlook
         dynamic Add([Optional] object Type);
     }
 
-    public interface Explorer
+    public delegate void ExplorerEvents_10_SelectionChangeEventHandler();
+    public delegate void ExplorerEvents_10_FolderSwitchEventHandler();
+    public delegate void ExplorerEvents_10_ActivateEventHandler();
+    public delegate void ExplorerEvents_10_CloseEventHandler();
+    public delegate void InspectorEvents_10_ActivateEventHandler();
+    public delegate void InspectorEvents_10_CloseEventHandler();
+
+    /// <summary>A window's events, apart from its methods as the interop keeps them (Activate is both).</summary>
+    public interface ExplorerEvents_10_Event
     {
+        event ExplorerEvents_10_SelectionChangeEventHandler SelectionChange;
+        event ExplorerEvents_10_FolderSwitchEventHandler FolderSwitch;
+        event ExplorerEvents_10_ActivateEventHandler Activate;
+        event ExplorerEvents_10_CloseEventHandler Close;
+    }
+
+    public interface InspectorEvents_10_Event
+    {
+        event InspectorEvents_10_ActivateEventHandler Activate;
+        event InspectorEvents_10_CloseEventHandler Close;
+    }
+
+    public interface Explorer : _Explorer, ExplorerEvents_10_Event { }
+
+    public interface _Explorer
+    {
+        Microsoft.Office.Core.CommandBars CommandBars { get; }
+        View CurrentView { get; }
         NameSpace Session { get; }
         Selection Selection { get; }
         MAPIFolder CurrentFolder { get; set; }
@@ -92,7 +193,9 @@ namespace Microsoft.Office.Interop.Outlook
         void Activate();
     }
 
-    public interface Inspector
+    public interface Inspector : _Inspector, InspectorEvents_10_Event { }
+
+    public interface _Inspector
     {
         object CurrentItem { get; }
         object WordEditor { get; }
@@ -206,6 +309,7 @@ namespace Microsoft.Office.Interop.Outlook
         UserProperties UserProperties { get; }
         PropertyAccessor PropertyAccessor { get; }
         Inspector GetInspector { get; }
+        object Parent { get; }
         void Save();
         void Display([Optional] object Modal);
         void Delete();
@@ -314,6 +418,14 @@ namespace Microsoft.Office.Interop.Outlook
     public interface MeetingItem : OutlookItemBase
     {
         Recipients Recipients { get; }
+        AppointmentItem GetAssociatedAppointment(bool AddToCalendar);
+    }
+
+    public interface PostItem : OutlookItemBase
+    {
+        string HTMLBody { get; set; }
+        bool UnRead { get; set; }
+        void Post();
     }
 
     public interface AppointmentItem : OutlookItemBase
@@ -345,6 +457,7 @@ namespace Microsoft.Office.Interop.Outlook
             if (_running != null)
             {
                 Root = _running.Root; Explorer = _running.Explorer; Inspectors = _running.Inspectors; _defaults = _running._defaults;
+                _explorers = _running._explorers; _inspectors = _running._inspectors;
                 return;
             }
             _running = this;
@@ -361,6 +474,8 @@ namespace Microsoft.Office.Interop.Outlook
             AddDefault(OlDefaultFolders.olFolderNotes, "Notes", OlItemType.olNoteItem);
             AddDefault(OlDefaultFolders.olFolderJournal, "Journal", OlItemType.olJournalItem);
             Explorer = new StandIn.Explorer(this) { CurrentFolder = _defaults[OlDefaultFolders.olFolderInbox] };
+            _explorers.Open = () => Explorer.Closed ? new Outlook.Explorer[0] : new Outlook.Explorer[] { Explorer };
+            _inspectors.Open = () => Inspectors.ToArray();
         }
 
         private void AddDefault(OlDefaultFolders kind, string name, OlItemType itemType)
@@ -385,6 +500,16 @@ namespace Microsoft.Office.Interop.Outlook
         public NameSpace GetNamespace(string Type) => this;
         public MAPIFolder GetDefaultFolder(OlDefaultFolders FolderType) => _defaults[FolderType];
         public Inspector ActiveInspector() => Inspectors.LastOrDefault();
+        private WindowsClass<Outlook.Explorer, ExplorersEvents_NewExplorerEventHandler> _explorers = new WindowsClass<Outlook.Explorer, ExplorersEvents_NewExplorerEventHandler>();
+        private WindowsClass<Inspector, InspectorsEvents_NewInspectorEventHandler> _inspectors = new WindowsClass<Inspector, InspectorsEvents_NewInspectorEventHandler>();
+        Explorers Application.Explorers => _explorers;
+        Inspectors Application.Inspectors => _inspectors;
+
+        public MAPIFolder GetFolderFromID(string EntryIDFolder, [Optional] object EntryIDStore)
+        {
+            var all = new[] { Root }.Concat(Root.AllFolders());
+            return all.FirstOrDefault(f => f.EntryID == EntryIDFolder) ?? throw new COMException("The folder does not exist.");
+        }
         public Explorer ActiveExplorer() => Explorer;
         public object ActiveWindow() => (object)ActiveInspector() ?? Explorer;
         public void Quit() => Inspectors.Clear();
@@ -405,18 +530,101 @@ namespace Microsoft.Office.Interop.Outlook
                 case OlItemType.olContactItem: return new ContactItemClass(this, _defaults[OlDefaultFolders.olFolderContacts]);
                 case OlItemType.olTaskItem: return new TaskItemClass(this, _defaults[OlDefaultFolders.olFolderTasks]);
                 case OlItemType.olAppointmentItem: return new AppointmentItemClass(this, _defaults[OlDefaultFolders.olFolderCalendar]);
+                case OlItemType.olPostItem: return new PostItemClass(this, _defaults[OlDefaultFolders.olFolderInbox]);
                 default: throw new NotSupportedException("The stand-in makes mail, contact, task and appointment items.");
             }
+        }
+
+        /// <summary>A mail that arrives in the Inbox from the sender, as the mail server would deliver it.</summary>
+        public MailItem Receive(string from, string subject, string body)
+        {
+            var inbox = _defaults[OlDefaultFolders.olFolderInbox];
+            var mail = new MailItemClass(this, inbox) { Subject = subject, Body = body, SenderName = from, SenderEmailAddress = from, ReceivedTime = DateTime.Now, UnRead = true };
+            mail.To = CurrentUser.Address;
+            mail.Delivered();
+            return mail;
         }
 
         /// <summary>Opens an inspector on the item, which becomes the active window.</summary>
         internal InspectorClass Open(ItemClass item)
         {
-            var inspector = Inspectors.FirstOrDefault(i => i.CurrentItem == item) ?? new InspectorClass(this, item);
+            var inspector = Inspectors.FirstOrDefault(i => i.CurrentItem == item);
+            bool opened = inspector == null;
+            if (opened) inspector = new InspectorClass(this, item);
             Inspectors.Remove(inspector);
             Inspectors.Add(inspector);
+            if (opened) Events.Fire(_inspectors.Raise, inspector);
+            inspector.OnActivate();
             return inspector;
         }
+    }
+
+    /// <summary>
+    /// Raises an event to each handler: as Office does, a handler's error is reported and goes no
+    /// further, so the other handlers and Outlook go on.
+    /// </summary>
+    internal static class Events
+    {
+        internal static void Fire(Delegate handler, params object[] args)
+        {
+            if (handler == null) return;
+            foreach (var each in handler.GetInvocationList())
+            {
+                try { each.DynamicInvoke(args); }
+                catch (TargetInvocationException ex) { Console.Error.WriteLine(ex.InnerException); }
+            }
+        }
+    }
+
+    /// <summary>The open explorers or inspectors, and the event of a new one.</summary>
+    public class WindowsClass<TWindow, THandler> : Explorers, Inspectors where THandler : Delegate
+    {
+        internal Func<TWindow[]> Open;
+        internal THandler Raise;
+        public int Count => Open().Length;
+        public IEnumerator GetEnumerator() => Open().GetEnumerator();
+        event ExplorersEvents_NewExplorerEventHandler Explorers.NewExplorer { add => Raise = (THandler)Delegate.Combine(Raise, value); remove => Raise = (THandler)Delegate.Remove(Raise, value); }
+        event InspectorsEvents_NewInspectorEventHandler Inspectors.NewInspector { add => Raise = (THandler)Delegate.Combine(Raise, value); remove => Raise = (THandler)Delegate.Remove(Raise, value); }
+    }
+
+    /// <summary>The stand-in's one mailbox.</summary>
+    public class StoreClass : Store
+    {
+        internal static readonly StoreClass Mailbox = new StoreClass();
+        public string StoreID { get; } = Guid.NewGuid().ToString("N");
+        public string DisplayName => "Personal Folders";
+    }
+
+    /// <summary>A folder's views: a table view of its items to begin with.</summary>
+    public class ViewClass : TableView, Views, ViewFields
+    {
+        internal readonly List<ViewFieldClass> Fields = new List<ViewFieldClass> { new ViewFieldClass("From"), new ViewFieldClass("Subject"), new ViewFieldClass("Received") };
+        public string Name => "Compact";
+        public OlViewType ViewType => OlViewType.olTableView;
+        public void Apply() { }
+        public void Save() { }
+        public ViewFields ViewFields => this;
+        public int Count => 1;
+        View Views.this[object Index] => this;
+        public ViewField this[object Index] => Fields[(int)Index - 1];
+        IEnumerator IEnumerable.GetEnumerator() => new object[] { this }.GetEnumerator();
+
+        public ViewField Insert(string PropertyName, [Optional] object Index)
+        {
+            var field = new ViewFieldClass(PropertyName);
+            Fields.Insert(Index is int i ? i - 1 : Fields.Count, field);
+            return field;
+        }
+    }
+
+    public class ViewFieldClass : ViewField, ColumnFormat
+    {
+        internal ViewFieldClass(string name) { ViewXMLSchemaName = name; Label = name; }
+        public string ViewXMLSchemaName { get; }
+        public ColumnFormat ColumnFormat => this;
+        public string Label { get; set; }
+        public int FieldFormat { get; set; }
+        public OlAlign Align { get; set; }
     }
 
     public class FolderClass : Folder, Folders
@@ -444,6 +652,17 @@ namespace Microsoft.Office.Interop.Outlook
         public Folders Folders => this;
 
         internal IEnumerable<ItemClass> AllItems() => Contents.Concat(Children.SelectMany(c => c.AllItems()));
+        internal IEnumerable<FolderClass> AllFolders() => Children.Concat(Children.SelectMany(c => c.AllFolders()));
+        public object Parent => (object)_parent ?? _application;
+        public Store Store => StoreClass.Mailbox;
+        public string StoreID => Store.StoreID;
+        public bool WebViewOn { get; set; }
+        public string WebViewURL { get; set; }
+        private readonly ViewClass _view = new ViewClass();
+        public Views Views => _view;
+        public View CurrentView => _view;
+        public UserProperties UserDefinedProperties { get; } = new UserPropertiesClass();
+        public PropertyAccessor PropertyAccessor { get; } = new PropertyAccessorClass(tag => null);
 
         public int Count => Children.Count;
         public Folder this[object Index] => Index is int i ? Children[i - 1] : Children.First(c => string.Equals(c.Name, (string)Index, StringComparison.OrdinalIgnoreCase));
@@ -476,7 +695,7 @@ namespace Microsoft.Office.Interop.Outlook
 
         private List<ItemClass> _items => _filtered ?? _folder.Contents;
         public event ItemsEvents_ItemAddEventHandler ItemAdd;
-        internal void OnItemAdd(ItemClass item) => ItemAdd?.Invoke(item);
+        internal void OnItemAdd(ItemClass item) => Events.Fire(ItemAdd, item);
 
         public int Count => _items.Count;
         public dynamic this[object Index] => _items[(int)Index - 1];
@@ -531,10 +750,15 @@ namespace Microsoft.Office.Interop.Outlook
         /// <summary>The item's body as a Word document, edited in place.</summary>
         public object WordEditor => _item.Editor;
         public void Activate() => _application.Open(_item);
-        public void Close(object SaveMode)
+        private InspectorEvents_10_ActivateEventHandler _activate;
+        event InspectorEvents_10_ActivateEventHandler InspectorEvents_10_Event.Activate { add => _activate += value; remove => _activate -= value; }
+        public event InspectorEvents_10_CloseEventHandler Close;
+        internal void OnActivate() => Events.Fire(_activate);
+        void _Inspector.Close(object SaveMode)
         {
             if (SaveMode is int mode && mode == 0) _item.Save();
             _application.Inspectors.Remove(this);
+            Events.Fire(Close);
         }
     }
 
@@ -730,6 +954,7 @@ namespace Microsoft.Office.Interop.Outlook
         public UserProperties UserProperties { get; } = new UserPropertiesClass();
         public PropertyAccessor PropertyAccessor { get; } = new PropertyAccessorClass(tag => null);
         public Inspector GetInspector => Application.Open(this);
+        public object Parent => Folder;
 
         public string Body
         {
@@ -833,6 +1058,13 @@ namespace Microsoft.Office.Interop.Outlook
             return reply;
         }
 
+        internal void Delivered()
+        {
+            Sent = true;
+            SentOn = DateTime.Now;
+            Save();
+        }
+
         /// <summary>Sends the mail: it goes to Sent Items, and into the Inbox when addressed to the current user.</summary>
         public void Send()
         {
@@ -842,6 +1074,16 @@ namespace Microsoft.Office.Interop.Outlook
             Move(Application.GetDefaultFolder(OlDefaultFolders.olFolderSentMail));
             Application.Inspectors.RemoveAll(i => i.CurrentItem == this);
         }
+    }
+
+    /// <summary>A note posted in a folder; the add-in posts its error reports as such.</summary>
+    public class PostItemClass : ItemClass, PostItem
+    {
+        internal PostItemClass(ApplicationClass application, FolderClass folder) : base(application, folder) { MessageClass = "IPM.Post"; }
+        public override OlObjectClass Class => OlObjectClass.olPost;
+        public string HTMLBody { get => Body; set => Body = Regex.Replace(value ?? "", "<[^>]*>", ""); }
+        public bool UnRead { get; set; }
+        public void Post() => Save();
     }
 
     public class ContactItemClass : ItemClass, ContactItem
@@ -932,12 +1174,55 @@ namespace Microsoft.Office.Interop.Outlook.StandIn
     public class Explorer : Outlook.Explorer
     {
         private readonly ApplicationClass _application;
+        private MAPIFolder _folder;
+        internal bool Closed;
         internal Explorer(ApplicationClass application) { _application = application; }
         public NameSpace Session => _application;
-        public MAPIFolder CurrentFolder { get; set; }
+        public Microsoft.Office.Core.CommandBars CommandBars { get; } = new Microsoft.Office.Core.CommandBarsClass();
+        public View CurrentView => _folder.CurrentView;
         public SelectionClass SelectionItems { get; } = new SelectionClass();
         public Outlook.Selection Selection => SelectionItems;
         public bool IsPaneVisible(OlPane Pane) => Pane == OlPane.olPreview || Pane == OlPane.olNavigationPane;
-        public void Activate() => _application.Inspectors.Clear();
+        public event ExplorerEvents_10_SelectionChangeEventHandler SelectionChange;
+        public event ExplorerEvents_10_FolderSwitchEventHandler FolderSwitch;
+        public event ExplorerEvents_10_CloseEventHandler Close;
+        private ExplorerEvents_10_ActivateEventHandler _activate;
+        event ExplorerEvents_10_ActivateEventHandler ExplorerEvents_10_Event.Activate { add => _activate += value; remove => _activate -= value; }
+
+        /// <summary>The folder shown; switching to another one empties the selection.</summary>
+        public MAPIFolder CurrentFolder
+        {
+            get => _folder;
+            set
+            {
+                bool switched = _folder != null && _folder != value;
+                _folder = value;
+                if (!switched) return;
+                SelectionItems.Items.Clear();
+                Events.Fire(FolderSwitch);
+                Events.Fire(SelectionChange);
+            }
+        }
+
+        /// <summary>What a click in the item list does: these items become the selection.</summary>
+        public void Select(params object[] items)
+        {
+            SelectionItems.Items.Clear();
+            SelectionItems.Items.AddRange(items);
+            Events.Fire(SelectionChange);
+        }
+
+        public void Activate()
+        {
+            _application.Inspectors.Clear();
+            Events.Fire(_activate);
+        }
+
+        /// <summary>Closes the main window, as Outlook's quitting does.</summary>
+        public void CloseWindow()
+        {
+            Closed = true;
+            Events.Fire(Close);
+        }
     }
 }

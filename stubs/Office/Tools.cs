@@ -204,6 +204,8 @@ namespace Microsoft.Office.Tools.Ribbon
         private readonly List<RibbonBase> _ribbons = new List<RibbonBase>();
         protected RibbonCollectionBase(RibbonFactory factory) { }
         protected T GetRibbon<T>() where T : RibbonBase => _ribbons.OfType<T>().FirstOrDefault();
+        /// <summary>The ribbons of one Outlook window; with no designer ribbon loaded, an empty collection of the same type.</summary>
+        protected T GetRibbonContextCollection<T>(object context) where T : RibbonCollectionBase => (T)Activator.CreateInstance(typeof(T), System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Public, null, new object[] { new RibbonFactory() }, null);
     }
 
     public class RibbonControl : RibbonComponent
@@ -229,6 +231,8 @@ namespace Microsoft.Office.Tools.Ribbon
         public IList<RibbonButton> Buttons { get; } = new List<RibbonButton>();
         public IList<RibbonDropDownItem> Items { get; } = new List<RibbonDropDownItem>();
         public RibbonDropDownItem SelectedItem { get; set; }
+        public int ColumnCount { get; set; } = 1;
+        public System.Drawing.Size ItemImageSize { get; set; }
     }
 
     public class RibbonBox : RibbonControl
@@ -239,6 +243,8 @@ namespace Microsoft.Office.Tools.Ribbon
     public class RibbonEditBox : RibbonControl
     {
         public string Text { get; set; }
+        public int MaxLength { get; set; }
+        public string SizeString { get; set; }
         public event RibbonControlEventHandler TextChanged;
     }
 
@@ -292,6 +298,8 @@ namespace Microsoft.Office.Tools.Ribbon
         public IList<RibbonTab> Tabs { get; } = new List<RibbonTab>();
         public string RibbonType { get; set; }
         public string Name { get; set; }
+        /// <summary>The window the ribbon stands in (an Outlook Explorer or Inspector).</summary>
+        public object Context { get; set; }
         public event RibbonUIEventHandler Load;
         public void SuspendLayout() { }
         public void ResumeLayout(bool performLayout) { }

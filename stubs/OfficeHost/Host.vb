@@ -15,13 +15,14 @@ Public Class AddInHost
     Public ReadOnly Property Name As String
     Public ReadOnly Property Application As Object
     Public ReadOnly Property AddIn As IAddInExtension
-    Public ReadOnly Property Factory As New Factory()
+    Public ReadOnly Property Factory As Factory
     ''' <summary>The object whose methods the ribbon XML's callbacks name.</summary>
     Public ReadOnly Property Ribbon As IRibbonExtensibility
 
     ''' <summary>Creates the application (PowerPoint, Word, Excel or Outlook) and starts its add-in, BrimeDor.Office.&lt;name&gt;.</summary>
     Public Sub New(ByVal name As String)
         Me.Name = name
+        Factory = If(name = "Outlook", New Microsoft.Office.Tools.Outlook.Factory(), New Factory())
         Dim standIn As Type = GetType(Factory).Assembly.GetType("Microsoft.Office.Interop." & name & ".ApplicationClass", True)
         Application = Activator.CreateInstance(standIn)
         standIn.GetMethod("Register")?.Invoke(Application, Nothing)
@@ -52,7 +53,12 @@ Public Class AddInHost
 
     ''' <summary>Calls a ribbon callback for the control, with the callback's further arguments.</summary>
     Public Function Callback(ByVal method As String, ByVal id As String, ParamArray arguments As Object()) As Object
-        Dim control As New RibbonControl(id, Nothing, Nothing)
+        Return CallbackIn(Nothing, method, id, arguments)
+    End Function
+
+    ''' <summary>A ribbon callback for the control of a window (context: an Outlook inspector or explorer).</summary>
+    Public Function CallbackIn(ByVal context As Object, ByVal method As String, ByVal id As String, ParamArray arguments As Object()) As Object
+        Dim control As New RibbonControl(id, Nothing, context)
         Try
             Return Ribbon.GetType().GetMethod(method).Invoke(Ribbon, New Object() {control}.Concat(arguments).ToArray())
         Catch ex As TargetInvocationException
@@ -67,7 +73,14 @@ Public Class AddInHost
             Case "PowerPoint" : documents = Application.Presentations
             Case "Word" : documents = Application.Documents
             Case "Excel" : documents = Application.Workbooks
-            Case Else : Return
+            Case Else
+                ' Outlook: the mails of the file (or of the folder's .eml files) arrive in the Inbox.
+                If Not String.IsNullOrEmpty(file) Then
+                    For Each mail As String In If(IO.Directory.Exists(file), IO.Directory.GetFiles(file, "*.eml"), {file})
+                        Receive(IO.File.ReadAllText(mail))
+                    Next
+                End If
+                Return
         End Select
         If String.IsNullOrEmpty(file) Then
             Dim document As Object = documents.Add()
@@ -76,6 +89,13 @@ Public Class AddInHost
         Else
             documents.Open(IO.Path.GetFullPath(file))
         End If
+    End Sub
+
+    ''' <summary>Delivers a mail written as "From:" and "Subject:" lines, an empty line and the text.</summary>
+    Private Sub Receive(ByVal message As String)
+        Dim parts As String() = message.Replace(vbCrLf, vbLf).Split({vbLf & vbLf}, 2, StringSplitOptions.None)
+        Dim headers = parts(0).Split(CChar(vbLf)).Select(Function(l) l.Split({":"c}, 2)).Where(Function(h) h.Length = 2).ToDictionary(Function(h) h(0).Trim().ToLowerInvariant(), Function(h) h(1).Trim())
+        Application.Receive(If(headers.ContainsKey("from"), headers("from"), ""), If(headers.ContainsKey("subject"), headers("subject"), ""), If(parts.Length > 1, parts(1), ""))
     End Sub
 
     ''' <summary>The active document's name, for the window's title.</summary>
@@ -138,7 +158,7 @@ Public Class Host
         _host = host
         Text = host.Name
         Size = New Size(1000, 700)
-        Controls.Add(_status)
+        Controls.Add(If(host.Name = "Outlook", CType(New OutlookView(host), Control), _status))
         Controls.Add(_panes)
         Controls.Add(New RibbonView(host))
         If host.Factory.CustomTaskPanes IsNot Nothing Then
@@ -203,13 +223,18 @@ Public Class RibbonView
     Implements IRibbonUI
 
     Private ReadOnly _host As AddInHost
+    Private ReadOnly _context As Object
     Private ReadOnly _controls As New List(Of KeyValuePair(Of XElement, ToolStripItem))
+    ''' <summary>The ribbons of the open windows: as in Outlook, the add-in's IRibbonUI stands for all of them.</summary>
+    Private Shared ReadOnly Shown As New List(Of RibbonView)
 
-    Public Sub New(ByVal host As AddInHost)
+    ''' <summary>The ribbon of the main window, or of the window (context) that Office asks by ribbonId.</summary>
+    Public Sub New(ByVal host As AddInHost, Optional ByVal ribbonId As String = Nothing, Optional ByVal context As Object = Nothing)
         _host = host
+        _context = context
         Dock = DockStyle.Top
         Height = 110
-        Dim ui As XElement = XElement.Parse(host.RibbonXml)
+        Dim ui As XElement = XElement.Parse(If(ribbonId Is Nothing, host.RibbonXml, host.Ribbon.GetCustomUI(ribbonId)))
         Dim ns As XNamespace = ui.Name.Namespace
         For Each tab As XElement In ui.Descendants(ns + "tab")
             Dim strip As New ToolStrip With {.Dock = DockStyle.Fill, .GripStyle = ToolStripGripStyle.Hidden, .ImageScalingSize = New Size(32, 32)}
@@ -227,6 +252,8 @@ Public Class RibbonView
             TabPages.Add(page)
             Register(tab, New ToolStripLabel()).Tag = page
         Next
+        Shown.Add(Me)
+        AddHandler HandleDestroyed, Sub() Shown.Remove(Me)
         If ui.@onLoad IsNot Nothing Then _host.Ribbon.GetType().GetMethod(ui.@onLoad).Invoke(_host.Ribbon, {Me})
         Refresh(Nothing)
     End Sub
@@ -253,13 +280,38 @@ Public Class RibbonView
                 For Each child In control.Elements()
                     menu.DropDownItems.Add(Item(child, True))
                 Next
+                If control.@getItemCount IsNot Nothing Then AddHandler menu.DropDownOpening, Sub() FillItems(control, menu)
                 Return Register(control, menu)
+            Case "editBox"
+                Dim box As New ToolStripTextBox With {.Width = 160}
+                AddHandler box.KeyDown, Sub(sender, e) If e.KeyCode = Keys.Enter Then _host.CallbackIn(_context, control.@onChange, control.@id, box.Text)
+                Return Register(control, box)
             Case "separator", "menuSeparator"
                 Return New ToolStripSeparator()
             Case Else
                 Return Item(control, False)
         End Select
     End Function
+
+    ''' <summary>A gallery's items as its getItemCount and getItemLabel give them; a click calls onAction with the item's id and index.</summary>
+    Private Sub FillItems(ByVal control As XElement, ByVal menu As ToolStripDropDownButton)
+        menu.DropDownItems.Clear()
+        Dim count As Integer = CInt(_host.CallbackIn(_context, control.@getItemCount, control.@id))
+        For i As Integer = 0 To count - 1
+            Dim index As Integer = i
+            Dim label As String = If(control.@getItemLabel Is Nothing, Nothing, CStr(_host.CallbackIn(_context, control.@getItemLabel, control.@id, index)))
+            menu.DropDownItems.Add(label, Nothing, Sub() Act(control, index))
+        Next
+    End Sub
+
+    ''' <summary>Calls a gallery's onAction for its item.</summary>
+    Private Sub Act(ByVal control As XElement, ByVal index As Integer)
+        Try
+            _host.CallbackIn(_context, control.@onAction, control.@id, control.@id & "Item" & index, index)
+        Catch ex As Exception
+            Console.Error.WriteLine(control.@onAction & ": " & ex.ToString())
+        End Try
+    End Sub
 
     Private Function Item(ByVal control As XElement, ByVal inMenu As Boolean) As ToolStripItem
         If control.Name.LocalName.EndsWith("eparator") Then Return New ToolStripSeparator()
@@ -280,9 +332,9 @@ Public Class RibbonView
         If control.@onAction Is Nothing Then Return
         Try
             If control.Name.LocalName = "toggleButton" Then
-                _host.Callback(control.@onAction, control.@id, Not Pressed(item))
+                _host.CallbackIn(_context, control.@onAction, control.@id, Not Pressed(item))
             Else
-                _host.Callback(control.@onAction, control.@id)
+                _host.CallbackIn(_context, control.@onAction, control.@id)
             End If
         Catch ex As Exception
             Console.Error.WriteLine(control.@onAction & ": " & ex.ToString())
@@ -302,6 +354,8 @@ Public Class RibbonView
         For Each pair In _controls.Where(Function(c) id Is Nothing OrElse c.Key.@id = id)
             Dim control As XElement = pair.Key
             Dim item As ToolStripItem = pair.Value
+            Dim text As Object = State(control, "Text")
+            If text IsNot Nothing Then item.Text = CStr(text)
             Dim label As Object = State(control, "Label")
             If label IsNot Nothing Then item.Text = CStr(label) : If TypeOf item.Tag Is TabPage Then DirectCast(item.Tag, TabPage).Text = CStr(label)
             If control.@idMso = "TabHome" Then DirectCast(item.Tag, TabPage).Text = "Home"
@@ -326,7 +380,7 @@ Public Class RibbonView
         Dim callback As XAttribute = control.Attributes().FirstOrDefault(Function(a) String.Equals(a.Name.LocalName, "get" & name, StringComparison.OrdinalIgnoreCase))
         If callback IsNot Nothing Then
             Try
-                Return _host.Callback(callback.Value, control.@id)
+                Return _host.CallbackIn(_context, callback.Value, control.@id)
             Catch ex As Exception
                 Console.Error.WriteLine(callback.Value & "(" & control.@id & "): " & ex.Message)
                 Return Nothing
@@ -339,11 +393,113 @@ Public Class RibbonView
     End Function
 
     Public Overloads Sub Invalidate() Implements IRibbonUI.Invalidate
-        Refresh(Nothing)
+        For Each view As RibbonView In Shown.Where(Function(v) v._host Is _host).ToArray()
+            view.Refresh(Nothing)
+        Next
     End Sub
 
     Public Sub InvalidateControl(ByVal ControlID As String) Implements IRibbonUI.InvalidateControl
-        Refresh(ControlID)
+        For Each view As RibbonView In Shown.Where(Function(v) v._host Is _host).ToArray()
+            view.Refresh(ControlID)
+        Next
+    End Sub
+
+End Class
+
+''' <summary>
+''' Outlook's main window below the ribbon: the mailbox's folders, the current folder's items (a
+''' click selects them, a double click opens one) or the address its web view shows, and a window
+''' with its own ribbon for each item opened.
+''' </summary>
+Public Class OutlookView
+    Inherits SplitContainer
+
+    Private ReadOnly _host As AddInHost
+    Private ReadOnly _explorer As Object
+    Private ReadOnly _folders As New ListBox With {.Dock = DockStyle.Fill}
+    Private ReadOnly _items As New ListView With {.Dock = DockStyle.Fill, .View = View.Details, .FullRowSelect = True, .HideSelection = False}
+    Private ReadOnly _web As New Label With {.Dock = DockStyle.Top, .Height = 40, .Visible = False}
+    Private WithEvents _refresh As New Timer With {.Interval = 1000, .Enabled = True}
+
+    Public Sub New(ByVal host As AddInHost)
+        _host = host
+        _explorer = host.Application.ActiveExplorer()
+        Dock = DockStyle.Fill
+        _items.Columns.Add("From", 220)
+        _items.Columns.Add("Subject", 400)
+        Panel1.Controls.Add(_folders)
+        Panel2.Controls.Add(_items)
+        Panel2.Controls.Add(_web)
+        Dim newMail As New Button With {.Text = "New mail", .Dock = DockStyle.Bottom}
+        AddHandler newMail.Click, Sub() host.Application.CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olMailItem).Display()
+        Panel1.Controls.Add(newMail)
+        AddHandler _folders.SelectedIndexChanged, Sub() If _folders.SelectedItem IsNot Nothing Then _explorer.CurrentFolder = DirectCast(_folders.SelectedItem, FolderEntry).Folder
+        AddHandler _items.SelectedIndexChanged, Sub() _explorer.Select(_items.SelectedItems.Cast(Of ListViewItem)().Select(Function(i) i.Tag).ToArray())
+        AddHandler _items.DoubleClick, Sub() If _items.SelectedItems.Count = 1 Then _items.SelectedItems(0).Tag.Display()
+        AddHandler DirectCast(host.Application, Microsoft.Office.Interop.Outlook.Application).Inspectors.NewInspector, AddressOf ShowInspector
+        ShowFolders()
+    End Sub
+
+    Private Class FolderEntry
+        Public Folder As Object
+        Public Overrides Function ToString() As String
+            Return Folder.Name
+        End Function
+    End Class
+
+    Private Sub ShowFolders()
+        _folders.Items.Clear()
+        For Each folder As Object In _host.Application.Session.Folders
+            _folders.Items.Add(New FolderEntry With {.Folder = folder})
+        Next
+        ShowFolder()
+    End Sub
+
+    ''' <summary>The current folder's items, or its web view's address.</summary>
+    Private Sub ShowFolder()
+        Dim folder As Object = _explorer.CurrentFolder
+        _web.Text = "Web view: " & folder.WebViewURL
+        _web.Visible = folder.WebViewOn
+        _items.Visible = Not folder.WebViewOn
+        _items.Items.Clear()
+        For Each item As Object In folder.Items
+            Dim from As String = If(TypeOf item Is Microsoft.Office.Interop.Outlook.MailItem, item.SenderEmailAddress, "")
+            _items.Items.Add(New ListViewItem({from, item.Subject}) With {.Tag = item})
+        Next
+    End Sub
+
+    Private Sub _refresh_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _refresh.Tick
+        Dim folder As Object = _explorer.CurrentFolder
+        If _folders.Items.Count <> _host.Application.Session.Folders.Count Then ShowFolders()
+        If folder.WebViewOn = _items.Visible OrElse (Not folder.WebViewOn AndAlso _items.Items.Count <> folder.Items.Count) OrElse _web.Text <> "Web view: " & folder.WebViewURL Then ShowFolder()
+    End Sub
+
+    ''' <summary>A window for the opened item: a mail's ribbon (read or compose) and its subject, addresses and text.</summary>
+    Private Sub ShowInspector(ByVal inspector As Microsoft.Office.Interop.Outlook.Inspector)
+        Dim item As Object = inspector.CurrentItem
+        Dim compose As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.MailItem AndAlso Not item.Sent
+        Dim window As New Form With {.Text = If(item.Subject, "Untitled"), .Size = New Size(800, 500)}
+        Dim text As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ReadOnly = Not compose, .Text = item.Body}
+        Dim header As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not compose, .Text = If(compose, item.To, item.SenderEmailAddress)}
+        Dim subject As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not compose, .Text = item.Subject}
+        window.Controls.Add(text)
+        window.Controls.Add(subject)
+        window.Controls.Add(header)
+        window.Controls.Add(New RibbonView(_host, If(compose, "Microsoft.Outlook.Mail.Compose", "Microsoft.Outlook.Mail.Read"), inspector))
+        If compose Then
+            Dim send As New Button With {.Text = "Send", .Dock = DockStyle.Bottom}
+            AddHandler send.Click, Sub()
+                                       item.To = header.Text
+                                       item.Subject = subject.Text
+                                       item.Body = text.Text
+                                       item.Send()
+                                       window.Close()
+                                   End Sub
+            window.Controls.Add(send)
+        End If
+        AddHandler window.Activated, Sub() DirectCast(inspector, Microsoft.Office.Interop.Outlook._Inspector).Activate()
+        AddHandler window.FormClosed, Sub() DirectCast(inspector, Microsoft.Office.Interop.Outlook._Inspector).Close(1)
+        window.Show()
     End Sub
 
 End Class

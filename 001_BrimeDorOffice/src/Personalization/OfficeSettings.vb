@@ -63,6 +63,13 @@ Namespace Personalization
             End Get
         End Property
 
+        ''' <summary>A menu preference of the user (Constants.SETTING_GALNENIX_LEFT_MENU_*, ...): its codes, comma-separated; empty when the user has none.</summary>
+        Public ReadOnly Property MenuPreference(ByVal name As String) As String
+            Get
+                Return CStr(Value(name, String.Empty))
+            End Get
+        End Property
+
         Public ReadOnly Property IsHostedEnvironment As Boolean
             Get
                 Return CBool(Value(Constants.SETTING_HOSTINGENVIRONMENT, False))
