@@ -8,7 +8,12 @@ Public Class OutlookTests
     Inherits StandInTests
 
     ''' <summary>The add-in may start once a process, as in Outlook.</summary>
-    Private Shared ReadOnly Started As New Lazy(Of AddInHost)(Function() StartAddIn("Outlook"))
+    Private Shared ReadOnly Started As New Lazy(Of AddInHost)(Function()
+                                                                 Dim outlook As AddInHost = StartAddIn("Outlook")
+                                                                 ' Outlook loads the main window's ribbon (its onLoad).
+                                                                 Dim ribbon As New RibbonView(outlook)
+                                                                 Return outlook
+                                                             End Function)
 
     Private Shared ReadOnly Property Host As AddInHost
         Get
@@ -57,5 +62,89 @@ Public Class OutlookTests
         Assert.False(CBool(Host.Callback("GetEnabled", "GALNENIXMailSaveRibbon")))
         Assert.True(CBool(Host.Callback("GetEnabled", "GALNENIXMailViewRibbon")))
     End Sub
+
+    ''' <summary>The address the main window's folder web view shows.</summary>
+    Private Shared ReadOnly Property Shown As String
+        Get
+            Return Explorer.CurrentFolder.WebViewURL
+        End Get
+    End Property
+
+    <Fact>
+    Public Sub GalleriesAndSearchShowTheirPortalPagesInTheSynergyFolder()
+        ' My work: the user's buttons (homepage, explorer, calendar, workflow, me), then the lists.
+        Assert.Equal(8, Host.Callback("GetItemCount", "GALNENIXMyWorkRibbon"))
+        Assert.Equal("Me", Host.Callback("GetItemLabel", "GALNENIXMyWorkRibbon", 4))
+        Host.Callback("GALNENIXMyWorkRibbon_Click", "GALNENIXMyWorkRibbon", "", 4)
+        Assert.Equal(Server.BaseUrl & "docs/HRMResourceCard.aspx", Shown)
+        Assert.Equal("Synergy", Explorer.CurrentFolder.Name)
+
+        Assert.True(CBool(Host.Callback("GetVisible", "GALNENIXReportsRibbon")))
+        Assert.Equal(4, Host.Callback("GetItemCount", "GALNENIXReportsRibbon"))
+        Host.Callback("GALNENIXReportsRibbon_Click", "GALNENIXReportsRibbon", "", 1)
+        Assert.Equal(Server.BaseUrl & "docs/Menu.aspx?Layout=CRM&LayoutPanel=Report", Shown)
+
+        Host.Callback("GALNENIXNavRibbonBack_Click", "GALNENIXNavRibbonBack")
+        Assert.Equal(Server.BaseUrl & "docs/HRMResourceCard.aspx", Shown)
+
+        Assert.Equal(3, Host.Callback("GetItemCount", "GALNENIXSearchTypeRibbon"))
+        Host.Callback("GALNENIXSearchTypeRibbon_Click", "GALNENIXSearchTypeRibbon", "", 1)
+        Host.Callback("GALNENIXSearchBox_onChange", "GALNENIXSearchBox", "Acme Corporation")
+        Assert.Equal(Server.BaseUrl & "docs/CRMAccounts.aspx?SearchText=Acme%20Corporation", Shown)
+    End Sub
+
+    ''' <summary>Outlook 2007 in a domain of its own (the add-in starts once a process): its command bars, clicked.</summary>
+    <Fact>
+    Public Sub BeforeOutlook2010TheMenuIsCommandBarsThatReachTheSamePages()
+        WriteSettings("OA_ClientPreRequisites", "1")
+        Dim domain As AppDomain = AppDomain.CreateDomain("Outlook 2007", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            Dim outlook2007 = DirectCast(domain.CreateInstanceAndUnwrap(GetType(Outlook2007).Assembly.FullName, GetType(Outlook2007).FullName), Outlook2007)
+            outlook2007.Start(Server.BaseUrl)
+            Assert.Equal({"GALNENIXLoginMenu", "GALNENIXQuickSaveMenu", "GALNENIXSaveAsMenu", "GALNENIXMyWorkMenu", "GALNENIXCreateMenu", "GALNENIXReportsMenu",
+                          "GALNENIXDownloadContacts", "GALNENIXPreferencesMenu", "GALNENIXUpdateSettings", "GALNENIXHelp"}, outlook2007.Menu())
+            ' Refresh reads the user's menu settings from the server; My work shows their pages.
+            outlook2007.Click("GALNENIXUpdateSettings")
+            Assert.Equal(Server.BaseUrl & "docs/HRMResourceCard.aspx", outlook2007.Click("GALNENIXMyMe"))
+            Assert.Equal(Server.BaseUrl & "docs/Menu.aspx?Layout=CRM&LayoutPanel=Report", outlook2007.Click("GALNENIXReportCustomers"))
+        Finally
+            AppDomain.Unload(domain)
+        End Try
+    End Sub
+
+End Class
+
+''' <summary>The Outlook add-in started in an Outlook 2007 (stand-in version 12), in the domain this is made in.</summary>
+Public Class Outlook2007
+    Inherits MarshalByRefObject
+
+    Private _host As AddInHost
+
+    ''' <summary>Signs in to the server, as the user did before, and starts Outlook 2007.</summary>
+    Public Sub Start(ByVal server As String)
+        Client.ApplicationRuntime.CreateCurrentContext(Of Client.OfficeApplicationContext)()
+        Client.ApplicationContext.Current.AuthenticateUser(server, "jdoe", "secret", False)
+        _host = New AddInHost("Outlook", "12.0")
+    End Sub
+
+    Private ReadOnly Property Bars As Microsoft.Office.Core.CommandBars
+        Get
+            Return _host.Application.ActiveExplorer().CommandBars
+        End Get
+    End Property
+
+    ''' <summary>The tags of the Synergy menu's visible entries.</summary>
+    Public Function Menu() As String()
+        Dim synergy = DirectCast(Bars.FindControl(Nothing, Nothing, "GALNENIXPopupMenu", Nothing), Microsoft.Office.Core.CommandBarPopup)
+        Return synergy.Controls.Cast(Of Microsoft.Office.Core.CommandBarControl)().Where(Function(c) c.Visible).Select(Function(c) c.Tag).ToArray()
+    End Function
+
+    ''' <summary>Clicks the visible button with the tag; the address the main window then shows ("hidden" when the button is not shown).</summary>
+    Public Function Click(ByVal tag As String) As String
+        Dim button = DirectCast(Bars.FindControl(Nothing, Nothing, tag, Nothing), Microsoft.Office.Core.CommandBarButtonClass)
+        If Not button.Visible Then Return "hidden"
+        AnswerDialogs(AddressOf button.Execute, Windows.Forms.DialogResult.OK)
+        Return _host.Application.ActiveExplorer().CurrentFolder.WebViewURL
+    End Function
 
 End Class

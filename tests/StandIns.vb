@@ -16,7 +16,10 @@ Public Module StandIns
     Private _server As DocumentServer
 
     Private Function MakeHome() As String
+        ' A second application domain of the run (Outlook 2007 in OutlookTests) keeps the first one's home.
+        If Environment.GetEnvironmentVariable("BRIMEDOR_TESTS_HOME") IsNot Nothing Then Return Environment.GetEnvironmentVariable("BRIMEDOR_TESTS_HOME")
         Dim folder As String = Path.Combine(Path.GetTempPath(), "brimedor-tests-" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("BRIMEDOR_TESTS_HOME", folder)
         Directory.CreateDirectory(folder)
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(folder, "local"))
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(folder, "config"))

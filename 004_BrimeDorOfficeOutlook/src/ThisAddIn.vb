@@ -1,5 +1,4 @@
 Imports System.ComponentModel
-Imports System.Threading
 Imports BrimeDor.Office.Common
 Imports BrimeDor.Office.OfficeModel.DocumentModel
 Imports BrimeDor.Office.OfficeModel.GenericModel
@@ -92,8 +91,6 @@ Partial Public NotInheritable Class CalvetroAddIn
     Private ReadOnly _wrappers As New Dictionary(Of Guid, WrapperClass)
     Private _calvetroTaskPaneManager As CalvetroTaskPaneManager
     Private _outlookWrapper As OutlookWrapper
-    Private ReadOnly _visited As New List(Of String)
-    Private _visitedIndex As Integer = -1
 
     Friend _selectedSearchEntity As SearchEntity
     Friend _isSettingsLoaded As Boolean
@@ -190,9 +187,9 @@ Partial Public NotInheritable Class CalvetroAddIn
         Else
             login.StartDelegate = Sub() OfficeCore.DoLogIn(LoginMode.LoginInSilent)
         End If
-        Dim loginThread As New Thread(AddressOf login.StartLogin) With {.IsBackground = True}
-        loginThread.SetApartmentState(ApartmentState.STA)
-        loginThread.Start()
+        ' Under Mono, WinForms (the sign-in form that the silent sign-in makes) runs on one thread
+        ' only, so the sign-in runs here rather than on a thread of its own.
+        login.StartLogin()
     End Sub
 
     Private Sub CalvetroAddIn_Shutdown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shutdown
@@ -272,11 +269,14 @@ Partial Public NotInheritable Class CalvetroAddIn
 #Region "Navigation"
     ''' <summary>Shows the portal page in the web view of the Synergy folder (or the named folder) and opens it in the main window.</summary>
     Friend Sub NavigateUrlCustomFolder(ByVal url As String, ByVal folderName As String)
-        ShowPage(url, folderName)
+        Dim name As String = If(String.IsNullOrEmpty(folderName), "Synergy", folderName)
+        Dim root As MAPIFolder = DirectCast(Application.Session.GetDefaultFolder(OlDefaultFolders.olFolderInbox).Parent, MAPIFolder)
+        Dim folder As MAPIFolder = root.Folders.Cast(Of MAPIFolder)().FirstOrDefault(Function(f) f.Name = name)
+        If folder Is Nothing Then folder = root.Folders.Add(name)
+        folder.WebViewURL = OfficeCore.Setting.DefaultWebSite(True) & "docs" & url
+        folder.WebViewOn = True
+        Application.ActiveExplorer().CurrentFolder = folder
         _lastVisitedMenu = url
-        _visited.RemoveRange(_visitedIndex + 1, _visited.Count - _visitedIndex - 1)
-        _visited.Add(url)
-        _visitedIndex = _visited.Count - 1
     End Sub
 
     ''' <summary>The command bars' navigation, to the same folder web view.</summary>
@@ -284,28 +284,13 @@ Partial Public NotInheritable Class CalvetroAddIn
         NavigateUrlCustomFolder(url, folderName)
     End Sub
 
-    Private Sub ShowPage(ByVal url As String, ByVal folderName As String)
-        Dim name As String = If(String.IsNullOrEmpty(folderName), "Synergy", folderName)
-        Dim root As MAPIFolder = DirectCast(Application.Session.GetDefaultFolder(OlDefaultFolders.olFolderInbox).Parent, MAPIFolder)
-        Dim folder As MAPIFolder = root.Folders.Cast(Of MAPIFolder)().FirstOrDefault(Function(f) f.Name = name)
-        If folder Is Nothing Then folder = root.Folders.Add(name)
-        folder.WebViewURL = OfficeCore.Setting.DefaultWebSite(False) & "/docs" & url
-        folder.WebViewOn = True
-        Application.ActiveExplorer().CurrentFolder = folder
-    End Sub
-
+    ''' <summary>The main window's previous page or folder, as the ribbon's Back.</summary>
     Friend Sub BackButtonClick()
-        If _visitedIndex > 0 Then
-            _visitedIndex -= 1
-            ShowPage(_visited(_visitedIndex), "")
-        End If
+        Application.ActiveExplorer().CommandBars.ExecuteMso("NavBack")
     End Sub
 
     Friend Sub ForwardButtonClick()
-        If _visitedIndex < _visited.Count - 1 Then
-            _visitedIndex += 1
-            ShowPage(_visited(_visitedIndex), "")
-        End If
+        Application.ActiveExplorer().CommandBars.ExecuteMso("NavForward")
     End Sub
 
     ''' <summary>Searches the portal's list of the selected kind for the text.</summary>

@@ -240,7 +240,9 @@ namespace Microsoft.Office.Core
             return null;
         }
 
-        public void ExecuteMso(string idMso) { }
+        /// <summary>What the window does for Office's own commands (NavBack, NavForward).</summary>
+        internal Action<string> Commands;
+        public void ExecuteMso(string idMso) => Commands?.Invoke(idMso);
         public IEnumerator GetEnumerator() => _bars.GetEnumerator();
     }
 
@@ -308,12 +310,8 @@ namespace Microsoft.Office.Core
         public stdole.IPictureDisp Mask { get; set; }
         public event _CommandBarButtonEvents_ClickEventHandler Click;
 
-        /// <summary>What Office does when the button is clicked.</summary>
-        public void Execute()
-        {
-            bool cancel = false;
-            Click?.Invoke(this, ref cancel);
-        }
+        /// <summary>What Office does when the button is clicked: each handler runs, its error reported as Office does.</summary>
+        public void Execute() => Microsoft.Office.Interop.Outlook.Events.Fire(Click, this, false);
     }
 
     public class CommandBarPopupClass : CommandBarControlClass, CommandBarPopup

@@ -495,7 +495,8 @@ namespace Microsoft.Office.Interop.Outlook
             new[] { CurrentUser.AddressEntry }.Concat(_defaults[OlDefaultFolders.olFolderContacts].Contents.OfType<ContactItemClass>()
                 .Where(c => !string.IsNullOrEmpty(c.Email1Address)).Select(c => (AddressEntry)new AddressEntryClass(c.FullName, c.Email1Address))));
         public NameSpace Session => this;
-        public string Version => "16.0";
+        /// <summary>Outlook 2016 unless the host sets an earlier one ("12.0" for Outlook 2007, whose main window has no ribbon).</summary>
+        public string Version { get; set; } = "16.0";
         public Folders Folders => Root;
         public NameSpace GetNamespace(string Type) => this;
         public MAPIFolder GetDefaultFolder(OlDefaultFolders FolderType) => _defaults[FolderType];
@@ -1176,7 +1177,22 @@ namespace Microsoft.Office.Interop.Outlook.StandIn
         private readonly ApplicationClass _application;
         private MAPIFolder _folder;
         internal bool Closed;
-        internal Explorer(ApplicationClass application) { _application = application; }
+        /// <summary>The folders shown, each with the page its web view showed then; Back and Forward walk them.</summary>
+        private readonly List<KeyValuePair<MAPIFolder, string>> _visited = new List<KeyValuePair<MAPIFolder, string>>();
+        private int _at = -1;
+
+        internal Explorer(ApplicationClass application)
+        {
+            _application = application;
+            ((Microsoft.Office.Core.CommandBarsClass)CommandBars).Commands = command =>
+            {
+                int to = command == "NavBack" ? _at - 1 : command == "NavForward" ? _at + 1 : -1;
+                if (to < 0 || to >= _visited.Count) return;
+                _at = to;
+                _visited[to].Key.WebViewURL = _visited[to].Value;
+                Show(_visited[to].Key);
+            };
+        }
         public NameSpace Session => _application;
         public Microsoft.Office.Core.CommandBars CommandBars { get; } = new Microsoft.Office.Core.CommandBarsClass();
         public View CurrentView => _folder.CurrentView;
@@ -1195,13 +1211,21 @@ namespace Microsoft.Office.Interop.Outlook.StandIn
             get => _folder;
             set
             {
-                bool switched = _folder != null && _folder != value;
-                _folder = value;
-                if (!switched) return;
-                SelectionItems.Items.Clear();
-                Events.Fire(FolderSwitch);
-                Events.Fire(SelectionChange);
+                _visited.RemoveRange(_at + 1, _visited.Count - _at - 1);
+                _visited.Add(new KeyValuePair<MAPIFolder, string>(value, value.WebViewURL));
+                _at = _visited.Count - 1;
+                Show(value);
             }
+        }
+
+        private void Show(MAPIFolder folder)
+        {
+            bool switched = _folder != null && _folder != folder;
+            _folder = folder;
+            if (!switched) return;
+            SelectionItems.Items.Clear();
+            Events.Fire(FolderSwitch);
+            Events.Fire(SelectionChange);
         }
 
         /// <summary>What a click in the item list does: these items become the selection.</summary>

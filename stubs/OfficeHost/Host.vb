@@ -19,13 +19,17 @@ Public Class AddInHost
     ''' <summary>The object whose methods the ribbon XML's callbacks name.</summary>
     Public ReadOnly Property Ribbon As IRibbonExtensibility
 
-    ''' <summary>Creates the application (PowerPoint, Word, Excel or Outlook) and starts its add-in, BrimeDor.Office.&lt;name&gt;.</summary>
-    Public Sub New(ByVal name As String)
+    ''' <summary>
+    ''' Creates the application (PowerPoint, Word, Excel or Outlook) and starts its add-in,
+    ''' BrimeDor.Office.&lt;name&gt;; version, when given, is the application's (Outlook "12.0").
+    ''' </summary>
+    Public Sub New(ByVal name As String, Optional ByVal version As String = Nothing)
         Me.Name = name
         Factory = If(name = "Outlook", New Microsoft.Office.Tools.Outlook.Factory(), New Factory())
         Dim standIn As Type = GetType(Factory).Assembly.GetType("Microsoft.Office.Interop." & name & ".ApplicationClass", True)
         Application = Activator.CreateInstance(standIn)
         standIn.GetMethod("Register")?.Invoke(Application, Nothing)
+        If version IsNot Nothing Then Application.Version = version
         Dim startClass As Type = Assembly.Load("BrimeDor.Office." & name).GetTypes().First(Function(t) t.IsDefined(GetType(StartupObjectAttribute), False))
         AddIn = DirectCast(Activator.CreateInstance(startClass, {Factory, Me}), IAddInExtension)
         AddIn.Start()
@@ -143,10 +147,14 @@ Public Class Host
         ' An add-in's error does not end the host: it is reported, as Office does.
         AddHandler Windows.Forms.Application.ThreadException, Sub(sender, e) Console.Error.WriteLine(e.Exception)
         If args.Length = 0 Then
-            Console.Error.WriteLine("mono OfficeHost.exe PowerPoint|Word|Excel|Outlook [file]")
+            Console.Error.WriteLine("mono OfficeHost.exe PowerPoint|Word|Excel|Outlook [file] [--version N]")
             Return
         End If
-        Windows.Forms.Application.Run(New Host(New AddInHost(args(0)), If(args.Length > 1, args(1), Nothing)))
+        Dim options As List(Of String) = args.ToList()
+        Dim version As Integer = options.IndexOf("--version")
+        Dim versionNumber As String = If(version > 0 AndAlso version + 1 < options.Count, options(version + 1) & ".0", Nothing)
+        If version > 0 Then options.RemoveRange(version, Math.Min(2, options.Count - version))
+        Windows.Forms.Application.Run(New Host(New AddInHost(options(0), versionNumber), If(options.Count > 1, options(1), Nothing)))
     End Sub
 
     Private ReadOnly _host As AddInHost
@@ -437,6 +445,7 @@ Public Class OutlookView
         AddHandler _items.SelectedIndexChanged, Sub() _explorer.Select(_items.SelectedItems.Cast(Of ListViewItem)().Select(Function(i) i.Tag).ToArray())
         AddHandler _items.DoubleClick, Sub() If _items.SelectedItems.Count = 1 Then _items.SelectedItems(0).Tag.Display()
         AddHandler DirectCast(host.Application, Microsoft.Office.Interop.Outlook.Application).Inspectors.NewInspector, AddressOf ShowInspector
+        If Val(host.Application.Version) < 14 Then Panel2.Controls.Add(New CommandBarsView(_explorer.CommandBars))
         ShowFolders()
     End Sub
 
@@ -500,6 +509,65 @@ Public Class OutlookView
         AddHandler window.Activated, Sub() DirectCast(inspector, Microsoft.Office.Interop.Outlook._Inspector).Activate()
         AddHandler window.FormClosed, Sub() DirectCast(inspector, Microsoft.Office.Interop.Outlook._Inspector).Close(1)
         window.Show()
+    End Sub
+
+End Class
+
+''' <summary>
+''' The menus and tool bars of an Outlook before 2010 (command bars): a popup opens its controls, a
+''' button calls its Click handlers, a combo box edits its text; captions, visibility and enabled
+''' states are read again every second.
+''' </summary>
+Public Class CommandBarsView
+    Inherits Panel
+
+    Private ReadOnly _items As New List(Of KeyValuePair(Of CommandBarControlClass, ToolStripItem))
+    Private WithEvents _refresh As New Timer With {.Interval = 1000, .Enabled = True}
+
+    Public Sub New(ByVal bars As CommandBars)
+        Dock = DockStyle.Top
+        AutoSize = True
+        For Each bar As CommandBarClass In bars
+            Dim strip As ToolStrip = If(bar Is bars.ActiveMenuBar, New MenuStrip(), New ToolStrip())
+            strip.Dock = DockStyle.Top
+            For Each control As CommandBarControlClass In bar.Controls
+                strip.Items.Add(Item(control))
+            Next
+            Controls.Add(strip)
+        Next
+        Refresh()
+    End Sub
+
+    Private Function Item(ByVal control As CommandBarControlClass) As ToolStripItem
+        Dim shown As ToolStripItem
+        If TypeOf control Is CommandBarPopupClass Then
+            Dim menu As New ToolStripMenuItem()
+            For Each child As CommandBarControlClass In DirectCast(control, CommandBarPopupClass).Controls
+                menu.DropDownItems.Add(Item(child))
+            Next
+            shown = menu
+        ElseIf TypeOf control Is CommandBarComboBoxClass Then
+            Dim box As New ToolStripTextBox()
+            AddHandler box.TextChanged, Sub() DirectCast(control, CommandBarComboBoxClass).Text = box.Text
+            shown = box
+        Else
+            shown = New ToolStripMenuItem()
+            AddHandler shown.Click, Sub() DirectCast(control, CommandBarButtonClass).Execute()
+        End If
+        _items.Add(New KeyValuePair(Of CommandBarControlClass, ToolStripItem)(control, shown))
+        Return shown
+    End Function
+
+    Private Overloads Sub Refresh()
+        For Each pair In _items
+            If Not TypeOf pair.Value Is ToolStripTextBox Then pair.Value.Text = If(pair.Key.Caption, pair.Key.Tag)
+            pair.Value.Visible = pair.Key.Visible
+            pair.Value.Enabled = pair.Key.Enabled
+        Next
+    End Sub
+
+    Private Sub _refresh_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _refresh.Tick
+        Refresh()
     End Sub
 
 End Class
