@@ -63,6 +63,64 @@ Public Class OutlookTests
         Assert.True(CBool(Host.Callback("GetEnabled", "GALNENIXMailViewRibbon")))
     End Sub
 
+    ''' <summary>Waits, letting the window's events run, until done says so (at most a minute).</summary>
+    Private Shared Sub WaitUntil(ByVal done As Func(Of Boolean))
+        Dim timeout As Date = Date.Now.AddMinutes(1)
+        While Not done() AndAlso Date.Now < timeout
+            Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(100)
+        End While
+        Assert.True(done())
+    End Sub
+
+    <Fact>
+    Public Sub FolderAutoSaveSavesEachMailMovedIntoTheFolderAndDisablesAFolderThatFails()
+        Dim application As OutlookInterop.ApplicationClass = Host.Application
+        Dim inbox As OutlookInterop.MAPIFolder = application.GetDefaultFolder(OutlookInterop.OlDefaultFolders.olFolderInbox)
+        Dim projects As OutlookInterop.MAPIFolder = inbox.Folders.Add("Projects")
+        ' What Folder autosave's dialog keeps for the folder (its document type is picked in a browser page, which Mono cannot show).
+        Dim parameters = DocumentController.Current.PrepareTemplate(Outlook.FolderManager.DummyUIHelper)
+        parameters.Data.Type = 1
+        Outlook.FolderManager.Instance.Setting(projects.EntryID) = True
+        Outlook.FolderManager.Instance.Setting.Data(projects.EntryID) = parameters
+        Outlook.FolderManager.Instance.Setting.Save(Outlook.SettingFiles.Both)
+        Outlook.FolderManager.Instance.AttachFolderWrapper(projects)
+
+        Dim delivery As OutlookInterop.MailItem = application.Receive("karel.bakker@acme.example", "Delivery 12", "Twelve units delivered.")
+        delivery.Move(projects)
+        WaitUntil(Function() Outlook.OutlookUIHelper.IsSavedToServer(delivery))
+        Dim deliveryProperties As New ItemCustomProperties(delivery)
+        Dim saved = DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(CInt(deliveryProperties(DocumentCustomProperties.HID)))
+        Assert.Equal("Delivery 12", saved.Subject)
+
+        ' A folder whose save settings are lost: its mail is not saved, the folder is set off and a note posted.
+        Dim archive As OutlookInterop.MAPIFolder = inbox.Folders.Add("Archive")
+        Outlook.FolderManager.Instance.Setting(archive.EntryID) = True
+        Outlook.FolderManager.Instance.AttachFolderWrapper(archive)
+        application.Receive("bob@example.org", "Old invoice", "Paid.").Move(archive)
+        WaitUntil(Function() Not Outlook.FolderManager.Instance.Setting(archive.EntryID))
+        Assert.True(inbox.Items.Cast(Of Object)().Any(Function(item) TypeOf item Is OutlookInterop.PostItem AndAlso item.MessageClass = "IPM.Sharing"))
+    End Sub
+
+    <Fact>
+    Public Sub AMailSentWithSaveAtSendIsSavedToTheServer()
+        Dim application As OutlookInterop.ApplicationClass = Host.Application
+        Dim quote As OutlookInterop.MailItem = application.CreateItem(OutlookInterop.OlItemType.olMailItem)
+        quote.To = "maria.vos@acme.example"
+        quote.Subject = "Quote 2027-3"
+        quote.Body = "Our quote for 7 units."
+        quote.Display()
+        Host.CallbackIn(application.ActiveInspector(), "NewMailSaveOnSendRibbonToggleButton_Click", "NewMailSaveOnSendRibbonToggleButton", True)
+
+        Press(Of SaveAsDocument)(Sub() DirectCast(quote, OutlookInterop._MailItem).Send(), "btnSave")
+
+        Assert.True(quote.Sent)
+        Dim quoteProperties As New ItemCustomProperties(quote)
+        Dim saved = DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(CInt(quoteProperties(DocumentCustomProperties.HID)))
+        Assert.Equal("Quote 2027-3", saved.Subject)
+        Assert.Equal("ACME", saved.AccountCode)
+    End Sub
+
     ''' <summary>The address the main window's folder web view shows.</summary>
     Private Shared ReadOnly Property Shown As String
         Get

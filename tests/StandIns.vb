@@ -85,7 +85,29 @@ Public Module StandIns
 
     ''' <summary>Clicks the button of the shown form.</summary>
     Public Sub Click(ByVal form As Control, ByVal button As String)
-        DirectCast(form.Controls.Find(button, True).Single(), Button).PerformClick()
+        ' The form's own button before one of a form it embeds.
+        Dim own As Control() = form.Controls.Find(button, False)
+        DirectCast(If(own.Length = 1, own, form.Controls.Find(button, True)).Single(), Button).PerformClick()
+    End Sub
+
+    ''' <summary>Runs action; in the first window of type T that it shows, once the window has loaded, prepare (if any) is done and the button clicked.</summary>
+    Public Sub Press(Of T As Form)(ByVal action As Action, ByVal button As String, Optional ByVal prepare As Action(Of T) = Nothing)
+        Dim pressed As Boolean = False
+        Dim loading As T = Nothing
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                   If shown IsNot Nothing AndAlso shown Is loading AndAlso Not pressed Then
+                                       pressed = True
+                                       prepare?.Invoke(shown)
+                                       Click(shown, button)
+                                   End If
+                                   loading = shown
+                               End Sub
+        timer.Start()
+        action()
+        timer.Stop()
+        Assert.True(pressed, GetType(T).Name & " was not shown.")
     End Sub
 
     ''' <summary>

@@ -18,24 +18,6 @@ Public Class WordTests
             Return host
         End Function)
 
-    ''' <summary>Runs action; in the first window of type T that it shows, the button is clicked once the window has loaded.</summary>
-    Private Shared Sub Press(Of T As Form)(ByVal action As Action, ByVal button As String)
-        Dim pressed As Boolean = False
-        Dim loading As T = Nothing
-        Dim timer As New Timer With {.Interval = 200}
-        AddHandler timer.Tick, Sub()
-                                   Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                   If shown IsNot Nothing AndAlso shown Is loading AndAlso Not pressed Then
-                                       pressed = True
-                                       Click(shown, button)
-                                   End If
-                                   loading = shown
-                               End Sub
-        timer.Start()
-        action()
-        timer.Stop()
-        Assert.True(pressed, GetType(T).Name & " was not shown.")
-    End Sub
 
     ''' <summary>A new document in Word with the text.</summary>
     Private Shared Function NewDocument(ByVal text As String) As WordInterop.Document

@@ -34,6 +34,12 @@ Public Class MailManager
     Public Sub New(ByVal inspector As Inspector)
         _mail = CType(inspector.CurrentItem, MailItem)
         _saveOnSend = (OfficeCore.Setting.MSOutlook.EmailManagement.AskUserToSaveEmail = 1)
+        AddHandler DirectCast(_mail, ItemEvents_10_Event).Send, AddressOf _mail_Send
+    End Sub
+
+    ''' <summary>With SaveOnSend, the save dialog comes up for the mail as it is sent.</summary>
+    Private Sub _mail_Send(ByRef Cancel As Boolean)
+        If _saveOnSend Then Controller.SaveDocument(GetType(OutlookUIHelper), Common.SaveMethod.SaveAs, True)
     End Sub
 
 #Region " IDisposable Support "

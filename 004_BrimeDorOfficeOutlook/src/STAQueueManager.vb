@@ -26,6 +26,8 @@ Public Class STAQueueManager(Of T)
         _thread = New Thread(AddressOf OnEventOperation)
         _thread.Name = "GALNENIX STA Queue"
         _thread.SetApartmentState(ApartmentState.STA)
+        ' The queue ends with Outlook: its thread does not keep the process alive.
+        _thread.IsBackground = True
         _thread.Start()
     End Sub
 

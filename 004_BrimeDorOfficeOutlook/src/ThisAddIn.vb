@@ -171,6 +171,7 @@ Partial Public NotInheritable Class CalvetroAddIn
         End If
         OfficeCore.LaunchConfigWizard(True)
 
+        FolderManager.Initialize()
         For Each explorer As Explorer In Application.Explorers
             Explorers_NewExplorer(explorer)
         Next
@@ -213,8 +214,13 @@ Partial Public NotInheritable Class CalvetroAddIn
 #End Region
 
 #Region "Windows"
+    ''' <summary>The explorer's mail folders get the Saved column, the one shown first and each one switched to.</summary>
     Private Sub Explorers_NewExplorer(ByVal explorer As Explorer)
-        AddWrapper(New ExplorerWrapper(explorer))
+        Dim wrapper As New ExplorerWrapper(explorer)
+        AddWrapper(wrapper)
+        Dim savedColumn As String = DirectCast(CustomPropertiesHelper.ReadCustomPropertyAttributes(DocumentCustomProperties.SavedToSynergy)(0), CustomPropertyAttribute).CustomPropertyName
+        AddColumnToExplorerFolder(savedColumn, DirectCast(explorer.CurrentFolder, Folder))
+        AddHandler wrapper.FolderSwitched, Sub(id) AddColumnToExplorerFolder(savedColumn, DirectCast(explorer.CurrentFolder, Folder))
     End Sub
 
     Private Sub Inspectors_NewInspector(ByVal inspector As Inspector)

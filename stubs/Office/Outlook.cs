@@ -322,7 +322,15 @@ namespace Microsoft.Office.Interop.Outlook
         string SmtpAddress { get; }
     }
 
-    public interface MailItem : _MailItem { }
+    public delegate void ItemEvents_10_SendEventHandler(ref bool Cancel);
+
+    /// <summary>A mail's events, apart from its methods as the interop keeps them (Send is both).</summary>
+    public interface ItemEvents_10_Event
+    {
+        event ItemEvents_10_SendEventHandler Send;
+    }
+
+    public interface MailItem : _MailItem, ItemEvents_10_Event { }
 
     public interface _MailItem : OutlookItemBase
     {
@@ -571,7 +579,8 @@ namespace Microsoft.Office.Interop.Outlook
             if (handler == null) return;
             foreach (var each in handler.GetInvocationList())
             {
-                try { each.DynamicInvoke(args); }
+                // A ByRef argument (Cancel) comes back in args.
+                try { each.Method.Invoke(each.Target, args); }
                 catch (TargetInvocationException ex) { Console.Error.WriteLine(ex.InnerException); }
             }
         }
@@ -1066,14 +1075,23 @@ namespace Microsoft.Office.Interop.Outlook
             Save();
         }
 
-        /// <summary>Sends the mail: it goes to Sent Items, and into the Inbox when addressed to the current user.</summary>
+        private ItemEvents_10_SendEventHandler _send;
+        event ItemEvents_10_SendEventHandler ItemEvents_10_Event.Send { add => _send += value; remove => _send -= value; }
+
+        /// <summary>
+        /// Sends the mail: its Send event first (a handler may cancel), then it goes to Sent Items
+        /// and its window closes.
+        /// </summary>
         public void Send()
         {
             if (_recipients.Count == 0) throw new InvalidOperationException("The mail has no recipients.");
+            var cancel = new object[] { false };
+            Events.Fire(_send, cancel);
+            if ((bool)cancel[0]) return;
             Sent = true;
             SentOn = DateTime.Now;
             Move(Application.GetDefaultFolder(OlDefaultFolders.olFolderSentMail));
-            Application.Inspectors.RemoveAll(i => i.CurrentItem == this);
+            foreach (_Inspector window in Application.Inspectors.Where(i => i.CurrentItem == this).ToList()) window.Close(1);
         }
     }
 

@@ -260,6 +260,7 @@ Public Class DocumentController
             Dim saveDocumentParameter As DocumentHelper.SaveDocumentParameters = officeHelper.GetDefaultSaveDocumentParameters(uiHelper)
             saveDocumentParameter.UIHelperType = uiHelper.GetType()
             saveDocumentParameter.Data = New Data.DocumentData
+            saveDocumentParameter.Data.ServerURL = OfficeCore.Setting.DefaultWebSite(True)
             saveDocumentParameter.Data.EnableDocumentTypeAutoRetrieval = False
 
             'No Document Type is selected.
