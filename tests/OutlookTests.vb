@@ -27,9 +27,10 @@ Public Class OutlookTests
         End Get
     End Property
 
-    ''' <summary>A mail from the sender arrives in the Inbox, which the main window shows.</summary>
+    ''' <summary>A mail from the sender arrives in the Inbox, which the main window, the active one, shows.</summary>
     Private Shared Function Arrived(ByVal from As String, ByVal subject As String, ByVal body As String) As OutlookInterop.MailItem
         Dim application As OutlookInterop.ApplicationClass = Host.Application
+        Explorer.Activate()
         Explorer.CurrentFolder = application.GetDefaultFolder(OutlookInterop.OlDefaultFolders.olFolderInbox)
         Return application.Receive(from, subject, body)
     End Function
@@ -64,17 +65,18 @@ Public Class OutlookTests
     End Sub
 
     ''' <summary>Waits, letting the window's events run, until done says so (at most a minute).</summary>
-    Private Shared Sub WaitUntil(ByVal done As Func(Of Boolean))
+    Private Shared Sub WaitUntil(ByVal done As Func(Of Boolean), ByVal what As String)
         Dim timeout As Date = Date.Now.AddMinutes(1)
         While Not done() AndAlso Date.Now < timeout
             Windows.Forms.Application.DoEvents()
             Threading.Thread.Sleep(100)
         End While
-        Assert.True(done())
+        Assert.True(done(), what)
     End Sub
 
     <Fact>
     Public Sub FolderAutoSaveSavesEachMailMovedIntoTheFolderAndDisablesAFolderThatFails()
+        CoreTests.SignIn()
         Dim application As OutlookInterop.ApplicationClass = Host.Application
         Dim inbox As OutlookInterop.MAPIFolder = application.GetDefaultFolder(OutlookInterop.OlDefaultFolders.olFolderInbox)
         Dim projects As OutlookInterop.MAPIFolder = inbox.Folders.Add("Projects")
@@ -88,7 +90,7 @@ Public Class OutlookTests
 
         Dim delivery As OutlookInterop.MailItem = application.Receive("karel.bakker@acme.example", "Delivery 12", "Twelve units delivered.")
         delivery.Move(projects)
-        WaitUntil(Function() Outlook.OutlookUIHelper.IsSavedToServer(delivery))
+        WaitUntil(Function() Outlook.OutlookUIHelper.IsSavedToServer(delivery), "the mail moved into Projects is saved")
         Dim deliveryProperties As New ItemCustomProperties(delivery)
         Dim saved = DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(CInt(deliveryProperties(DocumentCustomProperties.HID)))
         Assert.Equal("Delivery 12", saved.Subject)
@@ -98,7 +100,7 @@ Public Class OutlookTests
         Outlook.FolderManager.Instance.Setting(archive.EntryID) = True
         Outlook.FolderManager.Instance.AttachFolderWrapper(archive)
         application.Receive("bob@example.org", "Old invoice", "Paid.").Move(archive)
-        WaitUntil(Function() Not Outlook.FolderManager.Instance.Setting(archive.EntryID))
+        WaitUntil(Function() Not Outlook.FolderManager.Instance.Setting(archive.EntryID), "Archive is set off")
         Assert.True(inbox.Items.Cast(Of Object)().Any(Function(item) TypeOf item Is OutlookInterop.PostItem AndAlso item.MessageClass = "IPM.Sharing"))
     End Sub
 

@@ -78,10 +78,20 @@ Public Class AddInHost
             Case "Word" : documents = Application.Documents
             Case "Excel" : documents = Application.Workbooks
             Case Else
-                ' Outlook: the mails of the file (or of the folder's .eml files) arrive in the Inbox.
+                ' Outlook: the mails of the file (or of the folder's .eml files) arrive in the Inbox, a
+                ' subfolder's in an Inbox folder of its name.
                 If Not String.IsNullOrEmpty(file) Then
-                    For Each mail As String In If(IO.Directory.Exists(file), IO.Directory.GetFiles(file, "*.eml"), {file})
-                        Receive(IO.File.ReadAllText(mail))
+                    For Each mail As String In If(IO.Directory.Exists(file), IO.Directory.GetFiles(file, "*.eml", IO.SearchOption.AllDirectories), {file})
+                        Dim received As Object = Receive(IO.File.ReadAllText(mail))
+                        Dim folder As String = IO.Path.GetFileName(IO.Path.GetDirectoryName(IO.Path.GetFullPath(mail)))
+                        If IO.Directory.Exists(file) AndAlso IO.Path.GetFullPath(IO.Path.GetDirectoryName(mail)) <> IO.Path.GetFullPath(file).TrimEnd("/"c) Then
+                            Dim inbox As Object = Application.GetDefaultFolder(Microsoft.Office.Interop.Outlook.OlDefaultFolders.olFolderInbox)
+                            Dim target As Object = Nothing
+                            For Each child As Object In inbox.Folders
+                                If child.Name = folder Then target = child
+                            Next
+                            received.Move(If(target, inbox.Folders.Add(folder)))
+                        End If
                     Next
                 End If
                 Return
@@ -96,11 +106,11 @@ Public Class AddInHost
     End Sub
 
     ''' <summary>Delivers a mail written as "From:" and "Subject:" lines, an empty line and the text.</summary>
-    Private Sub Receive(ByVal message As String)
+    Private Function Receive(ByVal message As String) As Object
         Dim parts As String() = message.Replace(vbCrLf, vbLf).Split({vbLf & vbLf}, 2, StringSplitOptions.None)
         Dim headers = parts(0).Split(CChar(vbLf)).Select(Function(l) l.Split({":"c}, 2)).Where(Function(h) h.Length = 2).ToDictionary(Function(h) h(0).Trim().ToLowerInvariant(), Function(h) h(1).Trim())
-        Application.Receive(If(headers.ContainsKey("from"), headers("from"), ""), If(headers.ContainsKey("subject"), headers("subject"), ""), If(parts.Length > 1, parts(1), ""))
-    End Sub
+        Return Application.Receive(If(headers.ContainsKey("from"), headers("from"), ""), If(headers.ContainsKey("subject"), headers("subject"), ""), If(parts.Length > 1, parts(1), ""))
+    End Function
 
     ''' <summary>The active document's name, for the window's title.</summary>
     Public ReadOnly Property ActiveDocumentName As String
@@ -215,6 +225,8 @@ Public Class Host
     End Sub
 
     Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+        ' Outlook's main window closes with the host's.
+        If _host.Name = "Outlook" Then _host.Application.ActiveExplorer().CloseWindow()
         _host.Shutdown()
         MyBase.OnFormClosed(e)
     End Sub
@@ -444,23 +456,55 @@ Public Class OutlookView
         AddHandler _folders.SelectedIndexChanged, Sub() If _folders.SelectedItem IsNot Nothing Then _explorer.CurrentFolder = DirectCast(_folders.SelectedItem, FolderEntry).Folder
         AddHandler _items.SelectedIndexChanged, Sub() _explorer.Select(_items.SelectedItems.Cast(Of ListViewItem)().Select(Function(i) i.Tag).ToArray())
         AddHandler _items.DoubleClick, Sub() If _items.SelectedItems.Count = 1 Then _items.SelectedItems(0).Tag.Display()
+        AddHandler _folders.MouseUp, Sub(sender, e)
+                                         Dim index As Integer = _folders.IndexFromPoint(e.Location)
+                                         If e.Button = MouseButtons.Right AndAlso index >= 0 Then ContextMenu("ContextMenuFolder", DirectCast(_folders.Items(index), FolderEntry).Folder).Show(_folders, e.Location)
+                                     End Sub
+        AddHandler _items.MouseUp, Sub(sender, e) If e.Button = MouseButtons.Right AndAlso _items.SelectedItems.Count > 0 Then ContextMenu(If(_items.SelectedItems.Count = 1, "ContextMenuMailItem", "ContextMenuMultipleItems"), _explorer.Selection).Show(_items, e.Location)
         AddHandler DirectCast(host.Application, Microsoft.Office.Interop.Outlook.Application).Inspectors.NewInspector, AddressOf ShowInspector
         If Val(host.Application.Version) < 14 Then Panel2.Controls.Add(New CommandBarsView(_explorer.CommandBars))
         ShowFolders()
     End Sub
 
+    ''' <summary>The add-in's entries of one of Outlook's context menus, for the folder or the selection (context).</summary>
+    Private Function ContextMenu(ByVal idMso As String, ByVal context As Object) As ContextMenuStrip
+        Dim ui As XElement = XElement.Parse(_host.RibbonXml)
+        Dim menu As New ContextMenuStrip()
+        For Each control As XElement In ui.Descendants(ui.Name.Namespace + "contextMenu").Where(Function(m) m.@idMso = idMso).Elements()
+            Dim button As XElement = control
+            Try
+                If button.@getVisible IsNot Nothing AndAlso Not CBool(_host.CallbackIn(context, button.@getVisible, button.@id)) Then Continue For
+                Dim label As String = If(button.@getLabel Is Nothing, button.@label, CStr(_host.CallbackIn(context, button.@getLabel, button.@id)))
+                Dim item As ToolStripItem = menu.Items.Add(label, Nothing, Sub() _host.CallbackIn(context, button.@onAction, button.@id))
+                If button.@getEnabled IsNot Nothing Then item.Enabled = CBool(_host.CallbackIn(context, button.@getEnabled, button.@id))
+            Catch ex As Exception
+                Console.Error.WriteLine(button.@id & ": " & ex.Message)
+            End Try
+        Next
+        Return menu
+    End Function
+
     Private Class FolderEntry
         Public Folder As Object
+        Public Depth As Integer
         Public Overrides Function ToString() As String
-            Return Folder.Name
+            Return New String(" "c, 4 * Depth) & Folder.Name
         End Function
     End Class
 
+    ''' <summary>The mailbox's folders, each followed by its own.</summary>
+    Private Function AllFolders(ByVal folders As Object, ByVal depth As Integer) As IEnumerable(Of FolderEntry)
+        Dim entries As New List(Of FolderEntry)
+        For Each folder As Object In folders
+            entries.Add(New FolderEntry With {.Folder = folder, .Depth = depth})
+            entries.AddRange(AllFolders(folder.Folders, depth + 1))
+        Next
+        Return entries
+    End Function
+
     Private Sub ShowFolders()
         _folders.Items.Clear()
-        For Each folder As Object In _host.Application.Session.Folders
-            _folders.Items.Add(New FolderEntry With {.Folder = folder})
-        Next
+        _folders.Items.AddRange(AllFolders(_host.Application.Session.Folders, 0).ToArray())
         ShowFolder()
     End Sub
 
@@ -479,7 +523,7 @@ Public Class OutlookView
 
     Private Sub _refresh_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _refresh.Tick
         Dim folder As Object = _explorer.CurrentFolder
-        If _folders.Items.Count <> _host.Application.Session.Folders.Count Then ShowFolders()
+        If _folders.Items.Count <> AllFolders(_host.Application.Session.Folders, 0).Count() Then ShowFolders()
         If folder.WebViewOn = _items.Visible OrElse (Not folder.WebViewOn AndAlso _items.Items.Count <> folder.Items.Count) OrElse _web.Text <> "Web view: " & folder.WebViewURL Then ShowFolder()
     End Sub
 
