@@ -123,6 +123,25 @@ Public Class OutlookTests
         Assert.Equal("ACME", saved.AccountCode)
     End Sub
 
+    <Fact>
+    Public Sub AnAppointmentKeepsTheAccountChosenInItsPane()
+        Dim application As OutlookInterop.ApplicationClass = Host.Application
+        Dim visit As OutlookInterop.AppointmentItem = application.CreateItem(OutlookInterop.OlItemType.olAppointmentItem)
+        visit.Subject = "Visit Acme"
+        visit.Display()
+        Dim pane = Host.Factory.CustomTaskPanes.Last(Function(shown) shown.Window Is application.ActiveInspector())
+        DirectCast(pane.Control.Controls("bfAccount"), Controls.BrowserFieldControl).SetBrowseFieldValues("ACME", "Acme Corporation", "3f2b8c1a-5d4e-4f60-9a7b-1c2d3e4f5a01")
+
+        visit.Save()
+
+        Assert.Equal("ACME", visit.UserProperties("AGMAccountCode").Value)
+        Assert.Equal("Acme Corporation", visit.UserProperties("AGMAccountName").Value)
+        DirectCast(application.ActiveInspector(), OutlookInterop._Inspector).Close(1)
+        visit.Display()
+        Dim again = Host.Factory.CustomTaskPanes.Last(Function(shown) shown.Window Is application.ActiveInspector())
+        Assert.Equal("ACME", again.Control.Controls("bfAccount").Text)
+    End Sub
+
     ''' <summary>The address the main window's folder web view shows.</summary>
     Private Shared ReadOnly Property Shown As String
         Get

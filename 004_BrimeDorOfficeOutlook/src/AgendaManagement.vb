@@ -132,14 +132,31 @@ Partial Public Class AgendaManagement
 
 #Region "Constructor"
 
-    ''' <summary>The appointment pane of the inspector: account, contact and project, kept on the appointment's user properties.</summary>
+    ''' <summary>
+    ''' The appointment pane of the inspector: account, contact and project, picked from the
+    ''' server and kept on the appointment's user properties when it is saved.
+    ''' </summary>
     Public Sub New(ByVal inspector As Microsoft.Office.Interop.Outlook.Inspector)
         InitializeComponent()
         Me.inspector = inspector
         appointmentItem = CType(inspector.CurrentItem, Microsoft.Office.Interop.Outlook.AppointmentItem)
+        browseUrl = OfficeCore.Setting.DefaultWebSite(True) & "docs/SysBrowserSpawn.aspx"
+        bfAccount = AddBrowserField("bfAccount", StandardBrowser.Account, OfficeCore.Term.String(8, "Account"))
+        bfContact = AddBrowserField("bfContact", StandardBrowser.Contact, OfficeCore.Term.String(19654, "Contact"))
+        bfProject = AddBrowserField("bfProject", StandardBrowser.Project, OfficeCore.Term.String(8657, "Project"))
         CreateUserProperties()
         SetFields()
+        CreateAgendaTaskPane()
+        AddHandler DirectCast(appointmentItem, Microsoft.Office.Interop.Outlook.ItemEvents_10_Event).Write, AddressOf Appointment_Save
     End Sub
+
+    ''' <summary>A field of the pane, below the ones before it.</summary>
+    Private Function AddBrowserField(ByVal name As String, ByVal entity As StandardBrowser, ByVal caption As String) As BrowserFieldControl
+        Dim field As New BrowserFieldControl(browseUrl, entity) With {.Name = name, .Caption = caption, .Top = POS_Y * numberOfControl + 10, .Left = 10}
+        numberOfControl += 1
+        Controls.Add(field)
+        Return field
+    End Function
 
 #End Region
 

@@ -323,11 +323,13 @@ namespace Microsoft.Office.Interop.Outlook
     }
 
     public delegate void ItemEvents_10_SendEventHandler(ref bool Cancel);
+    public delegate void ItemEvents_10_WriteEventHandler(ref bool Cancel);
 
-    /// <summary>A mail's events, apart from its methods as the interop keeps them (Send is both).</summary>
+    /// <summary>An item's events, apart from its methods as the interop keeps them (Send is both).</summary>
     public interface ItemEvents_10_Event
     {
         event ItemEvents_10_SendEventHandler Send;
+        event ItemEvents_10_WriteEventHandler Write;
     }
 
     public interface MailItem : _MailItem, ItemEvents_10_Event { }
@@ -436,7 +438,7 @@ namespace Microsoft.Office.Interop.Outlook
         void Post();
     }
 
-    public interface AppointmentItem : OutlookItemBase
+    public interface AppointmentItem : OutlookItemBase, ItemEvents_10_Event
     {
         DateTime Start { get; set; }
         DateTime End { get; set; }
@@ -940,8 +942,14 @@ namespace Microsoft.Office.Interop.Outlook
     }
 
     /// <summary>What every stand-in item keeps: where it is, its text, attachments and body editor.</summary>
-    public abstract class ItemClass : OutlookItemBase
+    public abstract class ItemClass : OutlookItemBase, ItemEvents_10_Event
     {
+        protected ItemEvents_10_SendEventHandler SendHandlers;
+        event ItemEvents_10_SendEventHandler ItemEvents_10_Event.Send { add => SendHandlers += value; remove => SendHandlers -= value; }
+
+        /// <summary>Raised as the item is saved; a handler may cancel the save.</summary>
+        public event ItemEvents_10_WriteEventHandler Write;
+
         protected readonly ApplicationClass Application;
         internal FolderClass Folder;
         private readonly AttachmentsClass _attachments = new AttachmentsClass();
@@ -987,6 +995,9 @@ namespace Microsoft.Office.Interop.Outlook
 
         public void Save()
         {
+            var cancel = new object[] { false };
+            Events.Fire(Write, cancel);
+            if ((bool)cancel[0]) return;
             if (EntryID == null) EntryID = Guid.NewGuid().ToString("N");
             Saved = true;
             if (!Folder.Contents.Contains(this))
@@ -1075,8 +1086,6 @@ namespace Microsoft.Office.Interop.Outlook
             Save();
         }
 
-        private ItemEvents_10_SendEventHandler _send;
-        event ItemEvents_10_SendEventHandler ItemEvents_10_Event.Send { add => _send += value; remove => _send -= value; }
 
         /// <summary>
         /// Sends the mail: its Send event first (a handler may cancel), then it goes to Sent Items
@@ -1086,7 +1095,7 @@ namespace Microsoft.Office.Interop.Outlook
         {
             if (_recipients.Count == 0) throw new InvalidOperationException("The mail has no recipients.");
             var cancel = new object[] { false };
-            Events.Fire(_send, cancel);
+            Events.Fire(SendHandlers, cancel);
             if ((bool)cancel[0]) return;
             Sent = true;
             SentOn = DateTime.Now;
