@@ -48,6 +48,9 @@ Public Class OutlookTests
     Public Sub QuickSavesTheSelectedMailToTheServer()
         Dim mail As OutlookInterop.MailItem = Arrived("anna@example.com", "Offer 2027", "Please find our offer.")
         Explorer.Select(mail)
+        ' The Inbox's table view has the Saved column.
+        Dim columns As OutlookInterop.TableView = Explorer.CurrentView
+        Assert.Contains("Saved", columns.ViewFields.Cast(Of OutlookInterop.ViewField)().Select(Function(field) field.ColumnFormat.Label))
         Assert.True(CBool(Host.Callback("GetEnabled", "GALNENIXMailSaveRibbon")))
         Assert.False(CBool(Host.Callback("GetEnabled", "GALNENIXMailViewRibbon")))
 

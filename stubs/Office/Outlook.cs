@@ -608,23 +608,30 @@ namespace Microsoft.Office.Interop.Outlook
     }
 
     /// <summary>A folder's views: a table view of its items to begin with.</summary>
-    public class ViewClass : TableView, Views, ViewFields
+    public class ViewClass : TableView, Views
     {
-        internal readonly List<ViewFieldClass> Fields = new List<ViewFieldClass> { new ViewFieldClass("From"), new ViewFieldClass("Subject"), new ViewFieldClass("Received") };
         public string Name => "Compact";
         public OlViewType ViewType => OlViewType.olTableView;
         public void Apply() { }
         public void Save() { }
-        public ViewFields ViewFields => this;
+        public ViewFields ViewFields { get; } = new ViewFieldsClass();
         public int Count => 1;
-        View Views.this[object Index] => this;
-        public ViewField this[object Index] => Fields[(int)Index - 1];
-        IEnumerator IEnumerable.GetEnumerator() => new object[] { this }.GetEnumerator();
+        public View this[object Index] => this;
+        public IEnumerator GetEnumerator() => new object[] { this }.GetEnumerator();
+    }
+
+    /// <summary>A table view's columns.</summary>
+    public class ViewFieldsClass : ViewFields
+    {
+        private readonly List<ViewFieldClass> _fields = new List<ViewFieldClass> { new ViewFieldClass("From"), new ViewFieldClass("Subject"), new ViewFieldClass("Received") };
+        public int Count => _fields.Count;
+        public ViewField this[object Index] => _fields[(int)Index - 1];
+        public IEnumerator GetEnumerator() => _fields.ToList().GetEnumerator();
 
         public ViewField Insert(string PropertyName, [Optional] object Index)
         {
             var field = new ViewFieldClass(PropertyName);
-            Fields.Insert(Index is int i ? i - 1 : Fields.Count, field);
+            _fields.Insert(Index is int i ? i - 1 : _fields.Count, field);
             return field;
         }
     }
