@@ -65,6 +65,25 @@ Public Class OutlookTests
         Explorer.Select(mail)
         Assert.False(CBool(Host.Callback("GetEnabled", "GALNENIXMailSaveRibbon")))
         Assert.True(CBool(Host.Callback("GetEnabled", "GALNENIXMailViewRibbon")))
+
+        ' View opens the saved mail's portal page.
+        Dim portal As String = PowerPointTests.Watch(Of Controls.BrowserForm)(Sub() Host.Callback("GALNENIXMailViewRibbon_Click", "GALNENIXMailViewRibbon"), Function(browser) browser.WebBrowser.Url.ToString())
+        Assert.Contains("/docs/DocView.aspx?", portal)
+        Assert.Contains(saved.ID.ToString(), portal)
+    End Sub
+
+    <Fact>
+    Public Sub SavesTheMailOfAnOpenMailWindow()
+        Dim mail As OutlookInterop.MailItem = Arrived("bob@example.org", "Invoice 43", "Due in 30 days.")
+        mail.Display()
+        Dim window As OutlookInterop.Inspector = Host.Application.ActiveInspector()
+        Assert.True(CBool(Host.CallbackIn(window, "GetEnabled", "MailSaveRibbonSplitButton")))
+
+        Host.CallbackIn(window, "MailSaveRibbonSplitButton_btn_Click", "MailSaveRibbonSplitButton_btn")
+
+        Assert.True(Outlook.OutlookUIHelper.IsSavedToServer(mail))
+        Assert.True(CBool(Host.CallbackIn(window, "GetEnabled", "MailViewRibbonToggleButton")))
+        DirectCast(window, OutlookInterop._Inspector).Close(1)
     End Sub
 
     ''' <summary>Waits, letting the window's events run, until done says so (at most a minute).</summary>
