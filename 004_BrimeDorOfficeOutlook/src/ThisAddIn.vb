@@ -160,7 +160,7 @@ Partial Public NotInheritable Class CalvetroAddIn
 
     ''' <summary>
     ''' Loads the settings, wraps the open windows, builds the menus and tool bar of an Outlook
-    ''' before 2010 and signs in with the cached credentials in the background.
+    ''' before 2010 and signs in with the cached credentials.
     ''' </summary>
     Private Sub CalvetroAddIn_Startup(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Startup
         If Client.ApplicationContext.Current Is Nothing Then Client.ApplicationRuntime.CreateCurrentContext(Of Client.OfficeApplicationContext)()
@@ -214,7 +214,7 @@ Partial Public NotInheritable Class CalvetroAddIn
 #End Region
 
 #Region "Windows"
-    ''' <summary>The explorer's mail folders get the Saved column, the one shown first and each one switched to.</summary>
+    ''' <summary>Wraps the explorer; its mail folders get the Saved column, the one shown first and each one switched to.</summary>
     Private Sub Explorers_NewExplorer(ByVal explorer As Explorer)
         Dim wrapper As New ExplorerWrapper(explorer)
         AddWrapper(wrapper)
