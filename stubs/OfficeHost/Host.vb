@@ -378,7 +378,9 @@ Public Class RibbonView
             If text IsNot Nothing Then item.Text = CStr(text)
             Dim label As Object = State(control, "Label")
             If label IsNot Nothing Then item.Text = CStr(label) : If TypeOf item.Tag Is TabPage Then DirectCast(item.Tag, TabPage).Text = CStr(label)
-            If control.@idMso = "TabHome" Then DirectCast(item.Tag, TabPage).Text = "Home"
+            ' Office's own tabs by the names Office shows (Outlook's main window: Home; a mail's: Message).
+            If control.@idMso = "TabHome" OrElse control.@idMso = "TabMail" Then DirectCast(item.Tag, TabPage).Text = "Home"
+            If control.@idMso = "TabReadMessage" OrElse control.@idMso = "TabNewMailMessage" Then DirectCast(item.Tag, TabPage).Text = "Message"
             Dim image As Object = State(control, "Image")
             If TypeOf image Is Image Then item.Image = DirectCast(image, Image)
             Dim tip As Object = State(control, "Screentip")
