@@ -2,6 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports System.Xml.Linq
 Imports BrimeDor.Office.Client.Security
+Imports BrimeDor.Office.Client.Utils
 Imports Calvetro.SOI.Diag
 Imports SOIConfWizard
 
@@ -12,15 +13,16 @@ Public Class WizardTests
     Private Shared ReadOnly ProfilesFile As String = Path.Combine(ClientDataFolder, "BrimeDor.Office.ServerProfiles.db")
 
     ''' <summary>Walks the wizard from Welcome through the address page with these credentials, and lets its check time out.</summary>
-    Private Shared Function RunWizard(ByVal password As String) As Form
+    Private Shared Function RunWizard(ByVal userName As String, ByVal password As String) As Form
         WriteSettings("OA_DefaultWebSite", "http://old.example/", "OA_FirstTimeRun", "1", "OA_ClientPreRequisites", "0")
         File.Delete(ProfilesFile)
         Dim wizard As New frmWizard()
         wizard.Show()
         Dim find = Function(name As String) wizard.Controls.Find(name, True).Single()
+        Assert.Equal("", find("lblHeader").Text)
         DirectCast(find("btnNext"), Button).PerformClick()
         find("txtUrl_WebAdd").Text = Server.BaseUrl
-        find("txtUrl_Username").Text = "jdoe"
+        find("txtUrl_Username").Text = userName
         find("txtUrl_Password").Text = password
         DirectCast(find("chkUrl_RememberMe"), CheckBox).Checked = True
         DirectCast(find("btnNext"), Button).PerformClick()
@@ -33,7 +35,7 @@ Public Class WizardTests
 
     <Fact>
     Public Sub AGoodCheckWritesTheSettingsAndTheServerProfile()
-        Dim wizard As Form = RunWizard("secret")
+        Dim wizard As Form = RunWizard("jdoe", "secret")
         wizard.GetType().GetMethod("Timer1_Tick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(wizard, {Nothing, EventArgs.Empty})
         wizard.Close()
         Assert.Equal(Server.BaseUrl, Setting("OA_DefaultWebSite"))
@@ -42,11 +44,17 @@ Public Class WizardTests
         Dim profiles As New ServerProfileManager()
         profiles.Load()
         Assert.Equal("jdoe", profiles.ServerProfiles(Server.BaseUrl).User.UserName)
+        ' The saved profile signs an add-in in, on the server's pages and services alike.
+        Client.ApplicationRuntime.CreateCurrentContext(Of Client.OfficeApplicationContext)()
+        Assert.True(Client.ApplicationContext.Current.AuthenticateUser(Server.BaseUrl, "", True))
+        Assert.NotNull(MetadataServiceUtil.Retrieve("DocumentManagement"))
     End Sub
 
-    <Fact>
-    Public Sub AWrongPasswordReportsTheCredentialsAndWritesNothing()
-        Dim wizard As Form = RunWizard("wrong")
+    <Theory>
+    <InlineData("jdoe", "wrong")>
+    <InlineData("CORP\jdoe", "secret")>
+    Public Sub WrongCredentialsAreReportedAndNothingIsWritten(ByVal userName As String, ByVal password As String)
+        Dim wizard As Form = RunWizard(userName, password)
         Dim message As Control = wizard.Controls.Find("lblUrl_Error", True).Single()
         Assert.True(message.Visible)
         Assert.Equal("The user name or password is not correct.", message.Text)

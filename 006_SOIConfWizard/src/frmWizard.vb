@@ -156,7 +156,7 @@ Public Class frmWizard
         ' grid  texts see FillGrid()
 
         ' congrat screen
-        lblHeader.Text = resManager.GetString("header_congrat")
+        lblHeader.Text = resManager.GetString("congrat_header")
         lblCongrat_Message.Text = resManager.GetString("congrat_message")
 
         ' sorry screen
@@ -341,11 +341,11 @@ Public Class frmWizard
 
         Dim userName As String = txtUrl_Username.Text
         ' LastIndexOf > 0 splits at the last backslash: "EU\jdoe" gives "EU", "a\b\c" gives "a\b".
-        ' With no backslash, or one only at index 0, the whole text is returned as the domain.
+        ' With no backslash, or one only at index 0, there is no domain.
         If userName.LastIndexOf("\") > 0 Then
             Return userName.Substring(0, userName.LastIndexOf("\"))
         Else
-            Return userName
+            Return String.Empty
         End If
     End Function
 
@@ -356,7 +356,7 @@ Public Class frmWizard
 
         Dim userName As String = txtUrl_Username.Text
         ' "EU\jdoe": length 7, backslash at 2, so Substring(3, 4) gives "jdoe". Without a split,
-        ' the whole text is the user name as well as the domain.
+        ' the whole text is the user name.
         If userName.LastIndexOf("\") > 0 Then
             Return userName.Substring(userName.LastIndexOf("\") + 1, userName.Length - userName.LastIndexOf("\") - 1)
         Else

@@ -28,7 +28,7 @@ Public Class Program
 End Class
 
 ''' <summary>
-''' Serves the docs/*.aspx pages over HTTP on 127.0.0.1, signed in with Basic authentication,
+''' Serves the docs/*.aspx pages over HTTP on 127.0.0.1 (or localhost), signed in with Basic authentication,
 ''' and 002's WCF services under services/.
 ''' </summary>
 Public Class DocumentServer
@@ -50,10 +50,19 @@ Public Class DocumentServer
         End Get
     End Property
 
+    ''' <summary>The site on either name of this machine, so that a web address with localhost reaches it too.</summary>
+    Private ReadOnly Property SiteUrls As String()
+        Get
+            Return {BaseUrl, "http://localhost:" & Port & "/"}
+        End Get
+    End Property
+
     Public Sub Start()
         SeedData()
         ' The whole site, so that "//docs/" and "Docs/" (as some callers join them) reach the pages too.
-        _listener.Prefixes.Add(BaseUrl)
+        For Each site As String In SiteUrls
+            _listener.Prefixes.Add(site)
+        Next
         _listener.AuthenticationSchemes = AuthenticationSchemes.Basic
         _listener.Start()
         Dim worker As New Thread(AddressOf Listen) With {.IsBackground = True}
@@ -71,12 +80,15 @@ Public Class DocumentServer
 
     ''' <summary>Serves one of 002's service contracts at its path, with 002's binding.</summary>
     Private Sub Host(Of TContract)(ByVal service As Object, ByVal servicePath As String)
-        Dim serviceHost As New ServiceHost(service)
-        Dim binding = ServiceUtil.CreateBinding()
-        binding.HostNameComparisonMode = HostNameComparisonMode.Exact
-        serviceHost.AddServiceEndpoint(GetType(TContract), binding, BaseUrl & servicePath)
-        serviceHost.Open()
-        _hosts.Add(serviceHost)
+        ' A host per name of the site: Mono's ServiceHost listens on the first endpoint's host only.
+        For Each site As String In SiteUrls
+            Dim serviceHost As New ServiceHost(service)
+            Dim binding = ServiceUtil.CreateBinding()
+            binding.HostNameComparisonMode = HostNameComparisonMode.Exact
+            serviceHost.AddServiceEndpoint(GetType(TContract), binding, site & servicePath)
+            serviceHost.Open()
+            _hosts.Add(serviceHost)
+        Next
     End Sub
 
     Public Sub [Stop]()
@@ -110,8 +122,8 @@ Public Class DocumentServer
     Private Sub Answer(ByVal context As HttpListenerContext)
         Dim response As HttpListenerResponse = context.Response
         Try
-            Dim identity = TryCast(context.User?.Identity, HttpListenerBasicIdentity)
-            Dim user As XElement = If(identity Is Nothing, Nothing, Users.Find(identity.Name, identity.Password))
+            ' The header itself: Mono's HttpListenerBasicIdentity drops the domain of "domain\name".
+            Dim user As XElement = Users.FindByBasic(context.Request.Headers("Authorization"))
             If user Is Nothing Then
                 response.StatusCode = 401
                 response.AddHeader("WWW-Authenticate", "Basic realm=""docs""")
@@ -162,6 +174,13 @@ Public Class UserStore
     Public Sub New(ByVal fileName As String)
         _document = XDocument.Load(fileName)
     End Sub
+
+    ''' <summary>The user of a Basic Authorization header (base64 of "login:password"); Nothing when none matches.</summary>
+    Public Function FindByBasic(ByVal header As String) As XElement
+        If header Is Nothing OrElse Not header.StartsWith("Basic ") Then Return Nothing
+        Dim login As String = Encoding.UTF8.GetString(Convert.FromBase64String(header.Substring(6)))
+        Return Find(login.Substring(0, login.IndexOf(":"c)), login.Substring(login.IndexOf(":"c) + 1))
+    End Function
 
     ''' <summary>Finds the user by "name" or "domain\name" with this password; Nothing when none matches.</summary>
     Public Function Find(ByVal login As String, ByVal password As String) As XElement

@@ -19,12 +19,8 @@ Public MustInherit Class ServiceBase
     ''' <summary>The user whose Basic credential the call carries; a fault when it is none of the server's users.</summary>
     Protected Function Caller(Of TFault As New)() As XElement
         Dim request = TryCast(OperationContext.Current.IncomingMessageProperties(HttpRequestMessageProperty.Name), HttpRequestMessageProperty)
-        Dim header As String = If(request Is Nothing, Nothing, request.Headers("Authorization"))
-        If header IsNot Nothing AndAlso header.StartsWith("Basic ") Then
-            Dim login As String = Encoding.UTF8.GetString(Convert.FromBase64String(header.Substring(6)))
-            Dim user As XElement = Server.Users.Find(login.Substring(0, login.IndexOf(":"c)), login.Substring(login.IndexOf(":"c) + 1))
-            If user IsNot Nothing Then Return user
-        End If
+        Dim user As XElement = Server.Users.FindByBasic(If(request Is Nothing, Nothing, request.Headers("Authorization")))
+        If user IsNot Nothing Then Return user
         Throw Fault(Of TFault)("Access denied.", "", "InsufficientRightsException")
     End Function
 

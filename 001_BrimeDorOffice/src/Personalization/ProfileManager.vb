@@ -141,6 +141,7 @@ Namespace Personalization
                     response = WebUtil.Send(strURL)
                     reader = New StreamReader(response.GetResponseStream)
                     AGMSetting = reader.ReadToEnd()
+                    response.Close()
 
                     If Not String.IsNullOrEmpty(AGMSetting) Then
                         Dim settingFile As String
