@@ -73,11 +73,14 @@ Public Module OfficeCore
         Return CInt(Val(version.Split("."c)(0)))
     End Function
 
-    ''' <summary>The folder for files made while saving or opening documents, under the temp folder.</summary>
+    ''' <summary>
+    ''' The folder for files made while saving or opening documents, under the temp folder, with its
+    ''' trailing separator: callers append a file name to it.
+    ''' </summary>
     Public Function GetDocumentTemporarySavePath(Optional ByVal subFolder As String = "") As String
         Dim folder As String = Path.Combine(ApplicationRuntime.ApplicationTempDirectory, "BrimeDor.Office", subFolder)
         Directory.CreateDirectory(folder)
-        Return folder
+        Return folder.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
     End Function
 
     ''' <summary>

@@ -118,9 +118,22 @@ namespace Microsoft.Office.StandIn
         public DocumentProperty Add(string Name, bool LinkToContent, object Type = null, object Value = null, object LinkSource = null)
         {
             if (_values.ContainsKey(Name)) throw new ArgumentException("The document property " + Name + " exists.");
-            _values[Name] = Value;
+            // As in Office, a property holds a value of its type: none given is the type's empty value.
+            _values[Name] = Value ?? EmptyValue(Type);
             _changed();
             return new Property(this, Name);
+        }
+
+        private static object EmptyValue(object type)
+        {
+            switch (type is IConvertible ? Convert.ToInt32(type) : (int)MsoDocProperties.msoPropertyTypeString)
+            {
+                case (int)MsoDocProperties.msoPropertyTypeNumber: return 0;
+                case (int)MsoDocProperties.msoPropertyTypeBoolean: return false;
+                case (int)MsoDocProperties.msoPropertyTypeDate: return DateTime.MinValue;
+                case (int)MsoDocProperties.msoPropertyTypeFloat: return 0.0;
+                default: return "";
+            }
         }
 
         public IEnumerator GetEnumerator() => _values.Keys.ToList().Select(k => (DocumentProperty)new Property(this, k)).GetEnumerator();

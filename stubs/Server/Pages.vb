@@ -43,6 +43,8 @@ Public Module Pages
                 Return Portal.Favorites(server, query, user)
             Case "crmaccountsimport.aspx"
                 Return Portal.AccountsImport(server, request, user)
+            Case "docview.aspx"
+                Return DocumentView(server, query("DocumentID"))
             Case "docbinblob.aspx"
                 Return Portal.Blob(server, query("ID"))
             Case "sysofficeaddinversions.aspx"
@@ -53,6 +55,15 @@ Public Module Pages
                             WebUtility.HtmlEncode(File.ReadAllText(server.DataFile("addin-version.txt")).Trim()) & "</p></body></html>"}
         End Select
         Return Nothing
+    End Function
+
+    ''' <summary>DocView.aspx: the document's portal page, shown in a browser: its number, subject, type and version.</summary>
+    Private Function DocumentView(ByVal server As DocumentServer, ByVal id As String) As PageReply
+        Dim record = server.Documents.LatestDocuments().FirstOrDefault(Function(d) String.Equals(ValueOf(d, "ID").ToString(), id, StringComparison.OrdinalIgnoreCase))
+        If record Is Nothing Then Return New PageReply With {.Status = 404, .ContentType = "text/html", .Text = "<html><body><h1>The document does not exist.</h1></body></html>"}
+        Return New PageReply With {.ContentType = "text/html",
+            .Text = "<html><body><h1>Document " & CStr(ValueOf(record, "DocumentNumber")) & ": " & WebUtility.HtmlEncode(CStr(ValueOf(record, "Subject"))) & "</h1><p>" &
+                    WebUtility.HtmlEncode(CStr(ValueOf(record, "TypeDescription"))) & ", version " & CStr(ValueOf(record, "Version")) & "</p></body></html>"}
     End Function
 
     ''' <summary>The PN_n/PV_n name and value pairs of a query.</summary>

@@ -131,6 +131,16 @@ Public Class DocumentManagementService
         Store.Save(record, "documents", ValueOf(record, "ID").ToString(), CStr(ValueOf(record, "Version")) & ".xml")
     End Sub
 
+    ''' <summary>
+    ''' What a reply tells beside the stored members: the document's latest version, and whether
+    ''' the caller may save a new version of this one (the latest, held by no one else).
+    ''' </summary>
+    Private Sub Describe(ByVal record As DocumentService.DocumentManagementData, ByVal user As XElement)
+        Dim latest As String = CStr(Versions(DirectCast(ValueOf(record, "ID"), Guid)).Last())
+        SetValue(record, "ActiveVersion", latest)
+        SetValue(record, "AllowToSaveNewVersion", CStr(ValueOf(record, "Version")) = latest AndAlso Not CheckedOutByAnother(record, user))
+    End Sub
+
     Private Function Existing(ByVal data As DocumentService.DocumentManagementData) As DocumentService.DocumentManagementData
         Dim id As Guid = Find(data)
         Dim record = If(id = Guid.Empty, Nothing, Load(id, CStr(ValueOf(data, "VersionToDealWith"))))
@@ -154,7 +164,7 @@ Public Class DocumentManagementService
                 SetValue(record, "CheckedOutByName", Nothing)
                 Keep(record)
             End If
-            SetValue(record, "ActiveVersion", CStr(Versions(DirectCast(ValueOf(record, "ID"), Guid)).Last()))
+            Describe(record, user)
             Return record
         End SyncLock
     End Function
@@ -213,10 +223,16 @@ Public Class DocumentManagementService
                 SetValue(record, "CheckedOutBy", Nothing)
                 SetValue(record, "CheckedOutByName", Nothing)
             End If
+            ' The type's description is the server's, whatever description came with the type.
+            Dim type As XElement = DocumentTypeService.Find(Server, CInt(If(ValueOf(record, "Type"), 0)))
+            If type IsNot Nothing Then SetValue(record, "TypeDescription", type.@TypeDescription)
+            ' Requests of this call, not members of the document.
             SetValue(record, "AllowToCheckOut", False)
             SetValue(record, "AllowToCheckIn", False)
+            SetValue(record, "IsSaveNewVersion", False)
             CheckMandatory(Of DocumentService.EntityFault)("DocumentManagement", record)
             Keep(record)
+            Describe(record, user)
             Return record
         End SyncLock
     End Function
