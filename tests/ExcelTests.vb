@@ -33,6 +33,7 @@ Public Class ExcelTests
         Dim saved = DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(number)
         Assert.Equal(1, saved.Type)
         Dim attachment As String = CStr(workbook.CustomDocumentProperties("eSynDocAttachmentID").Value)
+        Dim fileName As String = workbook.Name
         workbook.Close()
         ' The wizard has run (a sign-in of another test writes the file again).
         WriteSettings("OA_ClientPreRequisites", "1")
@@ -41,6 +42,7 @@ Public Class ExcelTests
         Assert.Empty(AnswerDialogs(Sub() web.LaunchMSExcel(number, Server.BaseUrl, saved.ID.ToString(), saved.Version, attachment, False), DialogResult.OK))
         Dim opened As ExcelInterop.Workbook = host.Application.ActiveWorkbook
         Assert.NotSame(workbook, opened)
+        Assert.Equal(OfficeCore.GetDocumentTemporarySavePath() & fileName, opened.FullName)
         Assert.Equal("Budget 2027", opened.ActiveSheet.Cells(1, 1).Value)
     End Sub
 

@@ -73,6 +73,20 @@ Public Class OutlookTests
     End Sub
 
     <Fact>
+    Public Sub SaveAsKeepsTheSendersAccountAndTheChosenType()
+        Dim mail As OutlookInterop.MailItem = Arrived("maria.vos@acme.example", "Order 55", "Please send 5 units.")
+        Explorer.Select(mail)
+        Press(Of SaveAsDocument)(Sub() Host.Callback("GALNENIXMailSaveAsRibbon_Click", "GALNENIXMailSaveAsRibbon"), "btnSave",
+                                 Sub(form)
+                                     DirectCast(form.Controls.Find("checkFieldAutoMap", True).Single(), Controls.CheckFieldControl).Checked = False
+                                     form.Controls.Find("Type", True).OfType(Of Controls.BrowserFieldControl)().Single().SetBrowseFieldValues("3")
+                                 End Sub)
+        Dim properties As New ItemCustomProperties(mail)
+        Dim saved = DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(CInt(properties(DocumentCustomProperties.HID)))
+        Assert.Equal(("ACME", "E-mail"), (saved.AccountCode, saved.TypeDescription))
+    End Sub
+
+    <Fact>
     Public Sub SavesTheMailOfAnOpenMailWindow()
         Dim mail As OutlookInterop.MailItem = Arrived("bob@example.org", "Invoice 43", "Due in 30 days.")
         mail.Display()

@@ -73,4 +73,34 @@ Public Class PowerPointTests
         Assert.Equal("Quarterly review" & vbCr & "Figures", opened.Slides(1).Text)
     End Sub
 
+    <Fact>
+    Public Sub ASavedPresentationIsSavedAgainAsItsTypeSays()
+        Host.OpenDocument(Nothing)
+        Dim presentation As PowerPointInterop.Presentation = Host.Application.ActivePresentation
+        Dim number = Function() CInt(presentation.CustomDocumentProperties("eSynDocHID").Value)
+        Dim quickSave = Sub() Assert.Empty(AnswerDialogs(Sub() Host.Callback("PowerPointGALNENIXQuickSaveRibbonSplitButton_btn_Click", "PowerPointGALNENIXQuickSaveRibbonSplitButton_btn"), DialogResult.Cancel))
+        quickSave()
+        Dim general As Integer = number()
+        ' General (type 1) keeps versions: saving again makes version 2 of the same document.
+        quickSave()
+        Assert.Equal(general, number())
+        Assert.Equal("2", DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(general).Version)
+
+        ' Save as offers a new version; saved as a new Contract (type 4) for Globex, it is a document of its own.
+        Press(Of SaveAsDocument)(Sub() Host.Callback("PowerPointSaveAsRibbonButton_Click", "PowerPointGALNENIXSaveAsRibbonButton"), "btnSave",
+                                 Sub(form)
+                                     Assert.True(form.Controls.Find("OptNewVersion", True).Single().Visible)
+                                     DirectCast(form.Controls.Find("OptNewDoc", True).Single(), RadioButton).Checked = True
+                                     form.Controls.Find("Type", True).OfType(Of BrowserFieldControl)().Single().SetBrowseFieldValues("4", "Contract")
+                                     form.Controls.Find("AssociatCode", True).OfType(Of BrowserFieldControl)().Single().SetBrowseFieldValues("7a9c0e2b-6f1d-4b83-8c5e-2d3e4f5a6b02", "Globex Trading", "GLOBEX")
+                                 End Sub)
+        Dim contract As Integer = number()
+        Assert.NotEqual(general, contract)
+        ' A Contract is saved again by checking it out and in: the same version, held by no one.
+        presentation.Slides(1).Text = "Terms"
+        quickSave()
+        Dim saved = DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(contract)
+        Assert.Equal(("1", "GLOBEX", 0), (saved.Version, saved.AccountCode, saved.CheckedOutBy))
+    End Sub
+
 End Class

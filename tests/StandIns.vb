@@ -93,16 +93,17 @@ Public Module StandIns
     ''' <summary>Runs action; in the first window of type T that it shows, once the window has loaded, prepare (if any) is done and the button clicked.</summary>
     Public Sub Press(Of T As Form)(ByVal action As Action, ByVal button As String, Optional ByVal prepare As Action(Of T) = Nothing)
         Dim pressed As Boolean = False
-        Dim loading As T = Nothing
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                   If shown IsNot Nothing AndAlso shown Is loading AndAlso Not pressed Then
+                                   ' A window's Load may let timers run (the save-as form's Freeze does): while
+                                   ' its Load is on this tick's stack, the window is still loading.
+                                   Dim loading As Boolean = New StackTrace().GetFrames().Any(Function(frame) frame.GetMethod().Name = "OnLoad")
+                                   If shown IsNot Nothing AndAlso Not loading AndAlso Not pressed Then
                                        pressed = True
                                        prepare?.Invoke(shown)
                                        Click(shown, button)
                                    End If
-                                   loading = shown
                                End Sub
         timer.Start()
         action()

@@ -279,6 +279,8 @@ namespace Microsoft.Office.Interop.Excel
         {
             if (Filename is string fileName)
             {
+                // As Excel does, a name without an extension gets the default workbook's.
+                if (!System.IO.Path.HasExtension(fileName)) fileName += ".xlsx";
                 FullName = System.IO.Path.GetFullPath(fileName);
                 Name = System.IO.Path.GetFileName(FullName);
             }

@@ -225,7 +225,8 @@ namespace Microsoft.Office.Interop.PowerPoint
 
         public void SaveAs(string FileName, PpSaveAsFileType FileFormat = PpSaveAsFileType.ppSaveAsDefault, MsoTriState EmbedTrueTypeFonts = MsoTriState.msoTriStateMixed)
         {
-            FullName = System.IO.Path.GetFullPath(FileName);
+            // As PowerPoint does, a name without an extension gets the default presentation's.
+            FullName = System.IO.Path.GetFullPath(System.IO.Path.HasExtension(FileName) ? FileName : FileName + ".pptx");
             Name = System.IO.Path.GetFileName(FullName);
             ReadOnly = MsoTriState.msoFalse;
             Save();
