@@ -1,6 +1,8 @@
 Imports System.Collections
 Imports System.Windows.Forms
 Imports BrimeDor.Office
+Imports BrimeDor.Office.Common
+Imports ApplicationContext = BrimeDor.Office.Client.ApplicationContext
 Imports BrimeDor.Office.PlugInModel
 Imports BrimeDor.Office.PowerPoint
 
@@ -43,6 +45,26 @@ Public Class TaskPaneTests
         AddHandler shown.EventNavigateTo, Sub(name, parameters) target = name
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {EventArgs.Empty})
         Assert.Equal("BrimeDor.Office.PlugIns.WebBrowser", target)
+    End Sub
+
+    <Fact>
+    Public Sub TheOfficeSettingsListTheWebSitesSignedInToAndKeepTheOneChosen()
+        Dim manager As CalvetroTaskPaneManager = Pane()
+        Dim other As String = Server.BaseUrl.Replace("127.0.0.1", "localhost")
+        OfficeCore.Setting.LastUsedWebsite = other
+        Assert.True(ApplicationContext.Current.AuthenticateUser(Server.BaseUrl, "jdoe", "secret", True))
+        ApplicationContext.Current.ClearSession()
+        Assert.True(OfficeCore.DoLogIn(LoginMode.LoginInSilent))
+        Using settings As New CalvetroOfficeSettings(New PowerPointUIHelper().GetOfficeWrapper())
+            settings.Show()
+            Dim location As ComboBox = settings.Controls.Find("cboServiceLocation", True).Single()
+            Assert.Equal({other, ApplicationContext.Current.ServerUrl}, location.Items.Cast(Of String)())
+            Assert.Equal(ApplicationContext.Current.ServerUrl, location.Text)
+            DirectCast(settings.Controls.Find("chkAlwaysShowCalvetroTaskPane", True).Single(), CheckBox).Checked = True
+            Click(settings, "btnOk")
+        End Using
+        Assert.Equal(ApplicationContext.Current.ServerUrl, OfficeCore.Setting.LastUsedWebsite)
+        Assert.True(OfficeCore.Setting.AlwaysShowCalvetroTaskPane)
     End Sub
 
     <Fact>

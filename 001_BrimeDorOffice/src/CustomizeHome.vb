@@ -140,7 +140,7 @@ Public Class CustomizeHome
             Me.lstSelected.ImageList = imgLstSelected
 
             Dim homeConfiguration As HomeInfo = HomeInfo.LoadHomeConfiguration(_OfficeWrapper)
-            For Each itmInfo As HomeItemInfo In homeConfiguration.HomeItems
+            For Each itmInfo As HomeItemInfo In If(homeConfiguration, New HomeInfo()).HomeItems
                 Dim key As String = System.Guid.NewGuid.ToString("N")
                 Dim indexImage As Integer = -1
                 ' An item without an image name, or whose image cannot be loaded, keeps image

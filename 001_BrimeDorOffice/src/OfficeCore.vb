@@ -64,7 +64,11 @@ Public Module OfficeCore
             signedIn = login.AuthenticateUser(Setting.LastUsedUserName(""), String.Empty, True, True, mode <> LoginMode.LoginInSilent)
             If Not signedIn AndAlso mode = LoginMode.Normal Then signedIn = (login.ShowDialog() = DialogResult.OK)
         End Using
-        If signedIn Then Setting.Load(GetUserSettingsFrom.Smart, True)
+        If signedIn Then
+            ' The web sites signed in to make the web sites history that the office settings list.
+            Setting.LastUsedWebsite = ApplicationContext.Current.ServerUrl
+            Setting.Load(GetUserSettingsFrom.Smart, True)
+        End If
         Return signedIn
     End Function
 

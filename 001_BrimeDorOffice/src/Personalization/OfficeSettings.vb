@@ -198,7 +198,8 @@ Namespace Personalization
                 Return history
             End Get
             Set(ByVal value As StringCollection)
-                WebSitesHistory.UpdateWebSiteHistory(WebSitesHistory.UpdateHistoryMode.Recreate, String.Empty, New ArrayList(value))
+                ' The site used last stays so.
+                WebSitesHistory.UpdateWebSiteHistory(WebSitesHistory.UpdateHistoryMode.Recreate, LastUsedWebsite, New ArrayList(value))
             End Set
         End Property
 
