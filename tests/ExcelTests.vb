@@ -3,6 +3,8 @@ Imports BrimeDor.Office
 Imports BrimeDor.Office.Host
 Imports BrimeDor.Office.OfficeModel.DocumentModel
 Imports BrimeDor.Office.Personalization
+Imports BrimeDor.Office.Client.Services
+Imports BrimeDor.Office.Client.Utils
 Imports ExcelInterop = Microsoft.Office.Interop.Excel
 
 ''' <summary>009 in the host's life cycle (stubs/OfficeHost without its window), against the server stand-in.</summary>
@@ -17,7 +19,20 @@ Public Class ExcelTests
         Dim ids = XElement.Parse(Started.Value.RibbonXml).Descendants().Select(Function(e) e.@id).ToList()
         Assert.Contains("ExcelGALNENIXQuickSaveRibbonSplitButton_btn", ids)
         Assert.Equal("Accounts import wizard", Started.Value.Callback("GetLabel", "ExcelAccountImportWizardRibbonButton"))
-        ' The import wizard is offered to a full licence only; the server stand-in gives none.
+        ' The import wizard is offered to a full licence only; the server stand-in gives none: it
+        ' keeps no licence type that a client sends, and hands out none that a profile file holds.
+        Assert.False(CBool(Started.Value.Callback("GetVisible", "ExcelAccountImportWizardRibbonButton")))
+        Assert.ThrowsAny(Of ServiceModel.FaultException)(Function() ProfileServiceUtil.Update(New ProfileService.ProfileData With {
+            .SettingGroup = New ProfileService.EntityInteger With {.Value = 2, .IsDirty = True},
+            .Type = New ProfileService.EntityInteger With {.Value = 1, .IsDirty = True},
+            .Name = New ProfileService.EntityString With {.Value = "UserLicenseType", .IsDirty = True},
+            .Value = New ProfileService.EntityObject With {.Value = "100", .IsDirty = True}}))
+        Dim profileFile As String = Path.Combine(Home, "server", "profiles", "jdoe.xml")
+        Dim profile As XDocument = If(File.Exists(profileFile), XDocument.Load(profileFile), New XDocument(<settings/>))
+        profile.Root.Add(<setting SettingGroup="2" Type="1" Name="UserLicenseType" Value="100"/>)
+        Directory.CreateDirectory(Path.GetDirectoryName(profileFile))
+        profile.Save(profileFile)
+        OfficeCore.Setting.Load(GetUserSettingsFrom.Server, True)
         Assert.False(CBool(Started.Value.Callback("GetVisible", "ExcelAccountImportWizardRibbonButton")))
     End Sub
 

@@ -130,22 +130,22 @@ namespace Microsoft.Office.Interop.Excel
     [ProgId("Excel.Application")]
     public class ApplicationClass : Application, Workbooks
     {
-        private static ApplicationClass _running;
         private readonly ApplicationClass _main;
         internal readonly List<WorkbookClass> OpenWorkbooks = new List<WorkbookClass>();
         internal WorkbookClass Active;
         internal RangeClass SelectionRange;
         private int _newCount;
-        private readonly AddInList _addIns = new AddInList();
+        // The add-ins registered on the machine load in every Excel: each instance lists the one
+        // that the host loaded.
+        private static readonly AddInList _addIns = new AddInList();
         private int _sheetsInNewWorkbook = 1;
         private bool _alertBeforeOverwriting = true, _displayAlerts = true, _visible;
 
-        /// <summary>Once the host has registered its Excel as the running one, New Application gives a handle on that one, as Excel runs once.</summary>
-        public ApplicationClass() { _main = _running ?? this; }
-        public void Register() => _running = this;
+        /// <summary>As in Excel, New Application starts an Excel of its own.</summary>
+        public ApplicationClass() { _main = this; }
 
         public Application Application => _main;
-        public Microsoft.Office.Core.COMAddIns COMAddIns => _main._addIns;
+        public Microsoft.Office.Core.COMAddIns COMAddIns => _addIns;
         private AppEvents_WorkbookEventHandler _workbookOpen, _newWorkbook, _workbookActivate;
         private AppEvents_WorkbookBeforeCloseEventHandler _workbookBeforeClose;
         public event AppEvents_WorkbookEventHandler WorkbookOpen { add => _main._workbookOpen += value; remove => _main._workbookOpen -= value; }

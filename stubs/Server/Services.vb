@@ -521,6 +521,8 @@ Public Class ProfileServiceHost
     Implements ProfileService.Profile
 
     Private ReadOnly _lock As New Object()
+    ''' <summary>The user's licence type (the client's SETTING_USER_LICENSE_TYPE): this stand-in gives none and keeps none.</summary>
+    Private Const LicenceSetting As String = "UserLicenseType"
 
     Public Sub New(ByVal server As DocumentServer)
         MyBase.New(server)
@@ -548,14 +550,15 @@ Public Class ProfileServiceHost
                               New XElement("setting", New XAttribute("SettingGroup", 2), New XAttribute("Type", 0), New XAttribute("Name", "ResourceName"), New XAttribute("Value", user.@fullName))}
             merged("2|" & identity.@Name) = identity
         Next
-        Return New ProfileService.DataSet With {.Entities = merged.Values.Select(Function(s) FromElement(Of ProfileService.ProfileData)(s)).
-            Where(Function(p) DocumentManagementService.Matches(p, data.FilterQuery)).ToArray()}
+        Return New ProfileService.DataSet With {.Entities = merged.Values.Where(Function(s) Not String.Equals(s.@Name, LicenceSetting, StringComparison.OrdinalIgnoreCase)).
+            Select(Function(s) FromElement(Of ProfileService.ProfileData)(s)).Where(Function(p) DocumentManagementService.Matches(p, data.FilterQuery)).ToArray()}
     End Function
 
     ''' <summary>Stores the user's own value of the setting named by group and name.</summary>
     Public Sub Update(ByVal data As ProfileService.ProfileData) Implements ProfileService.Profile.Update
         Dim user As XElement = Caller(Of ProfileService.EntityFault)()
         CheckMandatory(Of ProfileService.EntityFault)("Profile", data)
+        If String.Equals(data.Name.Value, LicenceSetting, StringComparison.OrdinalIgnoreCase) Then Throw Fault(Of ProfileService.EntityFault)("The licence type is not a user's setting.", "Name", "InsufficientRightsException")
         SyncLock _lock
             Dim doc As XDocument = Settings(UserFile(user))
             Remove(doc, data)
