@@ -34,8 +34,8 @@ Public Class WordTests
         Assert.Contains("WordGALNENIXQuickSaveRibbonSplitButton_btn", ids)
         Assert.Contains("WordSelectGroup_CRM_Search_RibbonButton", ids)
         Assert.Null(host.Ribbon.GetCustomUI("Microsoft.Word.Compose"))
-        ' The mail merge group is offered with the HRM or CRM right only; the server stand-in gives neither.
-        Assert.False(CBool(host.Callback("GetVisible", "MailMergeGroup")))
+        ' The mail merge group is offered with the HRM or CRM right (the server stand-in gives jdoe both).
+        Assert.True(CBool(host.Callback("GetVisible", "MailMergeGroup")))
     End Sub
 
     <Fact>
@@ -58,6 +58,22 @@ Public Class WordTests
         Dim opened As WordInterop.Document = host.Application.ActiveDocument
         Assert.NotSame(letter, opened)
         Assert.Equal("Offer for the new year", opened.Content.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AMergeFieldDroppedFromThePaneOffersTheTargetGroup()
+        Dim host As AddInHost = Started.Value
+        NewDocument("Dear ")
+        host.Callback("WordMakeMergeDocument_CRM_RibbonButton_Click", "WordMakeMergeDocument_CRM_RibbonButton")
+        Dim selectGroup As ToolStripItem = New RibbonView(host).TabPages.Cast(Of TabPage)().SelectMany(Function(page) page.Controls.OfType(Of ToolStrip)().Single().Items.Cast(Of ToolStripItem)()).
+            Single(Function(item) item.Text = "Select target group")
+        ' As shown before the document had a field; the drop makes the ribbon read the state again.
+        selectGroup.Enabled = False
+        ' A field of the pane's list dropped (moved) on the document, as the mail merge plug-in takes it.
+        Dim mailMerge As Object = New BrimeDor.Office.Word.WordUIHelper().GetCalvetroTaskPaneManager().CurrentLoadedPlugIn
+        mailMerge.GetType().GetMethod("listDragDropComplete", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(mailMerge, {"CRM_Company_Code", DragDropEffects.Move})
+        Assert.Contains("«CRM_Company_Code»", host.Application.ActiveDocument.Content.Text)
+        Assert.True(selectGroup.Enabled)
     End Sub
 
     ''' <summary>A letter with two merge fields, its data source the accounts that the merge search finds.</summary>

@@ -84,6 +84,8 @@ Public NotInheritable Class CalvetroAddIn
             _isSettingsLoaded = True
         End If
         OfficeCore.LaunchConfigWizard(True)
+        ' A merge field put into the document (the mail merge plug-in says so) enables the target group and the merge.
+        AddHandler WordWrapper.DocumentChanged, AddressOf UIHelper.ShowHideMailMergeButtons
     End Sub
 
     Private Sub Application_DocumentChange() Handles Application.DocumentChange

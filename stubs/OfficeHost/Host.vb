@@ -177,6 +177,12 @@ Public Class Host
         Text = host.Name
         Size = New Size(1000, 700)
         Controls.Add(If(host.Name = "Outlook", CType(New OutlookView(host), Control), _status))
+        If host.Name = "Word" Then
+            ' Word's document takes text dropped on it, at the selection.
+            _status.AllowDrop = True
+            AddHandler _status.DragEnter, Sub(sender, e) e.Effect = If(e.Data.GetDataPresent(DataFormats.Text), e.AllowedEffect And DragDropEffects.Move, DragDropEffects.None)
+            AddHandler _status.DragDrop, Sub(sender, e) host.Application.Selection.TypeText(CStr(e.Data.GetData(DataFormats.Text)))
+        End If
         Controls.Add(_panes)
         Controls.Add(New RibbonView(host))
         If host.Factory.CustomTaskPanes IsNot Nothing Then

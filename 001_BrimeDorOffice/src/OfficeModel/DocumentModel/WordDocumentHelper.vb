@@ -671,6 +671,8 @@ Namespace OfficeModel.DocumentModel
             mergeDocument.MailMerge.OpenDataSource(dataSource)
             uiHelper(By.Index, DataFields.MailMergeDataSource) = dataSource
             uiHelper(By.Index, DataFields.MailMergeGroup) = mailMergeGroup
+            ' As after a merge field is put in: the ribbon offers the merge once a data source is attached.
+            uiHelper.GetOfficeWrapper().OnDocumentChanged()
         End Sub
 
         ''' <summary>
