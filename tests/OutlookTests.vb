@@ -87,6 +87,13 @@ Public Class OutlookTests
     End Sub
 
     <Fact>
+    Public Sub DownloadContactsShowsItsFormInTheTaskPaneAtItsWidth()
+        Host.Callback("GALNENIXActionsGroupDownloadContact_Click", "GALNENIXActionsGroupDownloadContact")
+        Dim pane = Host.Factory.CustomTaskPanes.Single(Function(p) p.Visible)
+        Assert.True(pane.Width >= New BrimeDor.Office.PlugIns.DownloadContactForm().Width)
+    End Sub
+
+    <Fact>
     Public Sub SavesTheMailOfAnOpenMailWindow()
         Dim mail As OutlookInterop.MailItem = Arrived("bob@example.org", "Invoice 43", "Due in 30 days.")
         mail.Display()

@@ -510,7 +510,7 @@ namespace Microsoft.Office.Interop.Outlook
         public Folders Folders => Root;
         public NameSpace GetNamespace(string Type) => this;
         public MAPIFolder GetDefaultFolder(OlDefaultFolders FolderType) => _defaults[FolderType];
-        public Inspector ActiveInspector() => Inspectors.LastOrDefault();
+        public Inspector ActiveInspector() => ActiveWindow() as Inspector;
         private WindowsClass<Outlook.Explorer, ExplorersEvents_NewExplorerEventHandler> _explorers = new WindowsClass<Outlook.Explorer, ExplorersEvents_NewExplorerEventHandler>();
         private WindowsClass<Inspector, InspectorsEvents_NewInspectorEventHandler> _inspectors = new WindowsClass<Inspector, InspectorsEvents_NewInspectorEventHandler>();
         Explorers Application.Explorers => _explorers;
@@ -522,7 +522,9 @@ namespace Microsoft.Office.Interop.Outlook
             return all.FirstOrDefault(f => f.EntryID == EntryIDFolder) ?? throw new COMException("The folder does not exist.");
         }
         public Explorer ActiveExplorer() => Explorer;
-        public object ActiveWindow() => (object)ActiveInspector() ?? Explorer;
+        /// <summary>The window activated last, as in Outlook: the main window unless an open item window was activated after it.</summary>
+        public object ActiveWindow() => _active is InspectorClass inspector && Inspectors.Contains(inspector) ? inspector : (object)Explorer;
+        internal object _active;
         public void Quit() => Inspectors.Clear();
 
         public dynamic GetItemFromID(string EntryIDItem, [Optional] object EntryIDStore)
@@ -565,6 +567,7 @@ namespace Microsoft.Office.Interop.Outlook
             Inspectors.Remove(inspector);
             Inspectors.Add(inspector);
             if (opened) Events.Fire(_inspectors.Raise, inspector);
+            _active = inspector;
             inspector.OnActivate();
             return inspector;
         }
@@ -1272,7 +1275,7 @@ namespace Microsoft.Office.Interop.Outlook.StandIn
 
         public void Activate()
         {
-            _application.Inspectors.Clear();
+            _application._active = this;
             Events.Fire(_activate);
         }
 

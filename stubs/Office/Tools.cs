@@ -20,12 +20,24 @@ namespace Microsoft.Office.Tools
             Control = control;
             Title = title;
             Window = window;
-            Width = control.Width;
+            _width = control.Width;
         }
         public UserControl Control { get; }
         public string Title { get; }
         public object Window { get; }
-        public int Width { get; set; }
+        private int _width;
+        /// <summary>As in Office, setting the width resizes the pane: the host follows WidthChanged.</summary>
+        public int Width
+        {
+            get => _width;
+            set
+            {
+                if (_width == value) return;
+                _width = value;
+                WidthChanged?.Invoke(this, EventArgs.Empty);
+            }
+        }
+        public event EventHandler WidthChanged;
         public int Height { get; set; }
         public MsoCTPDockPosition DockPosition { get; set; } = MsoCTPDockPosition.msoCTPDockPositionRight;
         public event EventHandler VisibleChanged;

@@ -177,6 +177,8 @@ Public Class Host
         Text = host.Name
         Size = New Size(1000, 700)
         Controls.Add(If(host.Name = "Outlook", CType(New OutlookView(host), Control), _status))
+        ' Outlook's main window becomes the active one when it is activated.
+        If host.Name = "Outlook" Then AddHandler Activated, Sub() host.Application.ActiveExplorer().Activate()
         If host.Name = "Word" Then
             ' Word's document takes text dropped on it, at the selection.
             _status.AllowDrop = True
@@ -191,11 +193,13 @@ Public Class Host
             Next
             AddHandler host.Factory.CustomTaskPanes.PaneAdded, Sub(pane, e) Watch(DirectCast(pane, CustomTaskPane))
         End If
+        AddHandler _panes.Resize, Sub() If _panes.Controls.Count > 0 Then _panes.Controls(0).Size = _panes.ClientSize
         host.OpenDocument(file)
     End Sub
 
     Private Sub Watch(ByVal pane As CustomTaskPane)
         AddHandler pane.VisibleChanged, Sub() ShowPanes()
+        AddHandler pane.WidthChanged, Sub() ShowPanes()
         ShowPanes()
     End Sub
 
@@ -208,10 +212,13 @@ Public Class Host
         Dim shown As CustomTaskPane = _host.Factory.CustomTaskPanes.LastOrDefault(Function(p) p.Visible)
         _panes.Controls.Clear()
         If shown IsNot Nothing Then
-            shown.Control.Dock = DockStyle.Fill
+            ' As in Office, the pane sizes its control when the pane is sized, and a control that
+            ' widens itself is not held back (the add-in then widens the pane).
+            shown.Control.Dock = DockStyle.None
             shown.Control.Visible = True
             _panes.Width = Math.Max(shown.Width, 300)
             _panes.Controls.Add(shown.Control)
+            shown.Control.Bounds = New Rectangle(Point.Empty, _panes.ClientSize)
         End If
         _panes.Visible = shown IsNot Nothing
     End Sub
@@ -309,8 +316,17 @@ Public Class RibbonView
                 If control.@getItemCount IsNot Nothing Then AddHandler menu.DropDownOpening, Sub() FillItems(control, menu)
                 Return Register(control, menu)
             Case "editBox"
-                Dim box As New ToolStripTextBox With {.Width = 160}
-                AddHandler box.KeyDown, Sub(sender, e) If e.KeyCode = Keys.Enter Then _host.CallbackIn(_context, control.@onChange, control.@id, box.Text)
+                ' Mono sizes an auto-sized box to nothing: the box keeps its width.
+                Dim box As New ToolStripTextBox With {.AutoSize = False, .Width = 160}
+                ' As Office does, the text is passed on Enter and when the box loses the focus with a changed text.
+                Dim passed As String = String.Empty
+                Dim pass = Sub()
+                               If box.Text = passed Then Return
+                               passed = box.Text
+                               _host.CallbackIn(_context, control.@onChange, control.@id, box.Text)
+                           End Sub
+                AddHandler box.KeyDown, Sub(sender, e) If e.KeyCode = Keys.Enter Then pass()
+                AddHandler box.Leave, Sub() pass()
                 Return Register(control, box)
             Case "separator", "menuSeparator"
                 Return New ToolStripSeparator()
@@ -524,8 +540,10 @@ Public Class OutlookView
         _items.Visible = Not folder.WebViewOn
         _items.Items.Clear()
         For Each item As Object In folder.Items
-            Dim from As String = If(TypeOf item Is Microsoft.Office.Interop.Outlook.MailItem, item.SenderEmailAddress, "")
-            _items.Items.Add(New ListViewItem({from, item.Subject}) With {.Tag = item})
+            ' A contact is listed by its own fields: e-mail, and name with company.
+            Dim contact As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.ContactItem
+            Dim from As String = If(contact, item.Email1Address, If(TypeOf item Is Microsoft.Office.Interop.Outlook.MailItem, item.SenderEmailAddress, ""))
+            _items.Items.Add(New ListViewItem({from, If(contact, item.FullName & " (" & item.CompanyName & ")", item.Subject)}) With {.Tag = item})
         Next
     End Sub
 
@@ -539,10 +557,12 @@ Public Class OutlookView
     Private Sub ShowInspector(ByVal inspector As Microsoft.Office.Interop.Outlook.Inspector)
         Dim item As Object = inspector.CurrentItem
         Dim compose As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.MailItem AndAlso Not item.Sent
-        Dim window As New Form With {.Text = If(item.Subject, "Untitled"), .Size = New Size(800, 500)}
-        Dim text As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ReadOnly = Not compose, .Text = item.Body}
-        Dim header As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not compose, .Text = If(compose, item.To, item.SenderEmailAddress)}
-        Dim subject As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not compose, .Text = item.Subject}
+        ' A contact shows its own fields: name, e-mail and company.
+        Dim contact As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.ContactItem
+        Dim window As New Form With {.Text = If(contact, item.FullName, If(item.Subject, "Untitled")), .Size = New Size(800, 500)}
+        Dim text As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ReadOnly = Not compose, .Text = If(contact, item.CompanyName, item.Body)}
+        Dim header As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not compose, .Text = If(contact, item.Email1Address, If(compose, item.To, item.SenderEmailAddress))}
+        Dim subject As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not compose, .Text = If(contact, item.FullName, item.Subject)}
         window.Controls.Add(text)
         window.Controls.Add(subject)
         window.Controls.Add(header)
