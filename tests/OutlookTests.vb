@@ -89,7 +89,8 @@ Public Class OutlookTests
     <Fact>
     Public Sub DownloadContactsShowsItsFormInTheTaskPaneAtItsWidth()
         Host.Callback("GALNENIXActionsGroupDownloadContact_Click", "GALNENIXActionsGroupDownloadContact")
-        Dim pane = Host.Factory.CustomTaskPanes.Single(Function(p) p.Visible)
+        Dim pane = Host.Factory.CustomTaskPanes.Single(Function(p) p.Title = "Calvetro Task Pane")
+        Assert.True(pane.Visible)
         Assert.True(pane.Width >= New BrimeDor.Office.PlugIns.DownloadContactForm().Width)
     End Sub
 
