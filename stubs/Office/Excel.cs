@@ -126,11 +126,10 @@ namespace Microsoft.Office.Interop.Excel
         internal int Row, Column;
     }
 
-    /// <summary>The in-memory Excel; "Excel.Application" for CreateObject.</summary>
+    /// <summary>The in-memory Excel; "Excel.Application" for CreateObject. As in Excel, each New Application is an Excel of its own.</summary>
     [ProgId("Excel.Application")]
     public class ApplicationClass : Application, Workbooks
     {
-        private readonly ApplicationClass _main;
         internal readonly List<WorkbookClass> OpenWorkbooks = new List<WorkbookClass>();
         internal WorkbookClass Active;
         internal RangeClass SelectionRange;
@@ -141,17 +140,14 @@ namespace Microsoft.Office.Interop.Excel
         private int _sheetsInNewWorkbook = 1;
         private bool _alertBeforeOverwriting = true, _displayAlerts = true, _visible;
 
-        /// <summary>As in Excel, New Application starts an Excel of its own.</summary>
-        public ApplicationClass() { _main = this; }
-
-        public Application Application => _main;
+        public Application Application => this;
         public Microsoft.Office.Core.COMAddIns COMAddIns => _addIns;
         private AppEvents_WorkbookEventHandler _workbookOpen, _newWorkbook, _workbookActivate;
         private AppEvents_WorkbookBeforeCloseEventHandler _workbookBeforeClose;
-        public event AppEvents_WorkbookEventHandler WorkbookOpen { add => _main._workbookOpen += value; remove => _main._workbookOpen -= value; }
-        public event AppEvents_WorkbookEventHandler NewWorkbook { add => _main._newWorkbook += value; remove => _main._newWorkbook -= value; }
-        public event AppEvents_WorkbookEventHandler WorkbookActivate { add => _main._workbookActivate += value; remove => _main._workbookActivate -= value; }
-        public event AppEvents_WorkbookBeforeCloseEventHandler WorkbookBeforeClose { add => _main._workbookBeforeClose += value; remove => _main._workbookBeforeClose -= value; }
+        public event AppEvents_WorkbookEventHandler WorkbookOpen { add => _workbookOpen += value; remove => _workbookOpen -= value; }
+        public event AppEvents_WorkbookEventHandler NewWorkbook { add => _newWorkbook += value; remove => _newWorkbook -= value; }
+        public event AppEvents_WorkbookEventHandler WorkbookActivate { add => _workbookActivate += value; remove => _workbookActivate -= value; }
+        public event AppEvents_WorkbookBeforeCloseEventHandler WorkbookBeforeClose { add => _workbookBeforeClose += value; remove => _workbookBeforeClose -= value; }
 
         /// <summary>Asks the add-ins whether the workbook may close.</summary>
         internal bool MayClose(WorkbookClass workbook)
@@ -161,22 +157,22 @@ namespace Microsoft.Office.Interop.Excel
             return !cancel;
         }
 
-        public Workbook ActiveWorkbook => _main.Active;
-        public Window ActiveWindow => _main.Active;
-        public Workbooks Workbooks => _main;
-        public dynamic ActiveSheet => _main.Active?.ActiveSheet;
-        public dynamic Selection => _main.SelectionRange;
-        public Range ActiveCell => _main.SelectionRange == null ? null : new RangeClass(_main.SelectionRange.Sheet, _main.SelectionRange.Row, _main.SelectionRange.Column, _main.SelectionRange.Row, _main.SelectionRange.Column);
-        public Sheets Worksheets => _main.Active?.Worksheets;
-        public int SheetsInNewWorkbook { get => _main._sheetsInNewWorkbook; set => _main._sheetsInNewWorkbook = value; }
-        public bool AlertBeforeOverwriting { get => _main._alertBeforeOverwriting; set => _main._alertBeforeOverwriting = value; }
-        public bool DisplayAlerts { get => _main._displayAlerts; set => _main._displayAlerts = value; }
-        public bool Visible { get => _main._visible; set => _main._visible = value; }
+        public Workbook ActiveWorkbook => Active;
+        public Window ActiveWindow => Active;
+        public Workbooks Workbooks => this;
+        public dynamic ActiveSheet => Active?.ActiveSheet;
+        public dynamic Selection => SelectionRange;
+        public Range ActiveCell => SelectionRange == null ? null : new RangeClass(SelectionRange.Sheet, SelectionRange.Row, SelectionRange.Column, SelectionRange.Row, SelectionRange.Column);
+        public Sheets Worksheets => Active?.Worksheets;
+        public int SheetsInNewWorkbook { get => _sheetsInNewWorkbook; set => _sheetsInNewWorkbook = value; }
+        public bool AlertBeforeOverwriting { get => _alertBeforeOverwriting; set => _alertBeforeOverwriting = value; }
+        public bool DisplayAlerts { get => _displayAlerts; set => _displayAlerts = value; }
+        public bool Visible { get => _visible; set => _visible = value; }
         public string Version => "16.0";
 
         public void Quit()
         {
-            foreach (var workbook in _main.OpenWorkbooks.ToList()) workbook.Close(false);
+            foreach (var workbook in OpenWorkbooks.ToList()) workbook.Close(false);
         }
 
         public int Count => OpenWorkbooks.Count;
