@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports BrimeDor.Office
 Imports BrimeDor.Office.Host
 Imports BrimeDor.Office.OfficeModel.DocumentModel
@@ -42,6 +43,18 @@ Public Class OutlookTests
         Assert.Contains("GALNENIXSearchBox", ids)
         Assert.Equal("Save as", Host.Callback("GetLabel", "GALNENIXMailSaveAsRibbon"))
         Assert.Contains("MailSaveRibbonSplitButton_btn", Host.Ribbon.GetCustomUI("Microsoft.Outlook.Mail.Read"))
+    End Sub
+
+    ''' <summary>A sign-in that the user makes (here once the session has ended) refreshes the ribbon, as Refresh does, so the galleries of the menu preferences that it reads show.</summary>
+    <Fact>
+    Public Sub ASignInRefreshesTheRibbon()
+        Dim view As New RibbonView(Host)
+        Dim myWork = view.TabPages.Cast(Of TabPage)().SelectMany(Function(page) page.Controls.OfType(Of ToolStrip)().Single().Items.Cast(Of ToolStripItem)()).Single(Function(item) item.Text = "My Work")
+        myWork.Available = False
+        Client.ApplicationContext.Current.ClearSession()
+        ' Save and the other actions sign in so (here with the profile that the first sign-in stored).
+        Assert.True(OfficeCore.DoLogIn())
+        Assert.True(myWork.Available)
     End Sub
 
     <Fact>

@@ -45,6 +45,9 @@ Public Module OfficeCore
         End Get
     End Property
 
+    ''' <summary>Raised once DoLogIn has signed the user in and read the settings, which the menus show.</summary>
+    Public Event SignedIn()
+
     Public Function IsCurrentUserLogedIn() As Boolean
         Return ApplicationContext.Current IsNot Nothing AndAlso ApplicationContext.Current.User IsNot Nothing AndAlso ApplicationContext.Current.User.IsAuthenticated
     End Function
@@ -68,6 +71,7 @@ Public Module OfficeCore
             ' The web sites signed in to make the web sites history that the office settings list.
             Setting.LastUsedWebsite = ApplicationContext.Current.ServerUrl
             Setting.Load(GetUserSettingsFrom.Smart, True)
+            RaiseEvent SignedIn()
         End If
         Return signedIn
     End Function

@@ -99,6 +99,8 @@ Public Class SynergyRibbon
     ''' last-used search entity, with Documents as the default.
     ''' </summary>
     Public Sub Ribbon_Load(ByVal ribbonUI As Microsoft.Office.Core.IRibbonUI)
+        ' A sign-in reads the menu preferences, so it refreshes the ribbon as Refresh does.
+        If ribbon Is Nothing Then AddHandler OfficeCore.SignedIn, Sub() ribbon.Invalidate()
         ribbon = ribbonUI
         Globals.CalvetroAddin._selectedSearchEntity = OfficeCore.Setting.MSOutlook.LastUsedSearchEntity(SearchEntity.Documents)
         saveatsend_isDirty = False

@@ -178,6 +178,7 @@ Partial Public NotInheritable Class CalvetroAddIn
         AddHandler Application.Explorers.NewExplorer, AddressOf Explorers_NewExplorer
         AddHandler Application.Inspectors.NewInspector, AddressOf Inspectors_NewInspector
 
+        AddHandler OfficeCore.SignedIn, AddressOf RefreshMenuAndToolBar
         Dim login As New RunLogin()
         If OfficeCore.GetOfficeApplicationMajorVersion(Application.Version) < 14 Then
             AddMenubar()
