@@ -137,13 +137,9 @@ Public Class OutlookTests
         Dim application As OutlookInterop.ApplicationClass = Host.Application
         Dim inbox As OutlookInterop.MAPIFolder = application.GetDefaultFolder(OutlookInterop.OlDefaultFolders.olFolderInbox)
         Dim projects As OutlookInterop.MAPIFolder = inbox.Folders.Add("Projects")
-        ' What Folder autosave's dialog keeps for the folder (its document type is picked in a browser page, which Mono cannot show).
-        Dim parameters = DocumentController.Current.PrepareTemplate(Outlook.FolderManager.DummyUIHelper)
-        parameters.Data.Type = 1
-        Outlook.FolderManager.Instance.Setting(projects.EntryID) = True
-        Outlook.FolderManager.Instance.Setting.Data(projects.EntryID) = parameters
-        Outlook.FolderManager.Instance.Setting.Save(Outlook.SettingFiles.Both)
-        Outlook.FolderManager.Instance.AttachFolderWrapper(projects)
+        ' The folder's autosave settings as its context menu's dialog stores them: the type of incoming e-mail.
+        Press(Of Outlook.frmFolderSetting)(Sub() Host.CallbackIn(projects, "FolderSetting_Click", "FolderSetting"), "btnSave")
+        Assert.Equal(1, Outlook.FolderManager.Instance.Setting.Data(projects.EntryID).Data.Type)
 
         Dim delivery As OutlookInterop.MailItem = application.Receive("karel.bakker@acme.example", "Delivery 12", "Twelve units delivered.")
         delivery.Move(projects)

@@ -58,7 +58,8 @@ Public Class TaskPaneTests
         Using settings As New CalvetroOfficeSettings(New PowerPointUIHelper().GetOfficeWrapper())
             settings.Show()
             Dim location As ComboBox = settings.Controls.Find("cboServiceLocation", True).Single()
-            Assert.Equal({other, ApplicationContext.Current.ServerUrl}, location.Items.Cast(Of String)())
+            ' The history keeps the order in which the sites were first used, which other tests' sign-ins decide.
+            Assert.Equal({ApplicationContext.Current.ServerUrl, other}.OrderBy(Function(site) site), location.Items.Cast(Of String)().OrderBy(Function(site) site))
             Assert.Equal(ApplicationContext.Current.ServerUrl, location.Text)
             DirectCast(settings.Controls.Find("chkAlwaysShowCalvetroTaskPane", True).Single(), CheckBox).Checked = True
             Click(settings, "btnOk")

@@ -38,6 +38,11 @@ Public Class frmFolderSetting
             Else
                 ' This folder has no stored setting, so the dialog starts from a fresh template.
                 docData = DocumentController.Current.PrepareTemplate(FolderManager.DummyUIHelper)
+                ' Its mails are incoming ones, so they start with the document type of incoming e-mail
+                ' and its fields, loaded as a stored setting's are.
+                docData.Data.EnableDocumentTypeAutoRetrieval = True
+                docData.Data.Type = OfficeCore.Setting.MSOutlook.EmailManagement.DefaultDocumentTypeForIncomingEmail
+                docData.Data.TypeDescription = DocumentBusinessLayer.RetrieveDocumentTypeByDocumentTypeId(docData.Data.Type).TypeDescription
             End If
 
             embededForm = New SaveAsDocument(FolderManager.DummyUIHelper, docData, True)
@@ -65,6 +70,14 @@ Public Class frmFolderSetting
                 docData.Data.EnableDocumentTypeAutoRetrieval = False
             End If
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Mono's ShowDialog disables the application's other forms, the embedded one among them, until
+    ''' the dialog closes: it is enabled again as the dialog's window is made, before it loads.
+    ''' </summary>
+    Private Sub frmFolderSetting_HandleCreated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.HandleCreated
+        embededForm.Enabled = True
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click

@@ -633,6 +633,8 @@ namespace Microsoft.Office.Interop.Outlook
 
         public ViewField Insert(string PropertyName, [Optional] object Index)
         {
+            // As in Outlook, a field is in a view once.
+            if (_fields.Any(f => f.ViewXMLSchemaName == PropertyName)) throw new COMException("The field is already in the view.");
             var field = new ViewFieldClass(PropertyName);
             _fields.Insert(Index is int i ? i - 1 : _fields.Count, field);
             return field;
@@ -665,7 +667,8 @@ namespace Microsoft.Office.Interop.Outlook
         }
 
         public string Name { get; }
-        public string EntryID { get; } = Guid.NewGuid().ToString("N");
+        /// <summary>As Outlook's, the same from one start to the next: made of the folder's path.</summary>
+        public string EntryID => BitConverter.ToString(System.Text.Encoding.UTF8.GetBytes(FolderPath)).Replace("-", "");
         public string FolderPath => (_parent == null ? "\\" : _parent.FolderPath + "\\") + Name;
         public OlItemType DefaultItemType { get; }
         private ItemsClass _items;

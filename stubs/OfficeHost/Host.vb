@@ -168,7 +168,6 @@ Public Class Host
     End Sub
 
     Private ReadOnly _host As AddInHost
-    Private ReadOnly _panes As New Panel With {.Dock = DockStyle.Right, .Visible = False}
     Private ReadOnly _status As New Label With {.Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleCenter}
     Private WithEvents _title As New Timer With {.Interval = 1000, .Enabled = True}
 
@@ -185,42 +184,10 @@ Public Class Host
             AddHandler _status.DragEnter, Sub(sender, e) e.Effect = If(e.Data.GetDataPresent(DataFormats.Text), e.AllowedEffect And DragDropEffects.Move, DragDropEffects.None)
             AddHandler _status.DragDrop, Sub(sender, e) host.Application.Selection.TypeText(CStr(e.Data.GetData(DataFormats.Text)))
         End If
-        Controls.Add(_panes)
+        ' The main window's task panes: all but those of Outlook's item windows.
+        Controls.Add(New TaskPaneArea(host, Function(pane) Not TypeOf pane.Window Is Microsoft.Office.Interop.Outlook.Inspector))
         Controls.Add(New RibbonView(host))
-        If host.Factory.CustomTaskPanes IsNot Nothing Then
-            For Each pane As CustomTaskPane In host.Factory.CustomTaskPanes
-                Watch(pane)
-            Next
-            AddHandler host.Factory.CustomTaskPanes.PaneAdded, Sub(pane, e) Watch(DirectCast(pane, CustomTaskPane))
-        End If
-        AddHandler _panes.Resize, Sub() If _panes.Controls.Count > 0 Then _panes.Controls(0).Size = _panes.ClientSize
         host.OpenDocument(file)
-    End Sub
-
-    Private Sub Watch(ByVal pane As CustomTaskPane)
-        AddHandler pane.VisibleChanged, Sub() ShowPanes()
-        AddHandler pane.WidthChanged, Sub() ShowPanes()
-        ShowPanes()
-    End Sub
-
-    ''' <summary>Shows the visible task pane beside the document.</summary>
-    Private Sub ShowPanes()
-        If InvokeRequired Then
-            BeginInvoke(New MethodInvoker(AddressOf ShowPanes))
-            Return
-        End If
-        Dim shown As CustomTaskPane = _host.Factory.CustomTaskPanes.LastOrDefault(Function(p) p.Visible)
-        _panes.Controls.Clear()
-        If shown IsNot Nothing Then
-            ' As in Office, the pane sizes its control when the pane is sized, and a control that
-            ' widens itself is not held back (the add-in then widens the pane).
-            shown.Control.Dock = DockStyle.None
-            shown.Control.Visible = True
-            _panes.Width = Math.Max(shown.Width, 300)
-            _panes.Controls.Add(shown.Control)
-            shown.Control.Bounds = New Rectangle(Point.Empty, _panes.ClientSize)
-        End If
-        _panes.Visible = shown IsNot Nothing
     End Sub
 
     Private Sub _title_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _title.Tick
@@ -242,6 +209,57 @@ Public Class Host
         If _host.Name = "Outlook" Then _host.Application.ActiveExplorer().CloseWindow()
         _host.Shutdown()
         MyBase.OnFormClosed(e)
+    End Sub
+
+End Class
+
+''' <summary>The visible task pane of a window (in Office each window has its own) beside its content.</summary>
+Public Class TaskPaneArea
+    Inherits Panel
+
+    Private ReadOnly _host As AddInHost
+    Private ReadOnly _ofWindow As Func(Of CustomTaskPane, Boolean)
+
+    ''' <summary>The panes that ofWindow says belong to the window.</summary>
+    Public Sub New(ByVal host As AddInHost, ByVal ofWindow As Func(Of CustomTaskPane, Boolean))
+        _host = host
+        _ofWindow = ofWindow
+        Dock = DockStyle.Right
+        Visible = False
+        If host.Factory.CustomTaskPanes IsNot Nothing Then
+            For Each pane As CustomTaskPane In host.Factory.CustomTaskPanes
+                Watch(pane)
+            Next
+            AddHandler host.Factory.CustomTaskPanes.PaneAdded, Sub(pane, e) Watch(DirectCast(pane, CustomTaskPane))
+        End If
+        AddHandler Resize, Sub() If Controls.Count > 0 Then Controls(0).Size = ClientSize
+    End Sub
+
+    Private Sub Watch(ByVal pane As CustomTaskPane)
+        If Not _ofWindow(pane) Then Return
+        AddHandler pane.VisibleChanged, Sub() ShowPanes()
+        AddHandler pane.WidthChanged, Sub() ShowPanes()
+        ShowPanes()
+    End Sub
+
+    Private Sub ShowPanes()
+        If IsDisposed Then Return
+        If InvokeRequired Then
+            BeginInvoke(New MethodInvoker(AddressOf ShowPanes))
+            Return
+        End If
+        Dim shown As CustomTaskPane = _host.Factory.CustomTaskPanes.LastOrDefault(Function(p) p.Visible AndAlso _ofWindow(p))
+        Controls.Clear()
+        If shown IsNot Nothing Then
+            ' As in Office, the pane sizes its control when the pane is sized, and a control that
+            ' widens itself is not held back (the add-in then widens the pane).
+            shown.Control.Dock = DockStyle.None
+            shown.Control.Visible = True
+            Width = Math.Max(shown.Width, 300)
+            Controls.Add(shown.Control)
+            shown.Control.Bounds = New Rectangle(Point.Empty, ClientSize)
+        End If
+        Visible = shown IsNot Nothing
     End Sub
 
 End Class
@@ -374,7 +392,10 @@ Public Class RibbonView
         If control.@onAction Is Nothing Then Return
         Try
             If control.Name.LocalName = "toggleButton" Then
-                _host.CallbackIn(_context, control.@onAction, control.@id, Not Pressed(item))
+                ' As Office does, a click flips the toggle before the add-in hears of it.
+                Dim down As Boolean = Not Pressed(item)
+                SetPressed(item, down)
+                _host.CallbackIn(_context, control.@onAction, control.@id, down)
             Else
                 _host.CallbackIn(_context, control.@onAction, control.@id)
             End If
@@ -386,6 +407,11 @@ Public Class RibbonView
     Private Shared Function Pressed(ByVal item As ToolStripItem) As Boolean
         Return If(TypeOf item Is ToolStripButton, DirectCast(item, ToolStripButton).Checked, TypeOf item Is ToolStripMenuItem AndAlso DirectCast(item, ToolStripMenuItem).Checked)
     End Function
+
+    Private Shared Sub SetPressed(ByVal item As ToolStripItem, ByVal down As Boolean)
+        If TypeOf item Is ToolStripButton Then DirectCast(item, ToolStripButton).Checked = down
+        If TypeOf item Is ToolStripMenuItem Then DirectCast(item, ToolStripMenuItem).Checked = down
+    End Sub
 
     ''' <summary>Reads the states of the control with the id again, or of every control (id Nothing).</summary>
     Private Overloads Sub Refresh(ByVal id As String)
@@ -412,10 +438,7 @@ Public Class RibbonView
             Dim visible As Object = State(control, "Visible")
             If visible IsNot Nothing Then item.Visible = CBool(visible)
             Dim down As Object = State(control, "Pressed")
-            If down IsNot Nothing Then
-                If TypeOf item Is ToolStripButton Then DirectCast(item, ToolStripButton).Checked = CBool(down)
-                If TypeOf item Is ToolStripMenuItem Then DirectCast(item, ToolStripMenuItem).Checked = CBool(down)
-            End If
+            If down IsNot Nothing Then SetPressed(item, CBool(down))
         Next
     End Sub
 
@@ -469,14 +492,24 @@ Public Class OutlookView
         _host = host
         _explorer = host.Application.ActiveExplorer()
         Dock = DockStyle.Fill
-        _items.Columns.Add("From", 220)
-        _items.Columns.Add("Subject", 400)
         Panel1.Controls.Add(_folders)
         Panel2.Controls.Add(_items)
         Panel2.Controls.Add(_web)
-        Dim newMail As New Button With {.Text = "New mail", .Dock = DockStyle.Bottom}
-        AddHandler newMail.Click, Sub() host.Application.CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olMailItem).Display()
-        Panel1.Controls.Add(newMail)
+        ' As Outlook's New, an item of the current folder's kind (a mail, in the Calendar an appointment).
+        Dim newItem As New Button With {.Text = "New", .Dock = DockStyle.Bottom}
+        AddHandler newItem.Click, Sub() host.Application.CreateItem(_explorer.CurrentFolder.DefaultItemType).Display()
+        Panel1.Controls.Add(newItem)
+        ' As in Outlook, the selected items dragged onto a folder move there.
+        AddHandler _items.ItemDrag, Sub() _items.DoDragDrop(_items.SelectedItems.Cast(Of ListViewItem)().Select(Function(i) i.Tag).ToArray(), DragDropEffects.Move)
+        _folders.AllowDrop = True
+        AddHandler _folders.DragOver, Sub(sender, e) e.Effect = If(e.Data.GetDataPresent(GetType(Object())), DragDropEffects.Move, DragDropEffects.None)
+        AddHandler _folders.DragDrop, Sub(sender, e)
+                                          Dim index As Integer = _folders.IndexFromPoint(_folders.PointToClient(New Point(e.X, e.Y)))
+                                          If index < 0 Then Return
+                                          For Each item As Object In DirectCast(e.Data.GetData(GetType(Object())), Object())
+                                              item.Move(DirectCast(_folders.Items(index), FolderEntry).Folder)
+                                          Next
+                                      End Sub
         AddHandler _folders.SelectedIndexChanged, Sub() If _folders.SelectedItem IsNot Nothing Then _explorer.CurrentFolder = DirectCast(_folders.SelectedItem, FolderEntry).Folder
         AddHandler _items.SelectedIndexChanged, Sub() _explorer.Select(_items.SelectedItems.Cast(Of ListViewItem)().Select(Function(i) i.Tag).ToArray())
         AddHandler _items.DoubleClick, Sub() If _items.SelectedItems.Count = 1 Then _items.SelectedItems(0).Tag.Display()
@@ -532,41 +565,89 @@ Public Class OutlookView
         ShowFolder()
     End Sub
 
-    ''' <summary>The current folder's items, or its web view's address.</summary>
+    ''' <summary>The columns of the folder's table view (the add-in adds Saved to a mail folder's).</summary>
+    Private Shared Function Fields(ByVal folder As Object) As Object()
+        Return DirectCast(folder.CurrentView.ViewFields, IEnumerable).Cast(Of Object)().ToArray()
+    End Function
+
+    ''' <summary>An item's value in a column: its sender, subject or received time, else its user property of that name.</summary>
+    Private Shared Function Cell(ByVal item As Object, ByVal field As Object) As String
+        ' A contact is listed by its own fields: e-mail, and name with company.
+        Dim contact As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.ContactItem
+        Dim mail As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.MailItem
+        Select Case CStr(field.ViewXMLSchemaName)
+            Case "From" : Return If(contact, item.Email1Address, If(mail, item.SenderEmailAddress, ""))
+            Case "Subject" : Return If(contact, item.FullName & " (" & item.CompanyName & ")", item.Subject)
+            Case "Received" : Return If(mail, CStr(item.ReceivedTime), "")
+        End Select
+        Dim value As Object = item.UserProperties.Find(field.ViewXMLSchemaName)
+        Return If(value Is Nothing, "", CStr(value.Value))
+    End Function
+
+    ''' <summary>The current folder's items in the columns of its view, or its web view's address.</summary>
     Private Sub ShowFolder()
         Dim folder As Object = _explorer.CurrentFolder
+        _shown = folder
         _web.Text = "Web view: " & folder.WebViewURL
         _web.Visible = folder.WebViewOn
         _items.Visible = Not folder.WebViewOn
         _items.Items.Clear()
+        _items.Columns.Clear()
+        For Each field As Object In Fields(folder)
+            _items.Columns.Add(CStr(field.ColumnFormat.Label), If(field.ViewXMLSchemaName = "Subject", 360, 180))
+        Next
         For Each item As Object In folder.Items
-            ' A contact is listed by its own fields: e-mail, and name with company.
-            Dim contact As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.ContactItem
-            Dim from As String = If(contact, item.Email1Address, If(TypeOf item Is Microsoft.Office.Interop.Outlook.MailItem, item.SenderEmailAddress, ""))
-            _items.Items.Add(New ListViewItem({from, If(contact, item.FullName & " (" & item.CompanyName & ")", item.Subject)}) With {.Tag = item})
+            _items.Items.Add(New ListViewItem(Fields(folder).Select(Function(field) Cell(item, field)).ToArray()) With {.Tag = item})
         Next
     End Sub
+
+    Private _shown As Object
 
     Private Sub _refresh_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _refresh.Tick
         Dim folder As Object = _explorer.CurrentFolder
         If _folders.Items.Count <> AllFolders(_host.Application.Session.Folders, 0).Count() Then ShowFolders()
-        If folder.WebViewOn = _items.Visible OrElse (Not folder.WebViewOn AndAlso _items.Items.Count <> folder.Items.Count) OrElse _web.Text <> "Web view: " & folder.WebViewURL Then ShowFolder()
+        If folder IsNot _shown OrElse folder.WebViewOn = _items.Visible OrElse (Not folder.WebViewOn AndAlso _items.Items.Count <> folder.Items.Count) OrElse _web.Text <> "Web view: " & folder.WebViewURL OrElse _items.Columns.Count <> Fields(folder).Length Then
+            ShowFolder()
+            Return
+        End If
+        ' The values change as the add-in saves (Saved).
+        For Each shown As ListViewItem In _items.Items
+            For Each column As Integer In Enumerable.Range(0, _items.Columns.Count)
+                Dim value As String = Cell(shown.Tag, Fields(folder)(column))
+                If shown.SubItems(column).Text <> value Then shown.SubItems(column).Text = value
+            Next
+        Next
     End Sub
 
     ''' <summary>A window for the opened item: a mail's ribbon (read or compose) and its subject, addresses and text.</summary>
     Private Sub ShowInspector(ByVal inspector As Microsoft.Office.Interop.Outlook.Inspector)
         Dim item As Object = inspector.CurrentItem
         Dim compose As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.MailItem AndAlso Not item.Sent
-        ' A contact shows its own fields: name, e-mail and company.
+        ' A contact shows its own fields: name, e-mail and company; an appointment its subject, location and text.
         Dim contact As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.ContactItem
-        Dim window As New Form With {.Text = If(contact, item.FullName, If(item.Subject, "Untitled")), .Size = New Size(800, 500)}
-        Dim text As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ReadOnly = Not compose, .Text = If(contact, item.CompanyName, item.Body)}
-        Dim header As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not compose, .Text = If(contact, item.Email1Address, If(compose, item.To, item.SenderEmailAddress))}
-        Dim subject As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not compose, .Text = If(contact, item.FullName, item.Subject)}
+        Dim appointment As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.AppointmentItem
+        Dim window As New Form With {.Text = If(contact, item.FullName, If(item.Subject, "Untitled")), .Size = New Size(1000, 500)}
+        Dim text As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ReadOnly = Not (compose OrElse appointment), .Text = If(contact, item.CompanyName, item.Body)}
+        Dim header As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not (compose OrElse appointment), .Text = If(contact, item.Email1Address, If(appointment, item.Location, If(compose, item.To, item.SenderEmailAddress)))}
+        Dim subject As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not (compose OrElse appointment), .Text = If(contact, item.FullName, item.Subject)}
         window.Controls.Add(text)
         window.Controls.Add(subject)
         window.Controls.Add(header)
-        window.Controls.Add(New RibbonView(_host, If(compose, "Microsoft.Outlook.Mail.Compose", "Microsoft.Outlook.Mail.Read"), inspector))
+        ' The window's task panes (an appointment's pane of the add-in).
+        window.Controls.Add(New TaskPaneArea(_host, Function(pane) pane.Window Is inspector))
+        Dim ribbonId As String = If(appointment, "Microsoft.Outlook.Appointment", If(compose, "Microsoft.Outlook.Mail.Compose", "Microsoft.Outlook.Mail.Read"))
+        If _host.Ribbon.GetCustomUI(ribbonId) IsNot Nothing Then window.Controls.Add(New RibbonView(_host, ribbonId, inspector))
+        If appointment Then
+            Dim save As New Button With {.Text = "Save && Close", .Dock = DockStyle.Bottom}
+            AddHandler save.Click, Sub()
+                                       item.Subject = subject.Text
+                                       item.Location = header.Text
+                                       item.Body = text.Text
+                                       item.Save()
+                                       window.Close()
+                                   End Sub
+            window.Controls.Add(save)
+        End If
         If compose Then
             Dim send As New Button With {.Text = "Send", .Dock = DockStyle.Bottom}
             AddHandler send.Click, Sub()
