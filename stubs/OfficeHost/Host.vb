@@ -21,15 +21,17 @@ Public Class AddInHost
 
     ''' <summary>
     ''' Creates the application (PowerPoint, Word, Excel or Outlook) and starts its add-in,
-    ''' BrimeDor.Office.&lt;name&gt;; version, when given, is the application's (Outlook "12.0").
+    ''' BrimeDor.Office.&lt;name&gt;; version, when given, is the application's (Outlook "12.0");
+    ''' mailbox, Outlook's mails (a file, or a folder of them), there before the add-in starts.
     ''' </summary>
-    Public Sub New(ByVal name As String, Optional ByVal version As String = Nothing)
+    Public Sub New(ByVal name As String, Optional ByVal version As String = Nothing, Optional ByVal mailbox As String = Nothing)
         Me.Name = name
         Factory = If(name = "Outlook", New Microsoft.Office.Tools.Outlook.Factory(), New Factory())
         Dim standIn As Type = GetType(Factory).Assembly.GetType("Microsoft.Office.Interop." & name & ".ApplicationClass", True)
         Application = Activator.CreateInstance(standIn)
         standIn.GetMethod("Register")?.Invoke(Application, Nothing)
         If version IsNot Nothing Then Application.Version = version
+        If name = "Outlook" Then OpenDocument(mailbox)
         Dim startClass As Type = Assembly.Load("BrimeDor.Office." & name).GetTypes().First(Function(t) t.IsDefined(GetType(StartupObjectAttribute), False))
         AddIn = DirectCast(Activator.CreateInstance(startClass, {Factory, Me}), IAddInExtension)
         AddIn.Start()
@@ -164,7 +166,8 @@ Public Class Host
         Dim version As Integer = options.IndexOf("--version")
         Dim versionNumber As String = If(version > 0 AndAlso version + 1 < options.Count, options(version + 1) & ".0", Nothing)
         If version > 0 Then options.RemoveRange(version, Math.Min(2, options.Count - version))
-        Windows.Forms.Application.Run(New Host(New AddInHost(options(0), versionNumber), If(options.Count > 1, options(1), Nothing)))
+        Dim file As String = If(options.Count > 1, options(1), Nothing)
+        Windows.Forms.Application.Run(New Host(New AddInHost(options(0), versionNumber, file), file))
     End Sub
 
     Private ReadOnly _host As AddInHost
@@ -187,7 +190,7 @@ Public Class Host
         ' The main window's task panes: all but those of Outlook's item windows.
         Controls.Add(New TaskPaneArea(host, Function(pane) Not TypeOf pane.Window Is Microsoft.Office.Interop.Outlook.Inspector))
         Controls.Add(New RibbonView(host))
-        host.OpenDocument(file)
+        If host.Name <> "Outlook" Then host.OpenDocument(file)
     End Sub
 
     Private Sub _title_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _title.Tick
