@@ -630,9 +630,10 @@ Public Class OutlookView
         Dim contact As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.ContactItem
         Dim appointment As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.AppointmentItem
         Dim window As New Form With {.Text = If(contact, item.FullName, If(item.Subject, "Untitled")), .Size = New Size(1000, 500)}
-        Dim text As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ReadOnly = Not (compose OrElse appointment), .Text = If(contact, item.CompanyName, item.Body)}
-        Dim header As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not (compose OrElse appointment), .Text = If(contact, item.Email1Address, If(appointment, item.Location, If(compose, item.To, item.SenderEmailAddress)))}
-        Dim subject As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = Not (compose OrElse appointment), .Text = If(contact, item.FullName, item.Subject)}
+        Dim fixed As Boolean = Not (compose OrElse appointment)
+        Dim text As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ReadOnly = fixed, .Text = If(contact, item.CompanyName, item.Body)}
+        Dim header As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = fixed, .Text = If(contact, item.Email1Address, If(appointment, item.Location, If(compose, item.To, item.SenderEmailAddress)))}
+        Dim subject As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = fixed, .Text = If(contact, item.FullName, item.Subject)}
         window.Controls.Add(text)
         window.Controls.Add(subject)
         window.Controls.Add(header)
@@ -640,27 +641,17 @@ Public Class OutlookView
         window.Controls.Add(New TaskPaneArea(_host, Function(pane) pane.Window Is inspector))
         Dim ribbonId As String = If(appointment, "Microsoft.Outlook.Appointment", If(compose, "Microsoft.Outlook.Mail.Compose", "Microsoft.Outlook.Mail.Read"))
         If _host.Ribbon.GetCustomUI(ribbonId) IsNot Nothing Then window.Controls.Add(New RibbonView(_host, ribbonId, inspector))
-        If appointment Then
-            Dim save As New Button With {.Text = "Save && Close", .Dock = DockStyle.Bottom}
-            AddHandler save.Click, Sub()
-                                       item.Subject = subject.Text
-                                       item.Location = header.Text
-                                       item.Body = text.Text
-                                       item.Save()
-                                       window.Close()
-                                   End Sub
-            window.Controls.Add(save)
-        End If
-        If compose Then
-            Dim send As New Button With {.Text = "Send", .Dock = DockStyle.Bottom}
-            AddHandler send.Click, Sub()
-                                       item.To = header.Text
+        ' A new mail is sent, an appointment saved and closed.
+        If compose OrElse appointment Then
+            Dim done As New Button With {.Text = If(appointment, "Save && Close", "Send"), .Dock = DockStyle.Bottom}
+            AddHandler done.Click, Sub()
+                                       If appointment Then item.Location = header.Text Else item.To = header.Text
                                        item.Subject = subject.Text
                                        item.Body = text.Text
-                                       item.Send()
+                                       If appointment Then item.Save() Else item.Send()
                                        window.Close()
                                    End Sub
-            window.Controls.Add(send)
+            window.Controls.Add(done)
         End If
         AddHandler window.Activated, Sub() DirectCast(inspector, Microsoft.Office.Interop.Outlook._Inspector).Activate()
         AddHandler window.FormClosed, Sub() DirectCast(inspector, Microsoft.Office.Interop.Outlook._Inspector).Close(1)
