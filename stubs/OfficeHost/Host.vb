@@ -338,7 +338,7 @@ Public Class RibbonView
                 Return Register(control, menu)
             Case "editBox"
                 ' Mono sizes an auto-sized box to nothing: the box keeps its width.
-                Dim box As New ToolStripTextBox With {.AutoSize = False, .Width = 160}
+                Dim box As New ToolStripTextBox With {.AutoSize = False, .Width = 160, .ControlAlign = ContentAlignment.TopLeft}
                 ' As Office does, the text is passed on Enter and when the box loses the focus with a changed text.
                 Dim passed As String = String.Empty
                 Dim pass = Sub()
