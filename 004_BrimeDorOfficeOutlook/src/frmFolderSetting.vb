@@ -42,7 +42,7 @@ Public Class frmFolderSetting
                 ' and its fields, loaded as a stored setting's are.
                 docData.Data.EnableDocumentTypeAutoRetrieval = True
                 docData.Data.Type = OfficeCore.Setting.MSOutlook.EmailManagement.DefaultDocumentTypeForIncomingEmail
-                docData.Data.TypeDescription = DocumentBusinessLayer.RetrieveDocumentTypeByDocumentTypeId(docData.Data.Type).TypeDescription
+                docData.Data.TypeDescription = docData.Data.TypeDefinition?.TypeDescription
             End If
 
             embededForm = New SaveAsDocument(FolderManager.DummyUIHelper, docData, True)
