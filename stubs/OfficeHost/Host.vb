@@ -596,11 +596,12 @@ Public Class OutlookView
         _items.Visible = Not folder.WebViewOn
         _items.Items.Clear()
         _items.Columns.Clear()
-        For Each field As Object In Fields(folder)
+        Dim columns As Object() = Fields(folder)
+        For Each field As Object In columns
             _items.Columns.Add(CStr(field.ColumnFormat.Label), If(field.ViewXMLSchemaName = "Subject", 360, 180))
         Next
         For Each item As Object In folder.Items
-            _items.Items.Add(New ListViewItem(Fields(folder).Select(Function(field) Cell(item, field)).ToArray()) With {.Tag = item})
+            _items.Items.Add(New ListViewItem(columns.Select(Function(field) Cell(item, field)).ToArray()) With {.Tag = item})
         Next
     End Sub
 
@@ -608,15 +609,16 @@ Public Class OutlookView
 
     Private Sub _refresh_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _refresh.Tick
         Dim folder As Object = _explorer.CurrentFolder
+        Dim columns As Object() = Fields(folder)
         If _folders.Items.Count <> AllFolders(_host.Application.Session.Folders, 0).Count() Then ShowFolders()
-        If folder IsNot _shown OrElse folder.WebViewOn = _items.Visible OrElse (Not folder.WebViewOn AndAlso _items.Items.Count <> folder.Items.Count) OrElse _web.Text <> "Web view: " & folder.WebViewURL OrElse _items.Columns.Count <> Fields(folder).Length Then
+        If folder IsNot _shown OrElse folder.WebViewOn = _items.Visible OrElse (Not folder.WebViewOn AndAlso _items.Items.Count <> folder.Items.Count) OrElse _web.Text <> "Web view: " & folder.WebViewURL OrElse _items.Columns.Count <> columns.Length Then
             ShowFolder()
             Return
         End If
         ' The values change as the add-in saves (Saved).
         For Each shown As ListViewItem In _items.Items
             For Each column As Integer In Enumerable.Range(0, _items.Columns.Count)
-                Dim value As String = Cell(shown.Tag, Fields(folder)(column))
+                Dim value As String = Cell(shown.Tag, columns(column))
                 If shown.SubItems(column).Text <> value Then shown.SubItems(column).Text = value
             Next
         Next
