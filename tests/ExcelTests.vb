@@ -61,4 +61,26 @@ Public Class ExcelTests
         Assert.Equal("Budget 2027", opened.ActiveSheet.Cells(1, 1).Value)
     End Sub
 
+    <Fact>
+    Public Sub TheAccountsImportCopiesEverySheet()
+        Dim host As AddInHost = Started.Value
+        host.OpenDocument(Nothing)
+        Dim workbook As ExcelInterop.Workbook = host.Application.ActiveWorkbook
+        workbook.Worksheets.Add()
+        workbook.Worksheets(1).Name = "Accounts"
+        workbook.Worksheets(1).Cells(2, 1).Value = "ACME"
+        workbook.Worksheets(2).Name = "Contacts"
+        workbook.Worksheets(2).Cells(1, 2).Value = "Karel Bakker"
+        ' The import is offered to a full licence only: it is called here as the ribbon button calls it.
+        ' Mono's browser posts nothing, so the copy is read from the temporary file that it would post.
+        Dim before As String() = Directory.GetFiles(Path.GetTempPath(), "*.xls")
+        Dim messages = AnswerDialogs(Sub() ExcelDocumentHelper.ShowAccountImportWizard(GetType(BrimeDor.Office.Excel.ExcelUIHelper)), DialogResult.Cancel)
+        workbook.Close(False)
+
+        Assert.Equal("Synergy Enterprise: Accounts import wizard - MS Excel", Assert.Single(messages))
+        Dim copy As ExcelInterop.Workbook = New ExcelInterop.Application().Workbooks.Open(Directory.GetFiles(Path.GetTempPath(), "*.xls").Except(before).Single())
+        Assert.Equal("ACME", copy.Worksheets("Accounts").Cells(2, 1).Value)
+        Assert.Equal("Karel Bakker", copy.Worksheets("Contacts").Cells(1, 2).Value)
+    End Sub
+
 End Class

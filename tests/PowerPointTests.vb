@@ -59,7 +59,7 @@ Public Class PowerPointTests
         Assert.True(CBool(Host.Callback("GetEnabled", "PowerPointGALNENIXViewRibbonToggleButton")))
 
         Dim portal As String = Watch(Of BrowserForm)(Sub() Host.Callback("PowerPointViewRibbonToggleButton_Click", "PowerPointGALNENIXViewRibbonToggleButton", True), Function(f) f.WebBrowser.Url.ToString())
-        Assert.StartsWith(Server.BaseUrl & "/docs/DocView.aspx?", portal)
+        Assert.StartsWith(Server.BaseUrl & "docs/DocView.aspx?", portal)
         Assert.Contains(saved.ID.ToString(), portal)
 
         Dim attachment As String = CStr(presentation.CustomDocumentProperties("eSynDocAttachmentID").Value)

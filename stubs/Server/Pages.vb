@@ -53,6 +53,9 @@ Public Module Pages
                 Return New PageReply With {.ContentType = "text/html",
                     .Text = "<html><body><h1>Office add-in downloads</h1><p>Current version " &
                             WebUtility.HtmlEncode(File.ReadAllText(server.DataFile("addin-version.txt")).Trim()) & "</p></body></html>"}
+            Case Else ' a page only shown in a browser
+                If page.EndsWith(".aspx", StringComparison.OrdinalIgnoreCase) Then Return New PageReply With {.ContentType = "text/html",
+                    .Text = "<html><body><h1>" & WebUtility.HtmlEncode(page) & "</h1></body></html>"}
         End Select
         Return Nothing
     End Function

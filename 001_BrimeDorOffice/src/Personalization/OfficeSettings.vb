@@ -54,11 +54,11 @@ Namespace Personalization
             Local.Reset()
         End Sub
 
-        ''' <summary>The server's address; withTrailingSlash makes it end with "/".</summary>
+        ''' <summary>The server's address; withTrailingSlash makes it end with "/", otherwise it has none.</summary>
         Public ReadOnly Property DefaultWebSite(Optional ByVal withTrailingSlash As Boolean = False) As String
             Get
-                Dim site As String = CStr(Value(Constants.SETTING_DEFAULT_WEBSITE, String.Empty))
-                If withTrailingSlash AndAlso site.Length > 0 AndAlso Not site.EndsWith("/") Then site &= "/"
+                Dim site As String = CStr(Value(Constants.SETTING_DEFAULT_WEBSITE, String.Empty)).TrimEnd("/"c)
+                If withTrailingSlash AndAlso site.Length > 0 Then site &= "/"
                 Return site
             End Get
         End Property

@@ -485,8 +485,8 @@ Namespace OfficeModel.DocumentModel
                     Threading.Thread.CurrentThread.CurrentCulture = New Global.System.Globalization.CultureInfo(Global.System.Globalization.CultureInfo.CurrentUICulture.Name)
                 End If
 
-                officeApp.Workbooks.Add()
                 officeApp.SheetsInNewWorkbook = noOfWorksheetsCurrentWorkbook
+                officeApp.Workbooks.Add()
 
                 Dim translatedSheetNames As New ArrayList
                 ' These are the default sheet names of the new workbook as Excel creates them,
