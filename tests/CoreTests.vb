@@ -14,7 +14,8 @@ Public Class CoreTests
     Friend Shared Sub SignIn()
         WriteSettings()
         If ApplicationContext.Current Is Nothing Then ApplicationRuntime.CreateCurrentContext(Of OfficeApplicationContext)()
-        Assert.True(ApplicationContext.Current.AuthenticateUser(Server.BaseUrl, "jdoe", "secret", False))
+        ' At the address that the add-ins sign in to: the web site setting without its trailing slash.
+        Assert.True(ApplicationContext.Current.AuthenticateUser(Server.BaseUrl.TrimEnd("/"c), "jdoe", "secret", False))
         OfficeCore.Setting.Load(GetUserSettingsFrom.File, True)
     End Sub
 

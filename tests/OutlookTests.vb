@@ -147,6 +147,10 @@ Public Class OutlookTests
         Dim deliveryProperties As New ItemCustomProperties(delivery)
         Dim saved = DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(CInt(deliveryProperties(DocumentCustomProperties.HID)))
         Assert.Equal("Delivery 12", saved.Subject)
+        ' After a restart the stored settings are read again, and can still be changed.
+        Outlook.FolderManager.Instance.LoadSettingList()
+        Press(Of Outlook.frmFolderSetting)(Sub() Host.CallbackIn(projects, "FolderSetting_Click", "FolderSetting"), "btnSave", Sub(dialog) DirectCast(dialog.Controls.Find("checkFieldSaveMails", True).Single(), CheckBox).Checked = False)
+        Assert.False(Outlook.FolderManager.Instance.Setting(projects.EntryID))
 
         ' A folder whose save settings are lost: its mail is not saved, the folder is set off and a note posted.
         Dim archive As OutlookInterop.MAPIFolder = inbox.Folders.Add("Archive")
@@ -155,6 +159,19 @@ Public Class OutlookTests
         application.Receive("bob@example.org", "Old invoice", "Paid.").Move(archive)
         WaitUntil(Function() Not Outlook.FolderManager.Instance.Setting(archive.EntryID), "Archive is set off")
         Assert.True(inbox.Items.Cast(Of Object)().Any(Function(item) TypeOf item Is OutlookInterop.PostItem AndAlso item.MessageClass = "IPM.Sharing"))
+    End Sub
+
+    <Fact>
+    Public Sub AChangedWebAddressLeavesTheMainWindowUsable()
+        Dim main As New Form With {.Text = "Outlook"}
+        main.Show()
+        Try
+            Press(Of Outlook.SynergyWebAddress)(Sub() Host.Callback("GALNENIXActionsGroupOptionsWebsite_Click", "GALNENIXActionsGroupOptionsWebsite"), "btnOK",
+                                                Sub(dialog) dialog.Controls.Find("txtSynergyUrl", True).Single().Text = Server.BaseUrl, DialogResult.OK)
+            Assert.True(main.Enabled)
+        Finally
+            main.Close()
+        End Try
     End Sub
 
     <Fact>

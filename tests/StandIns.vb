@@ -90,9 +90,12 @@ Public Module StandIns
         DirectCast(If(own.Length = 1, own, form.Controls.Find(button, True)).Single(), Button).PerformClick()
     End Sub
 
-    ''' <summary>Runs action; in the first window of type T that it shows, once the window has loaded, prepare (if any) is done and the button clicked.</summary>
-    Public Sub Press(Of T As Form)(ByVal action As Action, ByVal button As String, Optional ByVal prepare As Action(Of T) = Nothing)
-        Dim pressed As Boolean = False
+    ''' <summary>
+    ''' Runs action; in the first window of type T that it shows, once the window has loaded, prepare (if any)
+    ''' is done and the button clicked. The dialogs that the click shows are answered with answer (if any).
+    ''' </summary>
+    Public Sub Press(Of T As Form)(ByVal action As Action, ByVal button As String, Optional ByVal prepare As Action(Of T) = Nothing, Optional ByVal answer As DialogResult = DialogResult.None)
+        Dim pressed, clicked, stayedOpen As Boolean
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
@@ -102,13 +105,19 @@ Public Module StandIns
                                    If shown IsNot Nothing AndAlso Not loading AndAlso Not pressed Then
                                        pressed = True
                                        prepare?.Invoke(shown)
-                                       Click(shown, button)
+                                       If answer = DialogResult.None Then Click(shown, button) Else AnswerDialogs(Sub() Click(shown, button), answer, shown)
+                                       clicked = True
+                                   ElseIf clicked AndAlso shown IsNot Nothing AndAlso shown.Modal Then
+                                       ' The click left the dialog open (it refused): it is cancelled, so the test fails.
+                                       stayedOpen = True
+                                       shown.DialogResult = DialogResult.Cancel
                                    End If
                                End Sub
         timer.Start()
         action()
         timer.Stop()
         Assert.True(pressed, GetType(T).Name & " was not shown.")
+        Assert.False(stayedOpen, GetType(T).Name & " stayed open after " & button & ".")
     End Sub
 
     ''' <summary>

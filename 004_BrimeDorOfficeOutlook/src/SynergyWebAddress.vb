@@ -29,6 +29,14 @@ Public Partial Class SynergyWebAddress
         Me.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' OK disposes the dialog within its own ShowDialog; Mono enables the forms that the dialog
+    ''' disabled again only when it ends with a result, which OK's path does not set.
+    ''' </summary>
+    Private Sub SynergyWebAddress_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Me.Modal AndAlso Me.DialogResult = DialogResult.None Then Me.DialogResult = DialogResult.OK
+    End Sub
+
 	''' <summary>
 	''' Validate the given url
 	''' </summary>

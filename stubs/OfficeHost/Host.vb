@@ -624,24 +624,25 @@ Public Class OutlookView
         Next
     End Sub
 
-    ''' <summary>A window for the opened item: a mail's ribbon (read or compose) and its subject, addresses and text.</summary>
+    ''' <summary>A window for the opened item (a mail, post, contact or appointment): its ribbon and its subject, addresses and text.</summary>
     Private Sub ShowInspector(ByVal inspector As Microsoft.Office.Interop.Outlook.Inspector)
         Dim item As Object = inspector.CurrentItem
-        Dim compose As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.MailItem AndAlso Not item.Sent
+        Dim mail As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.MailItem
+        Dim compose As Boolean = mail AndAlso Not item.Sent
         ' A contact shows its own fields: name, e-mail and company; an appointment its subject, location and text.
         Dim contact As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.ContactItem
         Dim appointment As Boolean = TypeOf item Is Microsoft.Office.Interop.Outlook.AppointmentItem
         Dim window As New Form With {.Text = If(contact, item.FullName, If(item.Subject, "Untitled")), .Size = New Size(1000, 500)}
         Dim fixed As Boolean = Not (compose OrElse appointment)
         Dim text As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ReadOnly = fixed, .Text = If(contact, item.CompanyName, item.Body)}
-        Dim header As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = fixed, .Text = If(contact, item.Email1Address, If(appointment, item.Location, If(compose, item.To, item.SenderEmailAddress)))}
+        Dim header As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = fixed, .Text = If(contact, item.Email1Address, If(appointment, item.Location, If(compose, item.To, If(mail, item.SenderEmailAddress, ""))))}
         Dim subject As New TextBox With {.Dock = DockStyle.Top, .ReadOnly = fixed, .Text = If(contact, item.FullName, item.Subject)}
         window.Controls.Add(text)
         window.Controls.Add(subject)
         window.Controls.Add(header)
         ' The window's task panes (an appointment's pane of the add-in).
         window.Controls.Add(New TaskPaneArea(_host, Function(pane) pane.Window Is inspector))
-        Dim ribbonId As String = If(appointment, "Microsoft.Outlook.Appointment", If(compose, "Microsoft.Outlook.Mail.Compose", "Microsoft.Outlook.Mail.Read"))
+        Dim ribbonId As String = If(appointment, "Microsoft.Outlook.Appointment", If(compose, "Microsoft.Outlook.Mail.Compose", If(TypeOf item Is Microsoft.Office.Interop.Outlook.PostItem, "Microsoft.Outlook.Post.Read", "Microsoft.Outlook.Mail.Read")))
         If _host.Ribbon.GetCustomUI(ribbonId) IsNot Nothing Then window.Controls.Add(New RibbonView(_host, ribbonId, inspector))
         ' A new mail is sent, an appointment saved and closed.
         If compose OrElse appointment Then

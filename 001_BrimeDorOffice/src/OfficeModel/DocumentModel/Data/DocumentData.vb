@@ -1020,6 +1020,8 @@ Namespace OfficeModel.DocumentModel.Data
             End Get
             Set(ByVal value As Boolean)
                 _enableDocumentTypeAutoRetrieval = value
+                ' A stored setting comes back without its (unstored) definition: turning this on loads it.
+                If value AndAlso _typeDefinition Is Nothing Then GetDocumentTypeDefinition()
             End Set
         End Property
 
