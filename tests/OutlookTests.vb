@@ -256,6 +256,18 @@ Public Class OutlookTests
             outlook2007.Click("GALNENIXUpdateSettings")
             Assert.Equal(Server.BaseUrl & "docs/HRMResourceCard.aspx", outlook2007.Click("GALNENIXMyMe"))
             Assert.Equal(Server.BaseUrl & "docs/Menu.aspx?Layout=CRM&LayoutPanel=Report", outlook2007.Click("GALNENIXReportCustomers"))
+            Assert.Equal(Server.BaseUrl & "docs/DocList.aspx?Source=MyDocuments", outlook2007.Click("GALNENIXMyDocuments"))
+
+            ' The user's lower My work preference drops My documents on the server; Refresh hides it.
+            Dim profileFile As String = Path.Combine(Home, "server", "profiles", "jdoe.xml")
+            Dim profile As XDocument = XDocument.Load(profileFile)
+            profile.Root.Add(<setting SettingGroup="2" Type="0" Name="MenuSearchLinks_MyWorkLower" Value="1,2"/>)
+            profile.Save(profileFile)
+            outlook2007.Click("GALNENIXUpdateSettings")
+            Assert.Equal("hidden", outlook2007.Click("GALNENIXMyDocuments"))
+            Assert.Equal(Server.BaseUrl & "docs/CRMAccounts.aspx", outlook2007.Click("GALNENIXMyAccounts"))
+            profile.Root.Elements().Last().Remove()
+            profile.Save(profileFile)
         Finally
             AppDomain.Unload(domain)
         End Try

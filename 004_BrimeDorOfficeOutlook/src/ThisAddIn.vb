@@ -380,6 +380,9 @@ Partial Public NotInheritable Class CalvetroAddIn
             End If
         Else
             RefreshMenuCaption()
+            ' Every entry is hidden first, as the ribbon resets first, so only the chosen ones show.
+            CheckMenuButtonVisibility(False, True)
+            CheckToolbarButtonVisibility(False, True)
             CheckMenuButtonVisibility(True)
             CheckToolbarButtonVisibility(True)
         End If
@@ -463,6 +466,14 @@ Partial Public NotInheritable Class CalvetroAddIn
         AddButton(_myRecentMenuButton, controls, "GALNENIXMyRecent", AddressOf RecentButtonClick)
         AddButton(_myCatalogMenuButton, controls, "GALNENIXMyCatalog", AddressOf CatalogButtonClick)
         AddButton(_myForumMenuButton, controls, "GALNENIXMyForum", AddressOf ForumButtonClick)
+        ' The lower preference's entries, each opening the page of the ribbon's entry for its code.
+        AddButton(_myResourcesMenuButton, controls, "GALNENIXMyResources", Sub(c As CommandBarButton, ByRef cancel As Boolean) NavigateUrl("/HRMResources.aspx?View=0&Involvement=0", ""))
+        AddButton(_myAccountsMenuButton, controls, "GALNENIXMyAccounts", Sub(c As CommandBarButton, ByRef cancel As Boolean) NavigateUrl("/CRMAccounts.aspx", ""))
+        AddButton(_myRequestsMenuButton, controls, "GALNENIXMyRequests", Sub(c As CommandBarButton, ByRef cancel As Boolean) NavigateUrl("/WflRequests.aspx?Show=1&View=-2&Source=R", ""))
+        AddButton(_myItemsMenuButton, controls, "GALNENIXMyItems", Sub(c As CommandBarButton, ByRef cancel As Boolean) NavigateUrl("/LogMyItems.aspx?SCAction=1&Involvement=2&Employee=" & OfficeCore.Resource.ResourceID, ""))
+        AddButton(_myProjectsMenuButton, controls, "GALNENIXMyProjects", Sub(c As CommandBarButton, ByRef cancel As Boolean) NavigateUrl("/ProMyProjects.aspx?View=MyProjects&resID=" & OfficeCore.Resource.ResourceID & "&RestrictionTitle=Projects%3a+" & OfficeCore.Resource.FullName & "&SCAction=15", ""))
+        AddButton(_myDocumentsMenuButton, controls, "GALNENIXMyDocuments", Sub(c As CommandBarButton, ByRef cancel As Boolean) NavigateUrl("/DocList.aspx?Source=MyDocuments", ""))
+        AddButton(_myAssetsMenuButton, controls, "GALNENIXMyAssets", Sub(c As CommandBarButton, ByRef cancel As Boolean) NavigateUrl("/AssAssets.aspx?Resource=" & OfficeCore.Resource.ResourceID, ""))
         AddButton(_myInvoicesMenuButton, controls, "GALNENIXMyInvoices", AddressOf MyInvoicesButtonClick)
         AddButton(_myOpportunitiesMenuButton, controls, "GALNENIXMyOpportunities", AddressOf MyOpportunitiesButtonClick)
         AddButton(_myQuotationsMenuButton, controls, "GALNENIXMyQuotations", AddressOf MyQuotationsButtonClick)
