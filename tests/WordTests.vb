@@ -61,7 +61,7 @@ Public Class WordTests
     End Sub
 
     <Fact>
-    Public Sub AMergeFieldDroppedFromThePaneOffersTheTargetGroup()
+    Public Sub MergeFieldsDroppedFromThePaneStayInOrderAndOfferTheTargetGroup()
         Dim host As AddInHost = Started.Value
         NewDocument("Dear ")
         host.Callback("WordMakeMergeDocument_CRM_RibbonButton_Click", "WordMakeMergeDocument_CRM_RibbonButton")
@@ -69,10 +69,16 @@ Public Class WordTests
             Single(Function(item) item.Text = "Select target group")
         ' As shown before the document had a field; the drop makes the ribbon read the state again.
         selectGroup.Enabled = False
-        ' A field of the pane's list dropped (moved) on the document, as the mail merge plug-in takes it.
+        ' Fields of the pane's list dropped (moved) on the document: the list drops a space, which the
+        ' document takes, and the mail merge plug-in puts the field in at the selection.
         Dim mailMerge As Object = New BrimeDor.Office.Word.WordUIHelper().GetCalvetroTaskPaneManager().CurrentLoadedPlugIn
-        mailMerge.GetType().GetMethod("listDragDropComplete", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(mailMerge, {"CRM_Company_Code", DragDropEffects.Move})
-        Assert.Contains("«CRM_Company_Code»", host.Application.ActiveDocument.Content.Text)
+        Dim dragEnded = Sub(field As String) mailMerge.GetType().GetMethod("listDragDropComplete", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(mailMerge, {field, DragDropEffects.Move})
+        host.DropText(" ")
+        dragEnded("CRM_Company_Code")
+        ' Under Mono the list's drag may end before the document takes the drop.
+        dragEnded("CRM_ContactPerson_LastName")
+        host.DropText(" ")
+        Assert.StartsWith("Dear «CRM_Company_Code»«CRM_ContactPerson_LastName»", host.Application.ActiveDocument.Content.Text)
         Assert.True(selectGroup.Enabled)
     End Sub
 

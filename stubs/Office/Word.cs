@@ -446,11 +446,22 @@ namespace Microsoft.Office.Interop.Word
             }
         }
 
-        /// <summary>Replaces the text between start and end, moving what follows.</summary>
+        /// <summary>
+        /// Replaces the text between start and end, moving what follows. As in Word, the selection
+        /// follows: an edit before it moves it, one that reaches it leaves the insertion point after the new text.
+        /// </summary>
         internal void Replace(int start, int end, string text)
         {
             Text = Text.Substring(0, start) + text + Text.Substring(end);
             Saved = false;
+            var selection = Owner.SelectionRange;
+            if (selection == null || selection.Document != this || selection.End < start) return;
+            if (selection.Start > end)
+            {
+                selection.Start += text.Length - (end - start);
+                selection.End += text.Length - (end - start);
+            }
+            else selection.Start = selection.End = start + text.Length;
         }
     }
 
@@ -505,7 +516,7 @@ namespace Microsoft.Office.Interop.Word
         public void Select()
         {
             Document.Activate();
-            Document.Owner.SelectionRange = this;
+            Document.Owner.SelectionRange = new RangeClass(Document, Start, End);
         }
     }
 
@@ -671,12 +682,13 @@ namespace Microsoft.Office.Interop.Word
     {
         private readonly ApplicationClass _application;
         public SelectionClass(ApplicationClass application) { _application = application; }
-        public Range Range => _application.SelectionRange;
+        /// <summary>As Word's, a new range over the selection: changing it moves the selection as any edit does.</summary>
+        public Range Range => new RangeClass(_application.SelectionRange.Document, _application.SelectionRange.Start, _application.SelectionRange.End);
         public WdSelectionType Type => Range.Start == Range.End ? WdSelectionType.wdSelectionIP : WdSelectionType.wdSelectionNormal;
         public string Text => Range.Text;
-        public void TypeText(string Text) { Range.Text = Text; Range.Start = Range.End; }
+        public void TypeText(string Text) => Range.Text = Text;
         public void TypeParagraph() => TypeText("\r");
-        public void Collapse([Optional] ref object Direction) => Range.Collapse(ref Direction);
+        public void Collapse([Optional] ref object Direction) => _application.SelectionRange.Collapse(ref Direction);
     }
 
     public class InlineShapeClass : InlineShape

@@ -129,6 +129,14 @@ Public Class AddInHost
         End Get
     End Property
 
+    ''' <summary>Text dropped on Word's document goes in at the drop point (here the end of its text), never over the selection, and is left selected.</summary>
+    Public Sub DropText(ByVal text As String)
+        Dim content As Object = Application.ActiveDocument.Content
+        Dim dropped As Object = Application.ActiveDocument.Range(content.End, content.End)
+        dropped.InsertAfter(text)
+        dropped.Select()
+    End Sub
+
     Public Sub Shutdown()
         AddIn.Stop()
     End Sub
@@ -182,10 +190,10 @@ Public Class Host
         ' Outlook's main window becomes the active one when it is activated.
         If host.Name = "Outlook" Then AddHandler Activated, Sub() host.Application.ActiveExplorer().Activate()
         If host.Name = "Word" Then
-            ' Word's document takes text dropped on it, at the selection.
+            ' Word's document takes text dropped on it.
             _status.AllowDrop = True
             AddHandler _status.DragEnter, Sub(sender, e) e.Effect = If(e.Data.GetDataPresent(DataFormats.Text), e.AllowedEffect And DragDropEffects.Move, DragDropEffects.None)
-            AddHandler _status.DragDrop, Sub(sender, e) host.Application.Selection.TypeText(CStr(e.Data.GetData(DataFormats.Text)))
+            AddHandler _status.DragDrop, Sub(sender, e) host.DropText(CStr(e.Data.GetData(DataFormats.Text)))
         End If
         ' The main window's task panes: all but those of Outlook's item windows.
         Controls.Add(New TaskPaneArea(host, Function(pane) Not TypeOf pane.Window Is Microsoft.Office.Interop.Outlook.Inspector))
