@@ -204,7 +204,8 @@ Public Class Host
     Private Sub _title_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _title.Tick
         Dim document As String = _host.ActiveDocumentName
         Text = _host.Name & If(document Is Nothing, "", " - " & document)
-        _status.Text = If(document, "")
+        ' Word's document shows its text under its name.
+        _status.Text = If(document, "") & If(document IsNot Nothing AndAlso _host.Name = "Word", vbCrLf & vbCrLf & CStr(_host.Application.ActiveDocument.Content.Text), "")
     End Sub
 
     Protected Overrides Sub OnShown(ByVal e As EventArgs)

@@ -182,7 +182,7 @@ Public Module Portal
     ''' XML_ColN columns from firstColumn to XML_MaxCols; an unknown column gives an error reply.
     ''' </summary>
     Private Function SearchRows(Of T)(ByVal root As String, ByVal query As Specialized.NameValueCollection, ByVal found As IEnumerable(Of T), ByVal firstColumn As Integer,
-                                      ByVal fixedValues As Func(Of T, String()), ByVal columnValue As Func(Of String, T, String), ByVal known As ICollection(Of String)) As PageReply
+                                      ByVal fixedValues As Func(Of T, String()), ByVal columnValue As Func(Of String, T, String), ByVal known As Func(Of String, Boolean)) As PageReply
         Dim pageSize As Integer
         If Integer.TryParse(query("XML_PageSize"), pageSize) Then found = found.Take(pageSize)
         Dim columnCount As Integer = firstColumn - 1
@@ -190,7 +190,7 @@ Public Module Portal
         Dim columns As New List(Of String)
         For n As Integer = firstColumn To columnCount
             Dim column As String = query("XML_Col" & n)
-            If column Is Nothing OrElse Not known.Contains(column) Then Return Bad("Unknown column XML_Col" & n & "=" & column & ".")
+            If column Is Nothing OrElse Not known(column) Then Return Bad("Unknown column XML_Col" & n & "=" & column & ".")
             columns.Add(column)
         Next
         Return Rows(root, From row In found Select fixedValues(row).Concat(columns.Select(Function(column) columnValue(column, row))).ToArray())
@@ -215,8 +215,12 @@ Public Module Portal
                           Matches(query("Account_Code"), a.@Code) AndAlso Matches(query("Account_Name"), a.@Name, query("AccountNameSearch") = "6") AndAlso
                           Matches(query("Address_City"), a.@City) AndAlso Matches(query("Contact_LastName"), c.@LastName)
                     Select Contact = c, Account = a
+        ' Another colAccountX or colContactX column gives the record's attribute X (empty when it has none).
+        Dim other = Function(column As String) If(column.StartsWith("colAccount", StringComparison.OrdinalIgnoreCase), "colAccount", If(column.StartsWith("colContact", StringComparison.OrdinalIgnoreCase), "colContact", Nothing))
         Return SearchRows("CRMSearch", query, found, 3, Function(row) {row.Account.@Name, row.Contact.@LastName},
-                          Function(column, row) ContactColumns(column)(row.Contact, row.Account), ContactColumns.Keys)
+                          Function(column, row) If(ContactColumns.ContainsKey(column), ContactColumns(column)(row.Contact, row.Account),
+                                                   If(If(other(column) = "colAccount", row.Account, row.Contact).Attribute(column.Substring(other(column).Length))?.Value, "")),
+                          Function(column) ContactColumns.ContainsKey(column) OrElse other(column) IsNot Nothing)
     End Function
 
     ''' <summary>
@@ -228,7 +232,7 @@ Public Module Portal
         Dim found = From r In Crm(server, "resources")
                     Where (String.IsNullOrEmpty(query("ResID")) OrElse r.@ID = query("ResID")) AndAlso
                           Matches(query("Name"), FullName(r), True) AndAlso (String.IsNullOrEmpty(query("Gender")) OrElse r.@Gender = query("Gender"))
-        Return SearchRows("HRMResourceSearch", query, found, 1, Function(r) New String() {}, Function(column, r) ResourceColumns(column)(r), ResourceColumns.Keys)
+        Return SearchRows("HRMResourceSearch", query, found, 1, Function(r) New String() {}, Function(column, r) ResourceColumns(column)(r), AddressOf ResourceColumns.ContainsKey)
     End Function
 
     ''' <summary>
