@@ -157,8 +157,9 @@ Public Class OutlookTests
         Outlook.FolderManager.Instance.Setting(archive.EntryID) = True
         Outlook.FolderManager.Instance.AttachFolderWrapper(archive)
         application.Receive("bob@example.org", "Old invoice", "Paid.").Move(archive)
-        WaitUntil(Function() Not Outlook.FolderManager.Instance.Setting(archive.EntryID), "Archive is set off")
-        Assert.True(inbox.Items.Cast(Of Object)().Any(Function(item) TypeOf item Is OutlookInterop.PostItem AndAlso item.MessageClass = "IPM.Sharing"))
+        ' The note is posted after the folder is set off.
+        WaitUntil(Function() inbox.Items.Cast(Of Object)().Any(Function(item) TypeOf item Is OutlookInterop.PostItem AndAlso item.MessageClass = "IPM.Sharing"), "the note is posted")
+        Assert.False(Outlook.FolderManager.Instance.Setting(archive.EntryID))
     End Sub
 
     <Fact>

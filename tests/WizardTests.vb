@@ -41,12 +41,11 @@ Public Class WizardTests
         Assert.Equal(Server.BaseUrl, Setting("OA_DefaultWebSite"))
         Assert.Equal("1", Setting("OA_ClientPreRequisites"))
         Assert.Equal("15.1", Setting("OA_ExchangeServerVersion"))
-        Dim profiles As New ServerProfileManager()
-        profiles.Load()
-        Assert.Equal("jdoe", profiles.ServerProfiles(Server.BaseUrl).User.UserName)
-        ' The saved profile signs an add-in in, on the server's pages and services alike.
+        ' The saved profile signs an add-in in (at the address without its trailing slash), on the server's pages and services alike.
         Client.ApplicationRuntime.CreateCurrentContext(Of Client.OfficeApplicationContext)()
-        Assert.True(Client.ApplicationContext.Current.AuthenticateUser(Server.BaseUrl, "", True))
+        OfficeCore.Setting.Load(Personalization.GetUserSettingsFrom.File, True)
+        Assert.True(Client.ApplicationContext.Current.AuthenticateUser(OfficeCore.Setting.DefaultWebSite(False), "", True))
+        Assert.Equal("jdoe", Client.ApplicationContext.Current.User.UserName)
         Assert.NotNull(MetadataServiceUtil.Retrieve("DocumentManagement"))
     End Sub
 

@@ -503,10 +503,11 @@ Public Class frmWizard
         Dim profiles As New BrimeDor.Office.Client.Security.ServerProfileManager
         Dim profileSetting As New BrimeDor.Office.Client.Security.ServerProfileSetting
         With profileSetting
-            ' The profile is named by the address as typed. User and domain are split from the
+            ' The profile is named by the address as the add-ins sign in to it, without a trailing
+            ' slash. User and domain are split from the
             ' user-name box, and IsPersist follows the remember-me box. LastUsedUserName below
             ' keeps the unsplit text.
-            .Name = Me.txtUrl_WebAdd.Text
+            .Name = Me.txtUrl_WebAdd.Text.TrimEnd("/"c)
             .User = New BrimeDor.Office.Client.Security.User(GetUserName(), txtUrl_Password.Text, GetDomain)
             .IsPersist = Me.chkUrl_RememberMe.Checked
         End With
