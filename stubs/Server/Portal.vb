@@ -218,8 +218,11 @@ Public Module Portal
         ' Another colAccountX or colContactX column gives the record's attribute X (empty when it has none).
         Dim other = Function(column As String) If(column.StartsWith("colAccount", StringComparison.OrdinalIgnoreCase), "colAccount", If(column.StartsWith("colContact", StringComparison.OrdinalIgnoreCase), "colContact", Nothing))
         Return SearchRows("CRMSearch", query, found, 3, Function(row) {row.Account.@Name, row.Contact.@LastName},
-                          Function(column, row) If(ContactColumns.ContainsKey(column), ContactColumns(column)(row.Contact, row.Account),
-                                                   If(If(other(column) = "colAccount", row.Account, row.Contact).Attribute(column.Substring(other(column).Length))?.Value, "")),
+                          Function(column, row)
+                              If ContactColumns.ContainsKey(column) Then Return ContactColumns(column)(row.Contact, row.Account)
+                              Dim prefix As String = other(column)
+                              Return If(If(prefix = "colAccount", row.Account, row.Contact).Attribute(column.Substring(prefix.Length))?.Value, "")
+                          End Function,
                           Function(column) ContactColumns.ContainsKey(column) OrElse other(column) IsNot Nothing)
     End Function
 
