@@ -52,9 +52,21 @@ Public Class TaskPaneTests
         Dim manager As CalvetroTaskPaneManager = Pane()
         Dim other As String = Server.BaseUrl.Replace("127.0.0.1", "localhost")
         OfficeCore.Setting.LastUsedWebsite = other
-        Assert.True(ApplicationContext.Current.AuthenticateUser(Server.BaseUrl, "jdoe", "secret", True))
-        ApplicationContext.Current.ClearSession()
+        ' Hosted, with no web site yet, the sign-in dialog asks for the address; the profile that Remember me keeps signs in at the next start.
+        WriteSettings("OA_DefaultWebSite", "", "OA_HostedEnvironment", "True")
+        OfficeCore.Setting.Load(Personalization.GetUserSettingsFrom.File, True)
+        File.Delete(Path.Combine(ClientDataFolder, "BrimeDor.Office.ServerProfiles.db"))
+        Client.ApplicationRuntime.CreateCurrentContext(Of Client.OfficeApplicationContext)()
+        Press(Of CalvetroLogin)(Sub() Assert.True(OfficeCore.DoLogIn()), "OK", Sub(login)
+                                                                              login.Controls.Find("ServerTextBox", True).Single().Text = Server.BaseUrl
+                                                                              login.Controls.Find("UsernameTextBox", True).Single().Text = "jdoe"
+                                                                              login.Controls.Find("PasswordTextBox", True).Single().Text = "secret"
+                                                                              DirectCast(login.Controls.Find("SavePasswordCheckBox", True).Single(), CheckBox).Checked = True
+                                                                          End Sub)
+        Client.ApplicationRuntime.CreateCurrentContext(Of Client.OfficeApplicationContext)()
         Assert.True(OfficeCore.DoLogIn(LoginMode.LoginInSilent))
+        WriteSettings()
+        OfficeCore.Setting.Load(Personalization.GetUserSettingsFrom.File, True)
         Using settings As New CalvetroOfficeSettings(New PowerPointUIHelper().GetOfficeWrapper())
             settings.Show()
             Dim location As ComboBox = settings.Controls.Find("cboServiceLocation", True).Single()

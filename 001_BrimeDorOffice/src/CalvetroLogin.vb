@@ -87,7 +87,7 @@ Public Class CalvetroLogin
         If Len(webSite) = 0 Then
             Try
                 webSite = Setting.DefaultWebSite(False)
-                If (Setting.IsHostedEnvironment AndAlso String.IsNullOrEmpty(webSite)) Then webSite = Me.ServerTextBox.Text
+                If (Setting.IsHostedEnvironment AndAlso String.IsNullOrEmpty(webSite)) Then webSite = Me.ServerTextBox.Text.TrimEnd("/"c)
                 ' In silent or suppressErrors mode an empty address is not rejected here and is
                 ' passed on.
                 If String.IsNullOrEmpty(webSite) AndAlso Not (isSilent Or supressErrors) Then Throw New ArgumentNullException("web address")
