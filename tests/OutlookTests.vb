@@ -48,8 +48,7 @@ Public Class OutlookTests
     ''' <summary>A sign-in that the user makes (here once the session has ended) refreshes the ribbon, as Refresh does, so the galleries of the menu preferences that it reads show.</summary>
     <Fact>
     Public Sub ASignInRefreshesTheRibbon()
-        Dim view As New RibbonView(Host)
-        Dim myWork = view.TabPages.Cast(Of TabPage)().SelectMany(Function(page) page.Controls.OfType(Of ToolStrip)().Single().Items.Cast(Of ToolStripItem)()).Single(Function(item) item.Text = "My Work")
+        Dim myWork As ToolStripItem = RibbonItem(Host, "My Work")
         myWork.Available = False
         Client.ApplicationContext.Current.ClearSession()
         ' Save and the other actions sign in so (here with the profile that the first sign-in stored).

@@ -83,6 +83,11 @@ Public Module StandIns
         doc.Save(Path.Combine(ClientDataFolder, "BrimeDor.Office.Settings.xml"))
     End Sub
 
+    ''' <summary>The item of the host's ribbon, on any of its tabs, with the label.</summary>
+    Public Function RibbonItem(ByVal host As BrimeDor.Office.Host.AddInHost, ByVal label As String) As ToolStripItem
+        Return New BrimeDor.Office.Host.RibbonView(host).TabPages.Cast(Of TabPage)().SelectMany(Function(page) page.Controls.OfType(Of ToolStrip)().Single().Items.Cast(Of ToolStripItem)()).Single(Function(item) item.Text = label)
+    End Function
+
     ''' <summary>Clicks the button of the shown form.</summary>
     Public Sub Click(ByVal form As Control, ByVal button As String)
         ' The form's own button before one of a form it embeds.

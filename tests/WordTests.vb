@@ -65,8 +65,7 @@ Public Class WordTests
         Dim host As AddInHost = Started.Value
         NewDocument("Dear ")
         host.Callback("WordMakeMergeDocument_CRM_RibbonButton_Click", "WordMakeMergeDocument_CRM_RibbonButton")
-        Dim selectGroup As ToolStripItem = New RibbonView(host).TabPages.Cast(Of TabPage)().SelectMany(Function(page) page.Controls.OfType(Of ToolStrip)().Single().Items.Cast(Of ToolStripItem)()).
-            Single(Function(item) item.Text = "Select target group")
+        Dim selectGroup As ToolStripItem = RibbonItem(host, "Select target group")
         ' As shown before the document had a field; the drop makes the ribbon read the state again.
         selectGroup.Enabled = False
         ' Fields of the pane's list dropped (moved) on the document: the list drops a space, which the
