@@ -74,6 +74,18 @@ Public Class PowerPointTests
     End Sub
 
     <Fact>
+    Public Sub APresentationWithNoSlidesIsSavedWithNoSubject()
+        ' A file that is not the stand-in's own XML opens with no slides; in the temp folder its name is not the subject.
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "Review.pptx")
+        IO.File.WriteAllText(file, "Notes for the review")
+        Host.OpenDocument(file)
+        Dim presentation As PowerPointInterop.Presentation = Host.Application.ActivePresentation
+        Assert.Equal(0, presentation.Slides.Count)
+        Host.Callback("PowerPointGALNENIXQuickSaveRibbonSplitButton_btn_Click", "PowerPointGALNENIXQuickSaveRibbonSplitButton_btn")
+        Assert.Equal("(No subject)", DocumentBusinessLayer.RetrieveDocumentByDocumentNumber(CInt(presentation.CustomDocumentProperties("eSynDocHID").Value)).Subject)
+    End Sub
+
+    <Fact>
     Public Sub ASavedPresentationIsSavedAgainAsItsTypeSays()
         Host.OpenDocument(Nothing)
         Dim presentation As PowerPointInterop.Presentation = Host.Application.ActivePresentation

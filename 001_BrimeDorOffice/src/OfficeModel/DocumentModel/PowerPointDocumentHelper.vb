@@ -308,6 +308,8 @@ Namespace OfficeModel.DocumentModel
             Catch ex As Exception
                 saveDocumentParameters.Data.Subject = "(No subject)"
             End Try
+
+            Return True
         End Function
 
         ''' <summary>
