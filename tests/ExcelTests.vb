@@ -28,9 +28,8 @@ Public Class ExcelTests
             .Name = New ProfileService.EntityString With {.Value = "UserLicenseType", .IsDirty = True},
             .Value = New ProfileService.EntityObject With {.Value = "100", .IsDirty = True}}))
         Dim profileFile As String = Path.Combine(Home, "server", "profiles", "jdoe.xml")
-        Dim profile As XDocument = If(File.Exists(profileFile), XDocument.Load(profileFile), New XDocument(<settings/>))
+        Dim profile As XDocument = XDocument.Load(profileFile)
         profile.Root.Add(<setting SettingGroup="2" Type="1" Name="UserLicenseType" Value="100"/>)
-        Directory.CreateDirectory(Path.GetDirectoryName(profileFile))
         profile.Save(profileFile)
         OfficeCore.Setting.Load(GetUserSettingsFrom.Server, True)
         Assert.False(CBool(Started.Value.Callback("GetVisible", "ExcelAccountImportWizardRibbonButton")))
