@@ -163,15 +163,23 @@ namespace BrimeDor.Office
                     ws = _officeApplication.ActiveWorkbook.ActiveSheet;
                 
                     Image eImage = Image.FromFile(sFile);
+                    eImage.Dispose();
                     // What goes to the clipboard and is pasted is the 80 by 80 thumbnail written
                     // by ImageToThumbnail, not the full picture.
                     eImage = Image.FromFile(ImageToThumbnail(sFile));
                     // Passing true keeps the image on the clipboard after this process ends; the
                     // clipboard content the user had before is replaced.
-                    Clipboard.SetDataObject(eImage, true);
+                    try
+                    {
+                        Clipboard.SetDataObject(eImage, true);
+                    }
+                    finally
+                    {
+                        eImage.Dispose();
+                    }
 
                     // The paste lands at the current selection on the active sheet.
-                    ws.Paste(rng, sFile);
+                    ws.Paste(rng, _missing);
 
                     SetFocusBack();
                 }

@@ -317,7 +317,7 @@ namespace Microsoft.Office.Interop.Excel
         internal readonly WorkbookClass Workbook;
         internal readonly Dictionary<Tuple<int, int>, object> Values = new Dictionary<Tuple<int, int>, object>();
         internal readonly List<Hyperlink> Links = new List<Hyperlink>();
-        internal readonly List<Tuple<int, int, string>> Pictures = new List<Tuple<int, int, string>>();
+        internal readonly List<Tuple<int, int, System.Drawing.Image>> Pictures = new List<Tuple<int, int, System.Drawing.Image>>();
 
         internal WorksheetClass(WorkbookClass workbook, string name)
         {
@@ -347,12 +347,16 @@ namespace Microsoft.Office.Interop.Excel
             Workbook.Activate();
         }
 
-        /// <summary>Places the picture file given as Link at the destination cell.</summary>
+        /// <summary>
+        /// Places the clipboard's picture at the destination cell; as in Excel, Link can't go with a
+        /// destination. Mono's clipboard gives no picture back, so here nothing is pasted.
+        /// </summary>
         public object Paste([Optional] object Destination, [Optional] object Link)
         {
+            if (Destination != null && Link != Type.Missing) throw new COMException("Paste method of Worksheet class failed");
             var at = (RangeClass)(Destination ?? Workbook.Application.SelectionRange);
-            if (!(Link is string file) || !File.Exists(file)) throw new FileNotFoundException("Nothing to paste.");
-            Pictures.Add(Tuple.Create(at.Row, at.Column, file));
+            var picture = System.Windows.Forms.Clipboard.GetImage() ?? throw new COMException("Nothing to paste.");
+            Pictures.Add(Tuple.Create(at.Row, at.Column, picture));
             Workbook.Saved = false;
             return null;
         }
