@@ -411,12 +411,13 @@ namespace BrimeDor.Office
             {
                 string dataToBeCopied = "";
                 string newLine = NewLine;
+                string separator = "";
                 foreach (KeyValuePair<string,object> kvp in markedFields)
                 {
-                    // The separator is put before every value, so the result always starts with a
-                    // separator; for two fields "a" and "b" with "\n" this gives "\na\nb". A null
-                    // value adds nothing but its separator.
-                    dataToBeCopied = dataToBeCopied + newLine + kvp.Value;  
+                    // The separator is put between values only; for two fields "a" and "b" with
+                    // "\n" this gives "a\nb". A null value adds nothing but its separator.
+                    dataToBeCopied = dataToBeCopied + separator + kvp.Value;  
+                    separator = newLine;
                 }
                 return dataToBeCopied;
             }
