@@ -19,7 +19,7 @@ namespace BrimeDor.Office
                 // preview pane is visible or the active window is an explorer; otherwise null is
                 // returned.
                 if (outlookApp.ActiveExplorer().IsPaneVisible(Microsoft.Office.Interop.Outlook.OlPane.olPreview)
-                    || outlookApp.ActiveWindow().GetType().Name == "Explorer")
+                    || outlookApp.ActiveWindow() is Microsoft.Office.Interop.Outlook.Explorer)
                 {
                     // Selection is one-based, so index 1 is the first selected item.
                     return outlookApp.ActiveExplorer().Selection[1];
@@ -112,8 +112,9 @@ namespace BrimeDor.Office
                         if (olItem.Attachments != null)
                         {
                             string strAttachments = "";
-                            foreach (Attachment attach in olItem.Attachments)
+                            while (olItem.Attachments.Count > 0)
                             {
+                                Attachment attach = olItem.Attachments[1];
                                 // File names are lower-cased before being listed in the note and
                                 // used as the save name.
                                 string filePath = System.IO.Path.GetFileName(attach.FileName).ToLower();
@@ -289,13 +290,14 @@ namespace BrimeDor.Office
                 MAPIFolder inboxFolder = mapiNamespace.GetDefaultFolder(OlDefaultFolders.olFolderInbox);
 
                 Microsoft.Office.Interop.Outlook.Items items = inboxFolder.Items;
-                items.Restrict("[Unread] = true");
+                items = items.Restrict("[Unread] = true");
 
-                foreach (MailItem olMail in items)
+                for (int i = items.Count; i >= 1; i--)
                 {
+                    MailItem olMail = items[i] as MailItem;
                     // Only items with message class "IPM.Note" are checked; the subject test is
                     // case-insensitive, e.g. "Offer" matches "SPECIAL OFFER".
-                    if (olMail.MessageClass == "IPM.Note")
+                    if (olMail != null && olMail.MessageClass == "IPM.Note")
                     {
                         if (olMail.Subject.ToUpper().Contains(filter.ToUpper()))
                         {
@@ -553,16 +555,20 @@ namespace BrimeDor.Office
                     items = OutlookContactFolder.Items;
                 }
 
-                foreach (ContactItem oContact in items)
+                foreach (var oContactRaw in items)
                 {
-                    // Each contact gets its own mail sent to its first e-mail address; sendTo is
-                    // not used.
-                    CreateAndSendMailItem(outlookApp, subject, oContact.Email1Address, mailBody, AttachmentFiles, importance);
+                    ContactItem oContact = oContactRaw as ContactItem;
+                    // Each contact with a first e-mail address gets its own mail sent to it; other
+                    // entries are skipped, and sendTo is not used.
+                    if (oContact != null && !String.IsNullOrEmpty(oContact.Email1Address))
+                    {
+                        CreateAndSendMailItem(outlookApp, subject, oContact.Email1Address, mailBody, AttachmentFiles, importance);
+                    }
                 }
             }
             catch (System.Exception ex)
             {
-
+                MessageBox.Show("The following error occurred: " + ex.Message);
             }
         }
 
@@ -578,11 +584,12 @@ namespace BrimeDor.Office
                 Microsoft.Office.Interop.Outlook.Items contacts = OutlookContactFolder.Items;
 
                 int count = 0;
-                foreach (ContactItem oContact in contacts)
+                foreach (var oContactRaw in contacts)
                 {
+                    ContactItem oContact = oContactRaw as ContactItem;
                     // The match is case-sensitive and checks only whether the last name contains
                     // the text; every match is opened in its own window.
-                    if (oContact.LastName.Contains(findLastName))
+                    if (oContact != null && oContact.LastName != null && oContact.LastName.Contains(findLastName))
                     {
                         oContact.Display(false);
                         count++;
@@ -672,8 +679,10 @@ namespace BrimeDor.Office
 
             Microsoft.Office.Interop.Outlook.NameSpace mapiNamespace = outlookApp.GetNamespace("MAPI");
             Microsoft.Office.Interop.Outlook.Folder contactsFolder = (Microsoft.Office.Interop.Outlook.Folder)mapiNamespace.GetDefaultFolder(OlDefaultFolders.olFolderContacts);
-            foreach (ContactItem olCon in contactsFolder.Items)
+            foreach (var olConRaw in contactsFolder.Items)
             {
+                ContactItem olCon = olConRaw as ContactItem;
+                if (olCon == null) continue;
                 if (olCon.Email1Address != null && olCon.Email1Address.Contains(partialAddress))
                 {
                     output = output + " Contact: " + olCon.FirstName + " " + olCon.LastName + " Email Address is: " + olCon.Email1Address + ". \n";
