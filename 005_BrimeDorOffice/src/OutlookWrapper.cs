@@ -178,7 +178,7 @@ namespace BrimeDor.Office
                     }
                     else
                     {
-                        _wordRange = _wordEditor.Range(ref startPosition, ref endPosition);
+                        _wordRange = _wordEditor.Content;
 
                         if (position == InsertPosition.StartOfTheDocument)
                         {
@@ -235,7 +235,7 @@ namespace BrimeDor.Office
                     }
                     else if (position == InsertPosition.EndOfTheDocument)
                     {
-                        _wordRange = _wordEditor.Range(ref startPosition, ref endPosition);
+                        _wordRange = _wordEditor.Content;
                         dirCollapse = WdCollapseDirection.wdCollapseEnd;
                         _wordRange.Collapse(ref dirCollapse);
                         _wordRange.InsertAfter(str);
@@ -296,7 +296,7 @@ namespace BrimeDor.Office
                     }
                     else if (position == InsertPosition.EndOfTheDocument)
                     {
-                        _wordRange = _wordEditor.Range(ref startPosition, ref endPosition);
+                        _wordRange = _wordEditor.Content;
                         dirCollapse = WdCollapseDirection.wdCollapseEnd;
                         _wordRange.Collapse(ref dirCollapse);
                         _wordRange.Hyperlinks.Add(_wordRange, ref address, ref _missing, ref _missing, ref draText, ref _missing);
