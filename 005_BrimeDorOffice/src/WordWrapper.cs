@@ -176,9 +176,8 @@ namespace BrimeDor.Office
                     }
                     else
                     {
-                        // startPosition and endPosition are both 0 here, so the range is empty at
-                        // the document start.
-                        rng = wrdDoc.Range(ref startPosition, ref endPosition);
+                        // The whole document, collapsed below to its start or its end.
+                        rng = wrdDoc.Content;
                         if (position == InsertPosition.StartOfTheDocument)
                         {
                             dirCollapse = WdCollapseDirection.wdCollapseStart;
@@ -247,9 +246,8 @@ namespace BrimeDor.Office
                     }
                     else
                     {
-                        // An empty range at offset 0, so both branches below work on that single
-                        // point.
-                        rng = wrdDoc.Range(ref startPosition, ref endPosition);
+                        // The whole document, collapsed below to its start or its end.
+                        rng = wrdDoc.Content;
                         if (position == InsertPosition.StartOfTheDocument)
                         {
                             dirCollapse = WdCollapseDirection.wdCollapseStart;
@@ -323,7 +321,7 @@ namespace BrimeDor.Office
                     }
                     else
                     {
-                        rng = wrdDoc.Range(ref startPosition, ref endPosition);
+                        rng = wrdDoc.Content;
                         if (position == InsertPosition.StartOfTheDocument)
                         {
                             dirCollapse = WdCollapseDirection.wdCollapseStart;
@@ -449,8 +447,6 @@ namespace BrimeDor.Office
         /// Boxed once and reused as ref arguments, because the Word interop signatures take object
         /// by reference.
         /// </summary>
-        private object startPosition = 0;
-        private object endPosition = 0;
         private object bTrue = true;
         private object bFalse = false;
         private object _missing = Type.Missing;
