@@ -80,6 +80,56 @@ Public Class WrapperTests
         Assert.Same(wrapper.Data(second), wrapper.Data(Nothing))
     End Sub
 
+    ''' <summary>Marked fields go after the text at the end, one per line, in Word and in an open mail.</summary>
+    <Fact>
+    Public Sub MarkedFieldsAreAddedAtTheEndOfTheDocument()
+        Dim fields As New List(Of KeyValuePair(Of String, Object)) From {New KeyValuePair(Of String, Object)("Name", "Ann Lee"), New KeyValuePair(Of String, Object)("City", "Oslo")}
+        Dim wordApplication As New WordInterop.Application()
+        Dim document = wordApplication.Documents.Add()
+        document.Content.InsertAfter("Dear Ann")
+        Dim wordWrapper As New WordWrapper(wordApplication)
+        wordWrapper.CopyMarkedFieldsToOfficeDocument(fields, InsertPosition.EndOfTheDocument)
+        Assert.Equal("Dear AnnAnn Lee" & ChrW(11) & "Oslo", document.Content.Text)
+        Dim mailApplication As New OutlookInterop.Application()
+        Dim mail As OutlookInterop.MailItem = mailApplication.CreateItem(OutlookInterop.OlItemType.olMailItem)
+        mail.Body = "Dear Ann"
+        mail.Display(False)
+        Dim mailWrapper As New OutlookWrapper(mailApplication)
+        mailWrapper.CopyMarkedFieldsToOfficeDocument(fields, InsertPosition.EndOfTheDocument)
+        Assert.Equal("Dear AnnAnn Lee" & Environment.NewLine & "Oslo", mail.Body)
+    End Sub
+
+    ''' <summary>The junk filter moves unread offers only; the mailing to contacts passes over one with no address.</summary>
+    <Fact>
+    Public Sub OutlookExtenderMovesUnreadOffersAndMailsEachContactWithAnAddress()
+        Dim application As New OutlookInterop.ApplicationClass()
+        Dim extender As New OutlookExtender()
+        Dim offer = application.Receive("shop@example.org", "Special offer", "Half price.")
+        Dim reply = application.Receive("ann@example.org", "Re: your special offer", "Agreed.")
+        reply.UnRead = False
+        extender.MoveFilteredItemToJunkFolder(application, "special offer")
+        Dim junk = application.GetDefaultFolder(OutlookInterop.OlDefaultFolders.olFolderJunk).Items.Cast(Of OutlookInterop.MailItem)()
+        Assert.Equal({"Special offer"}, junk.Select(Function(mail) mail.Subject))
+        offer.Delete()
+        reply.Delete()
+
+        Dim noAddress As OutlookInterop.ContactItem = application.CreateItem(OutlookInterop.OlItemType.olContactItem)
+        noAddress.LastName = "Berg"
+        noAddress.CompanyName = "Berg Bouw"
+        noAddress.Save()
+        Dim ann As OutlookInterop.ContactItem = application.CreateItem(OutlookInterop.OlItemType.olContactItem)
+        ann.Email1Address = "ann@example.org"
+        ann.CompanyName = "Berg Bouw"
+        ann.Save()
+        extender.SendEmailtoContacts(application, "Price list", Nothing, "New prices.", Nothing, "[CompanyName] = 'Berg Bouw'", OutlookInterop.OlImportance.olImportanceNormal)
+        Dim sent = application.GetDefaultFolder(OutlookInterop.OlDefaultFolders.olFolderSentMail).Items.Cast(Of OutlookInterop.MailItem)().Where(Function(mail) mail.Subject = "Price list").ToList()
+        Assert.Equal({"ann@example.org"}, sent.Select(Function(mail) mail.To))
+        ' The Outlook stand-in is one for the whole run, so what this test made goes again.
+        sent.ForEach(Sub(mail) mail.Delete())
+        noAddress.Delete()
+        ann.Delete()
+    End Sub
+
     <Fact>
     Public Sub PlugInManagerCreatesThePlugInOfItsApplicationByLongName()
         File.WriteAllText(Path.Combine(ClientDataFolder, "BrimeDor.Office.Config.xml"),
