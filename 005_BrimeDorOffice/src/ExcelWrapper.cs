@@ -162,11 +162,9 @@ namespace BrimeDor.Office
                     rng = _officeApplication.Selection;
                     ws = _officeApplication.ActiveWorkbook.ActiveSheet;
                 
-                    Image eImage = Image.FromFile(sFile);
-                    eImage.Dispose();
                     // What goes to the clipboard and is pasted is the 80 by 80 thumbnail written
                     // by ImageToThumbnail, not the full picture.
-                    eImage = Image.FromFile(ImageToThumbnail(sFile));
+                    Image eImage = Image.FromFile(ImageToThumbnail(sFile));
                     // Passing true keeps the image on the clipboard after this process ends; the
                     // clipboard content the user had before is replaced.
                     try
