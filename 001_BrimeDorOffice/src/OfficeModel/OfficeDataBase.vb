@@ -15,8 +15,8 @@ Namespace OfficeModel
 
         ''' <summary>
         ''' Metadata is fetched once per EntityName and cached. Later instances with the same name
-        ''' share the same collection object, so dirty and IsNothing flags are shared by those
-        ''' instances rather than kept per instance.
+        ''' get their own copy of the cached name, mandatory and visible values, so dirty and
+        ''' IsNothing flags are kept per instance.
         ''' </summary>
         Sub New()
 
@@ -29,7 +29,10 @@ Namespace OfficeModel
             ' EntityName is read before the derived constructor body runs, so it must not depend
             ' on fields that constructor sets.
             If _metadataRetrieved.Contains(EntityName) Then
-                _metadataProperties = CType(_metadataRetrieved(EntityName), NamedCollection(Of PropertyMetadata))
+                _metadataProperties = New NamedCollection(Of PropertyMetadata)()
+                For Each cached As PropertyMetadata In CType(_metadataRetrieved(EntityName), NamedCollection(Of PropertyMetadata))
+                    _metadataProperties.Add(New PropertyMetadata() With {.Name = cached.Name, .IsMandatory = cached.IsMandatory, .IsVisible = cached.IsVisible})
+                Next
             Else
                 ' This is assigned before retrieval because InternalRetriveMetadata fills it
                 ' through MetadataProperties.
@@ -105,7 +108,7 @@ Namespace OfficeModel
         ''' <param name="isDirty">Whether the property is dirty.</param>
         ''' <remarks></remarks>
         Public Sub SetDirty(ByVal propertyName As String, ByVal isDirty As Boolean)
-            ' A name not yet in the metadata is added, which extends the shared collection.
+            ' A name not yet in the metadata is added to this instance's collection.
             If _metadataProperties.Contains(propertyName) Then
                 _metadataProperties(propertyName).IsDirty = isDirty
             Else
