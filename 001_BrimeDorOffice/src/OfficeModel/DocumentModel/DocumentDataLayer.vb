@@ -321,10 +321,10 @@ Namespace OfficeModel.DocumentModel
                         _myDocumentManagementData = DocumentServiceUtil.OpenNew(_myDocumentManagementData)
                     End If
                 End If
-                ' The current record and the opened record are the same instance after this line,
-                ' so later changes to one show in the other.
-                _documentManagementData = _myDocumentManagementData
-                Return MapValueFromDocumentEntityDataToOADocumentData(_documentManagementData)
+                ' The opened record is not made the current one, so a later Retrieve, which sets its
+                ' criteria on the current record, leaves the kept record as it is.
+                _documentManagementData = Nothing
+                Return MapValueFromDocumentEntityDataToOADocumentData(_myDocumentManagementData)
 
             Catch ex As FaultException
                 Throw ExceptionHelper.WrapExceptions(ex)
