@@ -466,7 +466,7 @@ Namespace OfficeModel.DocumentModel
 
         Public Shared Function ValidateByDocumentID(ByVal data As DocumentData) As Boolean
             ' Check for the document identifiers
-            If Not data.ID.Equals(Guid.Empty) Then
+            If data.ID.Equals(Guid.Empty) Then
                 Throw New ArgumentNullException("DocumentData.ID")
             End If
 
@@ -476,7 +476,7 @@ Namespace OfficeModel.DocumentModel
 
         Public Shared Function ValidateByDocumentNumber(ByVal data As DocumentData) As Boolean
             ' Check for the document identifier
-            If data.DocumentNumber > 0 Then
+            If data.DocumentNumber <= 0 Then
                 Throw New ArgumentOutOfRangeException("DocumentData.DocumentNumber")
             End If
 
@@ -486,7 +486,7 @@ Namespace OfficeModel.DocumentModel
 
         Public Shared Function ValidateByDocumentType(ByVal data As DocumentData) As Boolean
             ' Check for the document identifier
-            If data.Type > 0 Then
+            If data.Type <= 0 Then
                 Throw New ArgumentOutOfRangeException("DocumentData.Type")
             End If
 
