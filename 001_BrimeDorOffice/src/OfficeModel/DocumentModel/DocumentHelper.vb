@@ -1689,6 +1689,8 @@ Namespace OfficeModel.DocumentModel
 
                         'Determine the position of the end of the tag
                         Dim endTagPos As Integer = InStr(startTagPos, htmlContent, searchEndTag, CompareMethod.Text)
+                        ' A start tag with no end tag after it is left as it is, and so is the rest.
+                        If endTagPos = 0 Then Exit While
 
                         'Replace the content by a replace string
                         htmlContent = Left(htmlContent, startTagPos - 1) _
