@@ -166,6 +166,7 @@ Public Class DocumentController
 
             If Not uiHelper.BeforeOpenDocument Then
                 uiHelper.AfterOpenDocument(False)
+                Exit Sub
             End If
 
             Dim isSucceeded As Boolean
