@@ -166,19 +166,19 @@ Namespace OfficeModel.DocumentModel
                         'Fill all the detail properties
                         Select Case entityTypeName
                             Case "EntityBoolean"
-                                Dim value As New DocumentService.EntityBoolean With {.Value = propInfo, .IsDirty = True}
+                                Dim value As New DocumentTypeService.EntityBoolean With {.Value = propInfo, .IsDirty = True}
                                 destProperty.SetValue(documentTypeEntityData, value, Nothing)
                             Case "EntityDateTime"
-                                Dim value As New DocumentService.EntityDateTime With {.Value = propInfo, .IsDirty = True}
+                                Dim value As New DocumentTypeService.EntityDateTime With {.Value = propInfo, .IsDirty = True}
                                 destProperty.SetValue(documentTypeEntityData, value, Nothing)
                             Case "EntityGuid"
-                                Dim value As New DocumentService.EntityGuid With {.Value = propInfo, .IsDirty = True}
+                                Dim value As New DocumentTypeService.EntityGuid With {.Value = propInfo, .IsDirty = True}
                                 destProperty.SetValue(documentTypeEntityData, value, Nothing)
                             Case "EntityInteger"
-                                Dim value As New DocumentService.EntityInteger With {.Value = propInfo, .IsDirty = True}
+                                Dim value As New DocumentTypeService.EntityInteger With {.Value = propInfo, .IsDirty = True}
                                 destProperty.SetValue(documentTypeEntityData, value, Nothing)
                             Case "EntityString"
-                                Dim value As New DocumentService.EntityString With {.Value = propInfo, .IsDirty = True}
+                                Dim value As New DocumentTypeService.EntityString With {.Value = propInfo, .IsDirty = True}
                                 destProperty.SetValue(documentTypeEntityData, value, Nothing)
                         End Select
                     End If
