@@ -40,12 +40,16 @@ Friend Class EmailCustomProperties
     If (propAttr IsNot Nothing) AndAlso (propAttr.Count > 0) AndAlso (TypeOf (propAttr(0)) Is CustomPropertyAttribute) Then
       Dim propName As String = CType(propAttr(0), CustomPropertyAttribute).CustomPropertyName
 
-      Dim properties As DocumentProperties
-
-      properties = CType(CType(_outlookMailItem, Object).CustomDocumentProperties, DocumentProperties)
-      If ReadDocumentProperty(properties, propName) IsNot Nothing Then
-        properties(propName).Delete()
+      ' A mail keeps its values as user properties and through PropertyAccessor, so both go. An
+      ' absent accessor value makes DeleteProperty throw, which is ignored.
+      Dim properties As UserProperties = _outlookMailItem.UserProperties
+      If properties.Find(propName) IsNot Nothing Then
+        properties.Find(propName).Delete()
       End If
+      Try
+        _outlookMailItem.PropertyAccessor.DeleteProperty(CType(propAttr(0), CustomPropertyAttribute).PropertyAccessorName)
+      Catch ex As System.Exception
+      End Try
 
     End If
   End Sub
