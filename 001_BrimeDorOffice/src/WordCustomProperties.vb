@@ -65,7 +65,9 @@ Friend Class WordCustomProperties
     Dim properties As DocumentProperties
 
     properties = CType(_wordDocument.CustomDocumentProperties, DocumentProperties)
-    For Each prop As DocumentProperty In properties
+    ' Walks backwards by index, so a deletion leaves the properties still to be visited in place.
+    For i As Integer = properties.Count To 1 Step -1
+      Dim prop As DocumentProperty = properties(i)
       ' Only properties whose names start with "eSyn" are removed; other custom properties on
       ' the document are kept.
       If prop.Name.StartsWith("eSyn") Then
