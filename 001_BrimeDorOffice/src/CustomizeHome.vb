@@ -301,8 +301,9 @@ Public Class CustomizeHome
         Dim homeConfiguration As HomeInfo
         Dim itm As HomeItemInfo
 
-        ' The configuration is only rewritten when something was added, removed, moved or given a
-        ' new icon. Otherwise the stored home is left as it is and HomeUpdated stays False.
+        ' The configuration is only rewritten when something was added, removed, moved, renamed or
+        ' given new parameters or a new icon. Otherwise the stored home is left as it is and
+        ' HomeUpdated stays False.
         If Me._HomeItemsMoved = True Then
 
             ' #Section: Generate home.xml
@@ -455,6 +456,7 @@ Public Class CustomizeHome
         itmInfo.LinkDescription = Me.txtCaption.Text
         lstSelected.SelectedItem.Text = Me.txtCaption.Text
         Me.lstSelected.Refresh()
+        Me._HomeItemsMoved = True
     End Sub
 
     ''' <summary>
@@ -463,6 +465,7 @@ Public Class CustomizeHome
     Private Sub txtNavigateToParam_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNavigateToParam.LostFocus
         Dim itmInfo As HomeItemInfo = Me.lstSelected.SelectedItem.Value
         itmInfo.NavigateToParams = Me.txtNavigateToParam.Text
+        Me._HomeItemsMoved = True
     End Sub
 
     Private Sub lstAvailable_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstAvailable.SelectedIndexChanged
