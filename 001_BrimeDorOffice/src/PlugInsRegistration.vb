@@ -293,7 +293,7 @@ Public Class PlugInsRegistration
     ''' <summary>
     ''' Walks the selection backwards so that removing an item does not shift the positions of the
     ''' selected items not yet visited. Removed items are recorded so that Ok can delete them from
-    ''' the file.
+    ''' the file, and one added in this dialog is no longer added.
     ''' </summary>
     Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
         Try
@@ -304,6 +304,7 @@ Public Class PlugInsRegistration
                     If Not removedPlugIns.Contains(lstPlugIns.Item(lstPlugIns.SelectedItems(i))) Then
                         removedPlugIns.Add(lstPlugIns.Item(lstPlugIns.SelectedItems(i)))
                     End If
+                    addedPlugIns.Remove(lstPlugIns.Item(lstPlugIns.SelectedItems(i)))
                     lstPlugIns.RemoveItem(lstPlugIns.SelectedItems(i))
                 Next
                 lstPlugIns.EndUpdate()
