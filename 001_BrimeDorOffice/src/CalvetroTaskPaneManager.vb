@@ -438,6 +438,9 @@ Public Class CalvetroTaskPaneManager
 
     Private Sub Clear_ForwardListAndRelatedPlugIns()
         Try
+            ' Highest index first, so each removal leaves the indices still to be removed in place.
+            _ForwardList.Sort()
+            _ForwardList.Reverse()
             For i As Integer = 0 To _ForwardList.Count - 1
                 If Not Me.LoadedPlugIns(CInt(_ForwardList(i))).PlugInInfo.OneInstanceOnly Then
                     ' Views marked OneInstanceOnly stay loaded. All others reached only by Forward
