@@ -60,7 +60,7 @@ Partial Public Class SaveAsDocument
             ' Text that does not parse as an integer is left unchanged here.
             If Integer.TryParse(dropdownSecurity.DropDownTextFieldText, value) Then
                 If value > _maxSecurityLevel Then
-                    dropdownSecurity.DropDownTextFieldText = "10"
+                    dropdownSecurity.DropDownTextFieldText = _maxSecurityLevel.ToString()
                 End If
             End If
         End If

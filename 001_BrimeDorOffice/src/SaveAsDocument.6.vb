@@ -220,9 +220,10 @@ Partial Public Class SaveAsDocument
 
         With _saveDocumentParams.Data
             Select Case _saveDocumentParams.SaveAsMode
-                Case SaveAsModes.ExistingDocument
+                Case SaveAsModes.ExistingDocument, SaveAsModes.NewVersion
                     ' With the panel hidden, any edits are discarded and the rights revert to the
-                    ' values from the original parameters.
+                    ' values from the original parameters. A new version also takes the rights
+                    ' edited in the panel when it is shown.
                     If xppnlRights.Visible Then
 
                         .ViewRightsType = CType(rightsView.RightsControl.SelectedKey, Integer)
@@ -376,20 +377,6 @@ Partial Public Class SaveAsDocument
                         .Owner = .TypeDefinition.EditRightsOwner
 
                     End If
-
-                ' A new version always inherits the original rights. The panel is not consulted
-                ' here.
-                Case SaveAsModes.NewVersion
-
-                    .ViewRightsType = _originalSaveDocumentParams.Data.ViewRightsType
-                    .ViewRightTypeRoleLevel = _originalSaveDocumentParams.Data.ViewRightTypeRoleLevel
-                    .ViewRightTypeRoleRefPoint = _originalSaveDocumentParams.Data.ViewRightTypeRoleRefPoint
-                    .ViewRightsTypeValue = _originalSaveDocumentParams.Data.ViewRightsTypeValue
-                    .OwnerType = _originalSaveDocumentParams.Data.OwnerType
-                    .OwnerTypeRoleLevel = _originalSaveDocumentParams.Data.OwnerTypeRoleLevel
-                    .OwnerTypeRoleRefPoint = _originalSaveDocumentParams.Data.OwnerTypeRoleRefPoint
-                    .OwnerTypeValue = _originalSaveDocumentParams.Data.OwnerTypeValue
-                    .Owner = _originalSaveDocumentParams.Data.Owner
 
             End Select
         End With
