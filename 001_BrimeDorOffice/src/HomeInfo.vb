@@ -39,12 +39,12 @@ Public Class HomeInfo
 	Public ReadOnly Property HomeItems(ByVal key As String) As HomeItemInfo
 		Get
 			' Built once on first use; later changes to HomeItems are not reflected. Keys are
-			' trimmed here but the lookup key is not. A Nothing LinkKey trims to "", so two
-			' items without a key make Add throw.
+			' trimmed here but the lookup key is not. A Nothing LinkKey trims to "", and of
+			' several items without a key the last one is kept under "".
 			If IsNothing(_HomeItemsByKey) Then
 				_HomeItemsByKey = New Hashtable
 				For Each hmItem As HomeItemInfo In Me.HomeItems
-					_HomeItemsByKey.Add(Trim(hmItem.LinkKey), hmItem)
+					_HomeItemsByKey(Trim(hmItem.LinkKey)) = hmItem
 				Next hmItem
 			End If
 			Return DirectCast(_HomeItemsByKey(key), HomeItemInfo)

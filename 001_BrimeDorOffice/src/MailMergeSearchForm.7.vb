@@ -37,7 +37,7 @@ Partial Public Class MailMergeSearchForm
 
   Private Sub bfSector_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles bfSector.Load
     With Me.bfSector
-      .Caption = TermManager.GetString(5809, "Sector")
+      .Caption = TermManager.GetString(370, "Sector")
       .Entity = StandardBrowser.Sector
       .BrowseUrl = sBrowseUrl
     End With

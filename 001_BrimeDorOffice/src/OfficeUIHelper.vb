@@ -280,7 +280,7 @@ Public Class OfficeUIHelper
                 ' set and no item in the group matched, so a filtered call can still show or
                 ' hide whole groups. Groups tagged with that prefix keep their current
                 ' visibility.
-                If (Not ribbonGroupLoop.Tag.ToString().StartsWith("CalvetroSynergyEnterpriseGroup")) Then
+                If (Not Convert.ToString(ribbonGroupLoop.Tag).StartsWith("CalvetroSynergyEnterpriseGroup")) Then
                     ribbonGroupLoop.Visible = IsVisible
                 End If
 
