@@ -60,6 +60,23 @@ Public Class CoreTests
         Assert.Equal(saved.ID, read.ID)
         Assert.Equal("Quotation for Anna", read.Subject)
         Assert.Equal("P-17", read.ProjectNumber)
+        Assert.True(DocumentBusinessLayer.ValidateByDocumentID(read))
+        Assert.True(DocumentBusinessLayer.ValidateByDocumentNumber(read))
+        ' What one document changed is not sent for another.
+        Assert.DoesNotContain("ProjectNumber", New DocumentData().ToDirtyPropertyNameList())
+        ' A retrieve after a new document was opened leaves the next new document new.
+        Assert.Equal(Guid.Empty, DocumentBusinessLayer.RetrieveNewDocumentWithDefaults(2).ID)
+        DocumentBusinessLayer.RetrieveDocumentByDocumentId(saved.ID)
+        Assert.Equal(Guid.Empty, DocumentBusinessLayer.RetrieveNewDocumentWithDefaults(2).ID)
+    End Sub
+
+    <Fact>
+    Public Sub HtmlCleanupKeepsATagThatIsNotClosed()
+        Dim page As String = Path.Combine(ClientDataFolder, "unclosed.htm")
+        File.WriteAllText(page, "<html lang=""en""><body><p>Dear Ann<o:p></p></body></html>")
+        Dim cleaned As String = Nothing
+        Assert.True(Threading.Tasks.Task.Run(Sub() cleaned = DocumentHelper.DocumentParser.ParseHTMLContent(page)).Wait(10000))
+        Assert.Equal("<html><body><p>Dear Ann<o:p></p></body></html>", cleaned)
     End Sub
 
     <Fact>
@@ -81,8 +98,15 @@ Public Class CoreTests
         parameters.SaveMethod = SaveMethod.SaveAs
         parameters.Data = data
         Dim messages As List(Of String)
+        Dim clamped As String = Nothing
         Using form As New SaveAsDocument(uiHelper, parameters)
             AddHandler form.Shown, Sub() form.BeginInvoke(Sub()
+                                                              ' A level above the type's highest (101: Letter uses projects) is set to that highest.
+                                                              Dim security = DirectCast(GetType(SaveAsDocument).GetProperty("dropdownSecurity", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), Controls.DropDownFieldControl)
+                                                              security.DropDownTextFieldText = "150"
+                                                              GetType(Windows.Forms.Control).GetMethod("OnValidated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(security.Controls.Find("DropDownTextField", True).Single(), {EventArgs.Empty})
+                                                              clamped = security.DropDownTextFieldText
+                                                              security.DropDownTextFieldText = "10"
                                                               form.AcceptButton.PerformClick()
                                                               form.Close()
                                                           End Sub)
@@ -93,5 +117,6 @@ Public Class CoreTests
         Assert.Contains("Mandatory: Subject", message)
         Assert.Contains("Mandatory: Account", message)
         Assert.DoesNotContain("Document type", message)
+        Assert.Equal("101", clamped)
     End Sub
 End Class

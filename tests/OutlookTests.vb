@@ -82,6 +82,9 @@ Public Class OutlookTests
         Dim portal As String = PowerPointTests.Watch(Of Controls.BrowserForm)(Sub() Host.Callback("GALNENIXMailViewRibbon_Click", "GALNENIXMailViewRibbon"), Function(browser) browser.WebBrowser.Url.ToString())
         Assert.Contains("/docs/DocView.aspx?", portal)
         Assert.Contains(saved.ID.ToString(), portal)
+
+        properties.Delete(DocumentCustomProperties.SavedToSynergy)
+        Assert.Null(properties(DocumentCustomProperties.SavedToSynergy))
     End Sub
 
     <Fact>

@@ -45,6 +45,19 @@ Public Class TaskPaneTests
         AddHandler shown.EventNavigateTo, Sub(name, parameters) target = name
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {EventArgs.Empty})
         Assert.Equal("BrimeDor.Office.PlugIns.WebBrowser", target)
+
+        ' A caption edited alone is saved too.
+        Using customize As New CustomizeHome(manager, wrapper)
+            customize.Show()
+            customize.Controls.Find("Panel1", True).Single().Controls.OfType(Of ListBox)().ToList()(1).SelectedIndex = 0
+            Dim caption As Control = customize.Controls.Find("txtCaption", True).Single()
+            caption.Text = "Help pages"
+            GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caption, {EventArgs.Empty})
+            Click(customize, "btnOk")
+        End Using
+        shown = New Home With {.OfficeWrapper = wrapper}
+        shown.Start()
+        Assert.Equal("Help pages", shown.Controls.Find("pnlHome", True).Single().Controls.OfType(Of LinkLabelAction)().Single().Text)
     End Sub
 
     <Fact>
@@ -93,11 +106,33 @@ Public Class TaskPaneTests
             Click(registration, "btnOk")
         End Using
         Assert.False(New PlugInManager(wrapper).Contains("BrimeDor.Office.PlugIns.WebBrowser"))
+        ' One selected and then removed in the same dialog is not added.
+        manager.AvailablePlugIns = New PlugInManager(wrapper)
+        Using registration As New PlugInsRegistration(wrapper, manager)
+            registration.ManualyRegisterPlugIns()
+            registration.Show()
+            Dim timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "Select PlugIns to register")
+                                       If dialog Is Nothing Then Return
+                                       timer.Stop()
+                                       dialog.Controls.OfType(Of ComboBox)().Single(Function(box) box.DropDownStyle <> ComboBoxStyle.DropDownList).Text = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BrimeDor.Office.PlugIns.dll")
+                                       dialog.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Open").PerformClick()
+                                   End Sub
+            timer.Start()
+            Click(registration, "btnSelect")
+            Dim list As ExListBox = registration.Controls.Find("Panel1", True).Single().Controls.OfType(Of ExListBox)().Single()
+            list.SetSelected(list.Items.Cast(Of Object)().ToList().IndexOf("BrimeDor.Office.PlugIns.WebBrowser"), True)
+            Click(registration, "btnRemove")
+            Click(registration, "btnOk")
+        End Using
+        Assert.False(New PlugInManager(wrapper).Contains("BrimeDor.Office.PlugIns.WebBrowser"))
         Using registration As New PlugInsRegistration(wrapper, manager)
             registration.Show()
             Click(registration, "btnRecreate")
         End Using
         Assert.True(New PlugInManager(wrapper).Contains("BrimeDor.Office.PlugIns.WebBrowser"))
+        manager.AvailablePlugIns = New PlugInManager(wrapper)
     End Sub
 
 End Class
