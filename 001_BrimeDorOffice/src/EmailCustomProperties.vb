@@ -42,9 +42,9 @@ Friend Class EmailCustomProperties
 
       ' A mail keeps its values as user properties and through PropertyAccessor, so both go. An
       ' absent accessor value makes DeleteProperty throw, which is ignored.
-      Dim properties As UserProperties = _outlookMailItem.UserProperties
-      If properties.Find(propName) IsNot Nothing Then
-        properties.Find(propName).Delete()
+      Dim userProperty As UserProperty = _outlookMailItem.UserProperties.Find(propName)
+      If userProperty IsNot Nothing Then
+        userProperty.Delete()
       End If
       Try
         _outlookMailItem.PropertyAccessor.DeleteProperty(CType(propAttr(0), CustomPropertyAttribute).PropertyAccessorName)

@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using Microsoft.Office.Interop.Outlook;
 using System.Windows.Forms;
 using System.IO;
@@ -555,12 +556,11 @@ namespace BrimeDor.Office
                     items = OutlookContactFolder.Items;
                 }
 
-                foreach (var oContactRaw in items)
+                foreach (ContactItem oContact in items.OfType<ContactItem>())
                 {
-                    ContactItem oContact = oContactRaw as ContactItem;
                     // Each contact with a first e-mail address gets its own mail sent to it; other
                     // entries are skipped, and sendTo is not used.
-                    if (oContact != null && !String.IsNullOrEmpty(oContact.Email1Address))
+                    if (!String.IsNullOrEmpty(oContact.Email1Address))
                     {
                         CreateAndSendMailItem(outlookApp, subject, oContact.Email1Address, mailBody, AttachmentFiles, importance);
                     }
@@ -584,12 +584,11 @@ namespace BrimeDor.Office
                 Microsoft.Office.Interop.Outlook.Items contacts = OutlookContactFolder.Items;
 
                 int count = 0;
-                foreach (var oContactRaw in contacts)
+                foreach (ContactItem oContact in contacts.OfType<ContactItem>())
                 {
-                    ContactItem oContact = oContactRaw as ContactItem;
                     // The match is case-sensitive and checks only whether the last name contains
                     // the text; every match is opened in its own window.
-                    if (oContact != null && oContact.LastName != null && oContact.LastName.Contains(findLastName))
+                    if (oContact.LastName != null && oContact.LastName.Contains(findLastName))
                     {
                         oContact.Display(false);
                         count++;
@@ -679,10 +678,8 @@ namespace BrimeDor.Office
 
             Microsoft.Office.Interop.Outlook.NameSpace mapiNamespace = outlookApp.GetNamespace("MAPI");
             Microsoft.Office.Interop.Outlook.Folder contactsFolder = (Microsoft.Office.Interop.Outlook.Folder)mapiNamespace.GetDefaultFolder(OlDefaultFolders.olFolderContacts);
-            foreach (var olConRaw in contactsFolder.Items)
+            foreach (ContactItem olCon in contactsFolder.Items.OfType<ContactItem>())
             {
-                ContactItem olCon = olConRaw as ContactItem;
-                if (olCon == null) continue;
                 if (olCon.Email1Address != null && olCon.Email1Address.Contains(partialAddress))
                 {
                     output = output + " Contact: " + olCon.FirstName + " " + olCon.LastName + " Email Address is: " + olCon.Email1Address + ". \n";

@@ -504,9 +504,8 @@ Public Class frmWizard
         Dim profileSetting As New BrimeDor.Office.Client.Security.ServerProfileSetting
         With profileSetting
             ' The profile is named by the address as the add-ins sign in to it, without a trailing
-            ' slash. User and domain are split from the
-            ' user-name box, and IsPersist follows the remember-me box. LastUsedUserName below
-            ' keeps the unsplit text.
+            ' slash. User and domain are split from the user-name box, and IsPersist follows the
+            ' remember-me box. LastUsedUserName below keeps the unsplit text.
             .Name = Me.txtUrl_WebAdd.Text.TrimEnd("/"c)
             .User = New BrimeDor.Office.Client.Security.User(GetUserName(), txtUrl_Password.Text, GetDomain)
             .IsPersist = Me.chkUrl_RememberMe.Checked
