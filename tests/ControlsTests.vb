@@ -26,6 +26,10 @@ Public Class ControlsTests
                              Assert.Equal("Resource", dropDown.SelectedDescription)
                              dropDown.SelectedKey = "10"
                              Assert.Equal("Internal", dropDown.ComboBox.Text)
+                             ' An item whose only value is its key (a layout's static option) has no value of its own.
+                             dropDown.AddItem(New DropDownFieldDataBoundValues With {.Key = "A", .Description = "Active", .Values = New List(Of Object) From {"A"}})
+                             dropDown.ComboBox.SelectedIndex = 2
+                             Assert.Null(dropDown.SelectedValue)
                          End Sub)
     End Sub
 
@@ -54,6 +58,70 @@ Public Class ControlsTests
                               box.Text = "Quotation"
                               Assert.Equal("", provider.GetError(box))
                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BrowserFieldShowsTheDescriptionBesideItsButton()
+        Dim provider As New MandatoryProvider()
+        ' The mail-merge search form's sector, as its designer sets it up.
+        Dim sector As New BrowserFieldControl With {.BrowserFieldLayout = BrowserFieldLayout.DescriptionButton, .Description = "", .MandatoryProvider = provider, .MandatoryMessage = "Sector is mandatory"}
+        OnForm(sector, Sub()
+                           sector.Mandatory = True
+                           ' The text box is hidden in this layout: the marker goes on the button.
+                           Dim button As Control = sector.Controls.Find("Button", True).Single()
+                           Assert.Equal("Sector is mandatory", provider.GetError(button))
+                           sector.SetBrowseFieldValues("12", "Retail")
+                           Assert.Equal("Retail", sector.Controls.Find("LabelDesc", True).Single().Text)
+                           Assert.Equal("", provider.GetError(button))
+                       End Sub)
+    End Sub
+
+    ''' <summary>Clicks the label as the user does.</summary>
+    Private Shared Sub ClickLabel(ByVal label As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(label, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub TagListsRemoveAClickedTagOnceByItsName()
+        ' The corporate tags of the save-as form: a value for each tag, a value beyond the last tag ignored.
+        Dim corporate As New TagManagerControl() With {.ShowTagsWithRemoveButton = True}
+        Dim removing As New List(Of String)
+        AddHandler corporate.TagRemoving, Sub(name, e) removing.Add(name)
+        OnForm(corporate, Sub()
+                              corporate.AddTags({"Urgent", "Legal"}, {"1", "2", "3"})
+                              Assert.Equal("1,2", corporate.GetTagsValueList)
+                              ClickLabel(corporate.Controls.Find("Urgent_delete", True).Single())
+                              Assert.Equal({"Urgent"}, removing)
+                              Assert.Equal("Legal", corporate.GetTagsList)
+                          End Sub)
+        ' The tags to use of the save-as form.
+        Dim toUse As New CurveTagListControl()
+        Dim removed As New List(Of String)
+        AddHandler toUse.TagRemoved, Sub(name) removed.Add(name)
+        OnForm(toUse, Sub()
+                          toUse.AddTag({"Offer"})
+                          ClickLabel(toUse.Controls.Find("Offer", True).Single())
+                          Assert.Equal({"Offer"}, removed)
+                          Assert.Equal(0, toUse.TagsCount)
+                      End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OptionFieldKeepsTheOrderOfItsOptionsWhenItsGapChanges()
+        Dim saveAs As New OptionFieldControl()
+        OnForm(saveAs, Sub()
+                           saveAs.AddOption("OptAttachment", "Attachment")
+                           saveAs.AddOption("OptPage", "Page")
+                           saveAs.SelectedValue = 0
+                           saveAs.GapBetweenControls = 8
+                           Assert.Equal(0, saveAs.SelectedValue)
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AttachmentListIgnoresTheDeletionOfAnAttachmentItDoesNotHold()
+        Dim attachments As New AttachmentControl()
+        OnForm(attachments, Sub() attachments.DeleteAttachment(Guid.NewGuid()))
     End Sub
 
 End Class

@@ -428,7 +428,8 @@ Partial Public Class AttachmentControl
             ' The cell Value is a boxed Guid, so both sides are compared as strings.
             If _attachment.Rows(index).Cells(_keyColumn).Value.ToString() = id.ToString() Then Exit For
         Next
-        _attachment.Rows.RemoveAt(index)
+        ' An ID that no row holds leaves the grid as it is.
+        If index < _attachment.Rows.Count Then _attachment.Rows.RemoveAt(index)
         _attachment.Refresh()
 
 

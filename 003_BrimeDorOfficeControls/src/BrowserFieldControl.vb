@@ -384,8 +384,8 @@ Public Class BrowserFieldControl
     End Sub
 
     ''' <summary>
-    ''' In DescriptionButton the text box shows Description instead of Text, and LabelDesc is not
-    ''' updated.
+    ''' In DescriptionButton the hidden text box holds Description instead of Text. LabelDesc shows
+    ''' Description in every layout.
     ''' </summary>
     Private Sub SetValuesToControls()
         Select Case _browserFieldLayout
@@ -394,6 +394,7 @@ Public Class BrowserFieldControl
                 Me.LabelDesc.Text = Me.Description
             Case BrowserFieldLayout.DescriptionButton
                 Me.TextBox.Text = Me.Description
+                Me.LabelDesc.Text = Me.Description
         End Select
     End Sub
 
@@ -550,9 +551,10 @@ Public Class BrowserFieldControl
     ''' Gets the control on which the error icon must be displayed
     ''' </summary>
     Private Function GetMandatoryControl() As Control
-        ' In ButtonDescription the text box is hidden, so the marker goes on the button.
+        ' In ButtonDescription and DescriptionButton the text box is hidden, so the marker goes on
+        ' the button.
         Select Case _browserFieldLayout
-            Case BrowserFieldLayout.ButtonDescription
+            Case BrowserFieldLayout.ButtonDescription, BrowserFieldLayout.DescriptionButton
                 Return Button
             Case Else
                 Return TextBox

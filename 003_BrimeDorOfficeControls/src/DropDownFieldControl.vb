@@ -430,7 +430,7 @@ Public Class DropDownFieldControl
     ''' <remarks>The value is always of datatype string</remarks>
     Public Property SelectedValue() As Object
         Get
-            If Me._selectedItem.Values Is Nothing OrElse Me._selectedItem.Values.Count < 1 Then
+            If Me._selectedItem.Values Is Nothing OrElse Me._selectedItem.Values.Count < 2 Then
                 Return Nothing
             Else
                 ' Values(0) mirrors the text box, so the item's own value starts at index 1.
@@ -439,7 +439,7 @@ Public Class DropDownFieldControl
         End Get
         Set(ByVal Value As Object)
             'If the values for the selecteditem exists
-            If Not Me._selectedItem.Values Is Nothing AndAlso Me._selectedItem.Values.Count >= 1 Then
+            If Not Me._selectedItem.Values Is Nothing AndAlso Me._selectedItem.Values.Count >= 2 Then
                 'And the requested value exists
                 Me._selectedItem.Values(1) = Value
             End If
@@ -457,7 +457,7 @@ Public Class DropDownFieldControl
         Get
             If Me._selectedItem.Values Is Nothing OrElse
                 index < 0 OrElse
-                Me._selectedItem.Values.Count < index Then
+                Me._selectedItem.Values.Count <= index Then
                 Return Nothing
             Else
                 ' Index 0 returns the text box content.
@@ -468,7 +468,7 @@ Public Class DropDownFieldControl
             'If the values for the selecteditem exists
             If Not Me._selectedItem.Values Is Nothing AndAlso
                 index >= 0 AndAlso
-                Me._selectedItem.Values.Count >= index Then
+                Me._selectedItem.Values.Count > index Then
                 'And the requested value exists
                 Me._selectedItem.Values(index) = Value
             End If

@@ -82,7 +82,7 @@ End Interface
 ''' </summary>
 Friend Structure SHFILEINFO
 	Public hIcon As IntPtr
-	Public iIcon As IntPtr
+	Public iIcon As Integer
 	Public dwAttributes As UInteger
 	<MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)> _
 	Public szDisplayName As String

@@ -112,10 +112,10 @@ Public Class OptionFieldControl
         For i As Integer = 0 To pnlRadioButtons.Controls.Count - 1
             If TypeOf pnlRadioButtons.Controls.Item(i) Is RadioButton Then
                 ' Dock and Padding are reapplied to every existing option so orientation and gap
-                ' changes reach them too.
+                ' changes reach them too. The options keep their order: bringing each to the front
+                ' in turn would reverse it.
                 pnlRadioButtons.Controls.Item(i).Dock = _dockStyle
                 pnlRadioButtons.Controls.Item(i).Padding = _padding
-                pnlRadioButtons.Controls.Item(i).BringToFront()
             End If
         Next
     End Sub

@@ -459,12 +459,15 @@ Public Class TagControlList
         If TypeOf sender Is Label Then
             Dim myLabel As Label = DirectCast(sender, Label)
             Dim args As New CancelEventArgs
-            RaiseEvent TagRemoving(myLabel.Text, args)
+            ' The events carry the tag name, and are raised here once: RemoveTag would raise them
+            ' again, so the tag is taken out of the list directly.
+            RaiseEvent TagRemoving(CType(myLabel.Tag, String), args)
             If args.Cancel Then
                 Exit Sub
             End If
-            RemoveTag(CType(myLabel.Tag, String))
-            RaiseEvent TagRemoved(myLabel.Text)
+            If _allowTagRemoval Then _tags.Remove(CType(myLabel.Tag, String))
+            RaiseEvent TagRemoved(CType(myLabel.Tag, String))
+            RefreshTags()
             myLabel = Nothing
         End If
     End Sub

@@ -228,8 +228,9 @@ Public Class TagManagerControl
 
 #Region " Store tag and value "
     ''' <summary>
-    ''' Tags and values are paired by index, and only the first values.Length tags get a value. An
-    ''' existing value is kept, and a blank value is stored as an empty string.
+    ''' Tags and values are paired by index, and only the first values.Length tags get a value;
+    ''' values beyond the last tag are ignored. An existing value is kept, and a blank value is
+    ''' stored as an empty string.
     ''' </summary>
     Public Sub AddTags(ByVal tags() As String, ByVal values() As String)
 
@@ -241,7 +242,7 @@ Public Class TagManagerControl
         Dim strTagName As String = String.Empty
         Dim strTagValue As String = String.Empty
 
-        For i As Integer = 0 To values.Length - 1
+        For i As Integer = 0 To Math.Min(values.Length, tags.Length) - 1
             If String.IsNullOrEmpty(tags(i).Trim) Then Continue For
             strTagName = tags(i).Trim
             strTagValue = values(i).Trim
