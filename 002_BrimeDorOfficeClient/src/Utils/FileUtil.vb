@@ -363,11 +363,13 @@ Namespace Utils
         End Try
       Else
         Try
-          ' Demand write permissions.
-          Dim perm As New FileIOPermission(FileIOPermissionAccess.Write, path)
-          perm.Demand()
+          ' Write and remove a file: a permission demand succeeds under full trust whatever the
+          ' folder allows.
+          Dim probe As String = System.IO.Path.Combine(path, System.IO.Path.GetRandomFileName())
+          File.WriteAllText(probe, String.Empty)
+          File.Delete(probe)
           Return True
-        Catch ex As SecurityException
+        Catch ex As Exception
           ' Permission to write to directory denied or disk is read-only.
           Return False
         End Try
