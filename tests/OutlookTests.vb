@@ -155,13 +155,14 @@ Public Class OutlookTests
         Assert.False(Outlook.FolderManager.Instance.Setting(projects.EntryID))
 
         ' A folder whose save settings are lost: its mail is not saved, the folder is set off and a note posted.
-        Dim archive As OutlookInterop.MAPIFolder = inbox.Folders.Add("Archive")
+        Dim archive As OutlookInterop.MAPIFolder = inbox.Folders.Add("Archive {2019}")
         Outlook.FolderManager.Instance.Setting(archive.EntryID) = True
         Outlook.FolderManager.Instance.AttachFolderWrapper(archive)
         application.Receive("bob@example.org", "Old invoice", "Paid.").Move(archive)
         ' The note is posted after the folder is set off.
         WaitUntil(Function() inbox.Items.Cast(Of Object)().Any(Function(item) TypeOf item Is OutlookInterop.PostItem AndAlso item.MessageClass = "IPM.Sharing"), "the note is posted")
         Assert.False(Outlook.FolderManager.Instance.Setting(archive.EntryID))
+        Assert.Contains("Archive {2019}", inbox.Items.OfType(Of OutlookInterop.PostItem)().Single(Function(item) item.MessageClass = "IPM.Sharing").HTMLBody)
     End Sub
 
     <Fact>

@@ -61,8 +61,9 @@ Friend Class ErrorMessage
         Dim post As Microsoft.Office.Interop.Outlook.PostItem = CType(Globals.CalvetroAddin.Application.CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olPostItem), Microsoft.Office.Interop.Outlook.PostItem)
 
         post.Subject = subject
-        ' The folder name goes in first, and String.Format then fills or removes {0}.
-        Dim bodyData As String = body.Replace("<%>", CType(mail.Parent, Microsoft.Office.Interop.Outlook.Folder).Name)
+        ' The folder name goes in first, its braces doubled so that String.Format keeps them, and
+        ' String.Format then fills or removes {0}.
+        Dim bodyData As String = body.Replace("<%>", CType(mail.Parent, Microsoft.Office.Interop.Outlook.Folder).Name.Replace("{", "{{").Replace("}", "}}"))
         ' The error message and stack trace are shown only in debug mode. Otherwise {0} is
         ' replaced with an empty string.
         If Setting.Debug Then
