@@ -63,7 +63,18 @@ Public Class PlugInTests
         CoreTests.SignIn()
         Dim wordApp As New WordInterop.Application()
         Dim document = wordApp.Documents.Add()
-        Dim plugIn = Started(Of MailMerge)(New WordWrapper(wordApp), "Key", "CRM")
+        ' A server that sends fewer contact free field rows than the plug-in has slots.
+        Dim crm As String = Server.DataFile("crm.xml")
+        Dim seed As XDocument = XDocument.Load(crm)
+        Dim fewer As New XDocument(seed)
+        fewer.Root.Element("freefields").@Contact = "11"
+        fewer.Save(crm)
+        Dim plugIn As MailMerge
+        Try
+            plugIn = Started(Of MailMerge)(New WordWrapper(wordApp), "Key", "CRM")
+        Finally
+            seed.Save(crm)
+        End Try
         Dim lists = plugIn.Controls.Find("ListBoxWithHeaderCollection1", True).Single().Controls.Cast(Of ListBoxControl)().ToList()
         Assert.Equal("General", lists(0).Header.Text)
         Assert.Contains("Region", lists(0).Items.Items.Cast(Of Object)().Select(Function(i) i.ToString()))

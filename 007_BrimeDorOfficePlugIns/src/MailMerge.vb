@@ -903,9 +903,14 @@ Partial Public Class MailMerge
         ' Only the first Rows element is read. When the reply has none, the three arrays and
         ' the joined strings keep whatever they held before.
         If (rows.Count > 0) Then
-            Array.Clear(_freeAccount, 0, MAX_FREE_ACCOUNT_SIZE)
-            Array.Clear(_freeAddress, 0, MAX_FREE_ADDRESS_SIZE)
-            Array.Clear(_freeContact, 0, MAX_FREE_CONTACT_SIZE)
+            ' Every slot starts empty, not Nothing: InitCRMFields reads the length of each slot,
+            ' also of those that no row fills.
+            For Each slots As String(,) In {_freeAccount, _freeAddress, _freeContact}
+                For slot As Integer = 0 To slots.GetUpperBound(0)
+                    slots(slot, 0) = String.Empty
+                    slots(slot, 1) = String.Empty
+                Next
+            Next
             Dim cfgType, descr, code As String
             Dim nodes As XmlNodeList
             Dim node As XmlNode

@@ -37,8 +37,10 @@ Public Class RdfValue
         ' value being removed.
         Val = GetValue(0)
         If Not _type = RdfValueType.rvtSingle Then
-            Dim ValStart As Integer = LBound(_value)
-            Dim ValFin As Integer = UBound(_value)
+            ' A container is a list (GetNodeValue stores an ArrayList), which LBound and UBound
+            ' refuse, so its bounds are 0 and Count - 1.
+            Dim ValStart As Integer = 0
+            Dim ValFin As Integer = DirectCast(_value, IList).Count - 1
             ' Bounds 0..2 keep items 1 and 2 as a list, and bounds 0..1 collapse to item 1 as
             ' a single value.
             If ValStart < ValFin - 1 Then
@@ -66,11 +68,11 @@ Public Class RdfValue
 
     Public Overloads Function ExtractValue() As RdfValue
         Dim RetVal As New RdfValue
-        ' IsArray is False for an ArrayList, so values stored by GetNodeValue pass through
-        ' untouched and an RdfValue with no value comes back.
-        If Not _type = RdfValueType.rvtSingle And IsArray(_value) Then
-            Dim ValStart As Integer = LBound(_value)
-            Dim ValFin As Integer = UBound(_value)
+        ' A container is a list: GetNodeValue stores an ArrayList, which IsArray, LBound and UBound
+        ' do not take, so any IList is read from 0 to Count - 1.
+        If Not _type = RdfValueType.rvtSingle And TypeOf _value Is IList Then
+            Dim ValStart As Integer = 0
+            Dim ValFin As Integer = DirectCast(_value, IList).Count - 1
             RetVal.Value = _value(ValStart)
             ' Returns the first element and keeps the rest. With bounds 0..1, item 1 becomes a
             ' single value; with bounds 0..3, items 1 to 3 stay as a list.

@@ -23,7 +23,6 @@ Public Class VCardPhoneCollection
             Dim phone As VCardPhone = Me(i)
             Do While phone.Number.Type <> RdfValueType.rvtSingle
                 Me.Add(phone.ExtractPhone())
-                i += 1
             Loop
         Next
     End Sub
