@@ -49,7 +49,10 @@ Public Class Server
         If Not WebClient Is Nothing Then
             ' Only retrieve the data if we can connect
             buffer.Append(URL)
-            If UseAspx Then
+            ' A page that names its own extension (and perhaps a query) is asked for as it is.
+            If webpage.Contains(".asp") Then
+                buffer.Append(webpage)
+            ElseIf UseAspx Then
                 buffer.Append(webpage & ".aspx")
             Else
                 buffer.Append(webpage & ".asp")
