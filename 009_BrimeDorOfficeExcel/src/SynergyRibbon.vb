@@ -283,7 +283,7 @@ Public Class SynergyRibbon
         End Select
     End Function
     ''' <summary>
-    ''' The pressed argument is ignored. For ids not listed, Nothing converts to False.
+    ''' For ids not listed, Nothing converts to False.
     ''' </summary>
     Public Function GetPressed(ByVal control As Microsoft.Office.Core.IRibbonControl) As Boolean
         Select Case control.Id
