@@ -34,7 +34,8 @@ Public Class WordTests
         Assert.Contains("WordGALNENIXQuickSaveRibbonSplitButton_btn", ids)
         Assert.Contains("WordSelectGroup_CRM_Search_RibbonButton", ids)
         Assert.Null(host.Ribbon.GetCustomUI("Microsoft.Word.Compose"))
-        ' The mail merge group is offered with the HRM or CRM right (the server stand-in gives jdoe both).
+        ' The mail merge group is offered with the HRM or CRM right where the Word merge setting is on
+        ' (the server stand-in gives jdoe both rights and every user the setting).
         Assert.True(CBool(host.Callback("GetVisible", "MailMergeGroup")))
     End Sub
 
@@ -123,13 +124,14 @@ Public Class WordTests
         Dim letter As WordInterop.Document = NewDocument("")
         Started.Value.Callback("WordRequestRibbonButton_Click", "WordRequestRibbonButton")
         Dim request As BrimeDor.Office.Word.RequestForm = Application.OpenForms.OfType(Of BrimeDor.Office.Word.RequestForm)().Single()
-        request.Controls.Find("txtDescription", True).Single().Text = "New laptop"
+        request.Controls.Find("txtDescription", True).Single().Text = "Laptop & dock"
         Press(Of BrimeDor.Office.Word.UrlForm)(Sub() Click(request, "btnCreate"), "cmdLink")
 
         Dim link As WordInterop.Hyperlink = letter.Hyperlinks.Cast(Of WordInterop.Hyperlink)().Single()
-        Assert.Equal("Request: New laptop", link.TextToDisplay)
-        Assert.Equal(Server.BaseUrl & "docs/WFLRequestTypes.aspx?BCAction=1&Description=New laptop", link.Address)
-        Assert.Equal("Request: New laptop", letter.Content.Text)
+        Assert.Equal("Request: Laptop & dock", link.TextToDisplay)
+        ' The free text is sent encoded, so its "&" does not start a parameter of its own.
+        Assert.Equal(Server.BaseUrl & "docs/WFLRequestTypes.aspx?BCAction=1&Description=Laptop%20%26%20dock", link.Address)
+        Assert.Equal("Request: Laptop & dock", letter.Content.Text)
     End Sub
 
 End Class

@@ -152,7 +152,7 @@ Public Class RequestForm
             Case "Description"
                 If Not String.IsNullOrEmpty(txtDescription.Text) Then
                     sMyLink &= ": " & txtDescription.Text
-                    sMyUrl &= "&" & sParamName & "=" & txtDescription.Text
+                    sMyUrl &= "&" & sParamName & "=" & Uri.EscapeDataString(txtDescription.Text)
                 End If
             Case "StartDate"
                 ' Whether a date is sent depends on Value, but the value sent is the field's
@@ -166,7 +166,7 @@ Public Class RequestForm
                 End If
             Case "RequestComments"
                 If Not String.IsNullOrEmpty(txtRemarks.Text) Then
-                    sMyUrl &= "&" & sParamName & "=" & txtRemarks.Text
+                    sMyUrl &= "&" & sParamName & "=" & Uri.EscapeDataString(txtRemarks.Text)
                 End If
             Case "DocID"
                 If Not String.IsNullOrEmpty(bfDocument.Text) Then

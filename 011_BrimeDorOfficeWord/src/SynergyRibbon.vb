@@ -252,7 +252,7 @@ Public Class SynergyRibbon
             Case "MailMergeGroup"
                 If OfficeCore.Resource.UserLicenseType = UserLicenseType.Administrator Then
                     Return False 'Client stated on 15-10-2012 that they do not want admin to see anything regarding MS Word mail merge
-                Else : If OfficeCore.Resource.UserLicenseType = UserLicenseType.Administrator OrElse OfficeCore.Resource.UserLicenseType = UserLicenseType.Evaluation OrElse OfficeCore.Setting.MSWord.IsWordMergeEnabled Then
+                Else : If OfficeCore.Resource.UserLicenseType = UserLicenseType.Administrator OrElse OfficeCore.Resource.UserLicenseType = UserLicenseType.Evaluation OrElse Not OfficeCore.Setting.MSWord.IsWordMergeEnabled Then
                         bVisible = False
                     Else
                         bVisible = True

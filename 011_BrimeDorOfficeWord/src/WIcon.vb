@@ -68,13 +68,13 @@ Retry:
             Next
 
 
+            ' Without the add-in, Word is closed again and there is nothing to open the document.
             If IWord Is Nothing Then
                 ThisWordApp.Visible = False
                 ThisWordApp.Quit()
+            Else
+                IWord.OpenDocument(documentHID, DomainURL, ID, VersionNumber, attachmentID, autoCheckOut)
             End If
-
-
-            IWord.OpenDocument(documentHID, DomainURL, ID, VersionNumber, attachmentID, autoCheckOut)
 
 
             Try

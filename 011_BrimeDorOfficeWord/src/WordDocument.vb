@@ -44,11 +44,11 @@ Friend Class WordDocument
 
 
     ''' <summary>
-    ''' The pane closes before Close is raised, and the references are cleared afterwards. This lets
-    ''' handlers still read Window during the event.
+    ''' The pane, where one was made, closes before Close is raised, and the references are cleared
+    ''' afterwards. This lets handlers still read Window during the event.
     ''' </summary>
     Private Sub WordWindow_Close()
-        _CalvetroTaskPaneManager.CloseCalvetroTaskPane()
+        If _CalvetroTaskPaneManager IsNot Nothing Then _CalvetroTaskPaneManager.CloseCalvetroTaskPane()
 
 		RaiseEvent Close(Me, EventArgs.Empty)
 

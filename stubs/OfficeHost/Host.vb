@@ -179,7 +179,7 @@ Public Class Host
     End Sub
 
     Private ReadOnly _host As AddInHost
-    Private ReadOnly _status As New Label With {.Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleCenter}
+    Private ReadOnly _status As New Label With {.Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleCenter, .UseMnemonic = False}
     Private WithEvents _title As New Timer With {.Interval = 1000, .Enabled = True}
 
     Public Sub New(ByVal host As AddInHost, ByVal file As String)
@@ -448,6 +448,9 @@ Public Class RibbonView
             Dim enabled As Object = State(control, "Enabled")
             If enabled IsNot Nothing Then item.Enabled = CBool(enabled)
             Dim visible As Object = State(control, "Visible")
+            ' As in Office, what a hidden group holds is hidden with it.
+            Dim group As XElement = control.Ancestors(control.Name.Namespace + "group").FirstOrDefault()
+            If group IsNot Nothing AndAlso Not CBool(If(State(group, "Visible"), True)) Then visible = False
             If visible IsNot Nothing Then item.Visible = CBool(visible)
             Dim down As Object = State(control, "Pressed")
             If down IsNot Nothing Then SetPressed(item, CBool(down))
