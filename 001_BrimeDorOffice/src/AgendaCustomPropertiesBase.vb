@@ -81,8 +81,8 @@ Friend MustInherit Class AgendaCustomPropertiesBase
 
   Public Sub Reset()
 
-    ' Deletes every attributed RequestCustomProperties member in enum order. The first exception
-    ' ends the loop silently, and the remaining properties are left in place.
+    ' Deletes every attributed RequestCustomProperties member in enum order. A property that was
+    ' never set cannot be deleted; it is skipped and the loop goes on with the others.
     Try
       For Each na As RequestCustomProperties In [Enum].GetValues(GetType(RequestCustomProperties))
 
@@ -92,7 +92,10 @@ Friend MustInherit Class AgendaCustomPropertiesBase
         If (propAttr IsNot Nothing) AndAlso (propAttr.Count > 0) AndAlso (TypeOf (propAttr(0)) Is CustomPropertyAttribute) Then
           propName = CType(propAttr(0), CustomPropertyAttribute).CustomPropertyName
 
-          _userProperties.DeleteProperty(PropertyNameSpace & propName)
+          Try
+            _userProperties.DeleteProperty(PropertyNameSpace & propName)
+          Catch ex As Exception
+          End Try
 
         End If
 

@@ -450,13 +450,11 @@ Public Class CalvetroTaskPaneManager
                     Me.LoadedPlugIns.RemoveAt(CInt(_ForwardList(i)))
                     Me.cboLoadedPlugIns.Items.RemoveAt(CInt(_ForwardList(i)))
                     Me.TSRecentPlugIns.DropDownItems.RemoveAt(CInt(_ForwardList(i)))
-                    'Reorganize BackList
-                    Dim index As Integer = _BackList.BinarySearch(_ForwardList(i) + 1)
-                    If index > 0 Then
-                        For j As Integer = index To _BackList.Count - 1
-                            _BackList(j) = _BackList(j) - 1
-                        Next
-                    End If
+                    'Reorganize BackList: it is in visiting order, so every entry above the removed
+                    'index moves down one.
+                    For j As Integer = 0 To _BackList.Count - 1
+                        If _BackList(j) > _ForwardList(i) Then _BackList(j) = _BackList(j) - 1
+                    Next
                     ' Plug-in controls sit after the two strips in Controls, so a loaded index n
                     ' is at position n + 2.
                     Me.Controls.RemoveAt(_ForwardList(i) + 2)

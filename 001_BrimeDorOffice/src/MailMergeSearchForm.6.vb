@@ -153,7 +153,7 @@ Partial Public Class MailMergeSearchForm
             If txtHRMJobLevel02From.Text <> "" Then strURLParam += "&JobLevel02:From=" & Me.URLEncodePost(txtHRMJobLevel02From.Text)
             If txtHRMJobLevel02To.Text <> "" Then strURLParam += "&JobLevel02:To=" & Me.URLEncodePost(txtHRMJobLevel02To.Text)
 
-            If txtHRMAssistant.Text <> "" Then strURLParam += "&Assistant=" & Me.URLEncodePost(txtHRMAssistant.Text) & "&AssistantSearchMode =6"
+            If txtHRMAssistant.Text <> "" Then strURLParam += "&Assistant=" & Me.URLEncodePost(txtHRMAssistant.Text) & "&AssistantSearchMode=6"
 
             If txtHRMSecurityLevelFrom.Text <> "" Then strURLParam += "&SecurityLevel:From=" & Me.URLEncodePost(txtHRMSecurityLevelFrom.Text)
             If txtHRMSecurityLevelTo.Text <> "" Then strURLParam += "&SecurityLevel:To=" & Me.URLEncodePost(txtHRMSecurityLevelTo.Text)
