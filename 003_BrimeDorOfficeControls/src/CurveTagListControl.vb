@@ -176,8 +176,8 @@ Public Class CurveTagListControl
 #Region "Private"
 
     Private Function AddNewTagControl(ByVal tag As String) As Label
-        ' Name is the key for ContainsKey and RemoveByKey, and Tag is the name a click removes.
-        ' UseMnemonic False shows an "&" in a tag as text.
+        ' Name is the key for ContainsKey and RemoveByKey, and Tag is what a click passes to
+        ' RemoveTag. UseMnemonic False shows an "&" in a tag as text.
         AddNewTagControl = New Label With {.Text = tag, .Name = tag, .Tag = tag, .Font = Font, .ForeColor = ForeColor, .UseMnemonic = False, .AutoSize = True}
         AddNewTagControl.Padding = New Padding(4)
         AddHandler AddNewTagControl.Click, AddressOf Tag_Click
@@ -193,17 +193,9 @@ Public Class CurveTagListControl
         If TypeOf sender Is Label Then
             Dim label As Label = CType(sender, Label)
 
-            Dim cancel As New CancelEventArgs
-
-            RaiseEvent TagRemoving(label.Text, cancel)
-
-            If cancel.Cancel Then Return
-
-            ' Tag holds the same trimmed name the label was keyed by. The events are raised here
-            ' once, so the label is taken out without RemoveTag, which would raise them again.
-            If AllowTagRemoval Then flpnlTagList.Controls.RemoveByKey(CStr(label.Tag))
-
-            RaiseEvent TagRemoved(label.Text)
+            ' Tag holds the same trimmed name the label was keyed by. RemoveTag raises TagRemoving
+            ' and TagRemoved once, and takes the label out only when AllowTagRemoval is set.
+            RemoveTag(CStr(label.Tag))
 
             label = Nothing
         End If

@@ -458,16 +458,8 @@ Public Class TagControlList
         ' the image form of the button.
         If TypeOf sender Is Label Then
             Dim myLabel As Label = DirectCast(sender, Label)
-            Dim args As New CancelEventArgs
-            ' The events carry the tag name, and are raised here once: RemoveTag would raise them
-            ' again, so the tag is taken out of the list directly.
-            RaiseEvent TagRemoving(CType(myLabel.Tag, String), args)
-            If args.Cancel Then
-                Exit Sub
-            End If
-            If _allowTagRemoval Then _tags.Remove(CType(myLabel.Tag, String))
-            RaiseEvent TagRemoved(CType(myLabel.Tag, String))
-            RefreshTags()
+            ' RemoveTag raises TagRemoving and TagRemoved once, with the tag name.
+            RemoveTag(CType(myLabel.Tag, String))
             myLabel = Nothing
         End If
     End Sub
