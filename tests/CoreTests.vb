@@ -80,6 +80,18 @@ Public Class CoreTests
     End Sub
 
     <Fact>
+    Public Sub HtmlBackgroundImagesAreFoundInTheirFolderWhateverTheQuotes()
+        Dim page As String = Path.Combine(ClientDataFolder, "backgrounds")
+        Directory.CreateDirectory(Path.Combine(page, "images"))
+        For Each image As String In {"bare.gif", "double.gif", "single.gif"}
+            File.WriteAllText(Path.Combine(page, "images", image), "GIF89a")
+        Next
+        Dim html As String = "<td background=images\bare.gif width=50>" & vbCrLf & "<td background=""images\double.gif"">" & vbCrLf & "<td background='images\single.gif'>"
+        Dim images = DocumentHelper.DocumentParser.ExtractBackgroundImagesFromHtmlContent(page, html)
+        Assert.Equal({"bare.gif", "double.gif", "single.gif"}, images.Values.OrderBy(Function(image) image))
+    End Sub
+
+    <Fact>
     Public Sub RefusesADocumentWithoutItsMandatoryFields()
         SignIn()
         Dim data As New DocumentData With {.Type = 2}
@@ -118,5 +130,25 @@ Public Class CoreTests
         Assert.Contains("Mandatory: Account", message)
         Assert.DoesNotContain("Document type", message)
         Assert.Equal("101", clamped)
+
+        ' A document's tags beyond the most a document may have (10 here) are not saved.
+        Dim tagged As New DocumentData With {.EnableDocumentTypeAutoRetrieval = True, .ServerURL = Server.BaseUrl}
+        tagged.Type = 2
+        tagged.Subject = "Tagged"
+        tagged.AccountID = New Guid("3f2b8c1a-5d4e-4f60-9a7b-1c2d3e4f5a01")
+        tagged.AccountCode = "ACME"
+        tagged.AccountName = "Acme Corporation"
+        tagged.UserTags = String.Join(",", Enumerable.Range(1, 12).Select(Function(tag) "t" & tag))
+        parameters.Data = tagged
+        Using form As New SaveAsDocument(uiHelper, parameters)
+            AddHandler form.Shown, Sub() form.BeginInvoke(Sub()
+                                                              ' The user opens the tags.
+                                                              DirectCast(form.Controls.Find("xppnlTagging", True).Single(), Controls.Free.XPPanel).PanelState = Controls.Free.XPPanelState.Expanded
+                                                              form.AcceptButton.PerformClick()
+                                                              form.Close()
+                                                          End Sub)
+            Assert.Empty(AnswerDialogs(Sub() form.ShowDialog(), Windows.Forms.DialogResult.OK, form))
+            Assert.Equal("t1,t2,t3,t4,t5,t6,t7,t8,t9,t10", form.SaveDocumentParameters.Data.UserTags)
+        End Using
     End Sub
 End Class

@@ -46,18 +46,25 @@ Public Class TaskPaneTests
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {EventArgs.Empty})
         Assert.Equal("BrimeDor.Office.PlugIns.WebBrowser", target)
 
-        ' A caption edited alone is saved too.
-        Using customize As New CustomizeHome(manager, wrapper)
-            customize.Show()
-            customize.Controls.Find("Panel1", True).Single().Controls.OfType(Of ListBox)().ToList()(1).SelectedIndex = 0
-            Dim caption As Control = customize.Controls.Find("txtCaption", True).Single()
-            caption.Text = "Help pages"
-            GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caption, {EventArgs.Empty})
-            Click(customize, "btnOk")
-        End Using
+        ' A caption edited alone is saved too (here from the pane, while it shows home).
+        Dim toolbar = DirectCast(manager.Controls.Find("ETPToolStrip", True).Single(), ToolStrip)
+        toolbar.Items("TSBtnHome").PerformClick()
+        Press(Of CustomizeHome)(Sub() toolbar.Items("TSBtnHomeCustomize").PerformClick(), "btnOk",
+                                Sub(customize)
+                                    customize.Controls.Find("Panel1", True).Single().Controls.OfType(Of ListBox)().ToList()(1).SelectedIndex = 0
+                                    Dim caption As Control = customize.Controls.Find("txtCaption", True).Single()
+                                    caption.Text = "Help pages"
+                                    GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caption, {EventArgs.Empty})
+                                End Sub)
         shown = New Home With {.OfficeWrapper = wrapper}
         shown.Start()
         Assert.Equal("Help pages", shown.Controls.Find("pnlHome", True).Single().Controls.OfType(Of LinkLabelAction)().Single().Text)
+        ' The pane's home, shown again, opens the link's page once.
+        Dim loaded As Integer = manager.LoadedPlugIns.Count
+        link = DirectCast(manager.CurrentLoadedPlugIn, Home).Controls.Find("pnlHome", True).Single().Controls.OfType(Of LinkLabelAction)().Single()
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {EventArgs.Empty})
+        Assert.Equal(loaded + 1, manager.LoadedPlugIns.Count)
+        toolbar.Items("TSBtnHome").PerformClick()
     End Sub
 
     <Fact>

@@ -270,8 +270,9 @@ Public Class CalvetroTaskPaneManager
                         PlugInBase = AvailablePlugIns.PlugIn(Me.cboLoadedPlugIns.SelectedText)
                     End If
 
-                    ' The handler is attached while shown and removed once hidden, so only the
-                    ' selected plug-in's EventNavigateTo reaches NavigateTo.
+                    ' The handler is attached once while shown and removed once hidden, so only the
+                    ' selected plug-in's EventNavigateTo reaches NavigateTo, once.
+                    RemoveHandler PlugInBase.EventNavigateTo, AddressOf NavigateTo
                     AddHandler PlugInBase.EventNavigateTo, AddressOf NavigateTo
                     Dim plugInCO As IPlugInContainer = PlugInBase
                     If PlugInBase.Started Then

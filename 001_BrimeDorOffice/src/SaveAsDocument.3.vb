@@ -31,9 +31,6 @@ Partial Public Class SaveAsDocument
         Me.textFieldVersionToUse.AlwaysShowMandatoryIcon = False
         Me.textFieldVersionToUse.MandatoryProvider = _mandatoryProvider
         Me.textFieldVersionToUse.MandatoryMessage = _mandatoryMessage
-        ' Uses the field's visibility as it stands at this point, before the mode branches below
-        ' change it.
-        Me.textFieldVersionToUse.Mandatory = Me.textFieldVersionToUse.Visible
 
         If optFieldDocumentSaveAsMode.SelectedItem IsNot Nothing Then
 
@@ -143,6 +140,8 @@ Partial Public Class SaveAsDocument
             End Select
 
         End If
+        ' Uses the field's visibility as the mode branches above left it.
+        Me.textFieldVersionToUse.Mandatory = Me.textFieldVersionToUse.Visible
 
         ' Called directly so the panel height is applied after the visibility changes above.
         pnlMandatoryFields2Controls_VisibleChanged(Nothing, Nothing)

@@ -476,7 +476,7 @@ Partial Public Class SaveAsDocument
         _saveDocumentParams.Data.CorporateTags = tagManagerCorporate.GetTagsList
 
         If _saveDocumentParams.Data.TypeDefinition.EnableTagging Then
-            If ctlTagsToUse.ToString().Length <= 0 Then
+            If ctlTagsToUse.ToString().Length > 0 Then
                 Dim tagsStr As String() = ctlTagsToUse.ToString().Split(","c)
                 ' Only the first MaximumTagsPerDocument tags are kept. For example, with a maximum
                 ' of 3, "a,b,c,d,e" becomes "a,b,c".

@@ -154,7 +154,8 @@ Namespace OfficeModel.DocumentModel
                                 seq += 1
                                 LogText("Data", "Packet [" & partNumber & "] uploaded.")
                             Else
-                                seq -= 1
+                                ' The packet is read again and sent with the same sequence.
+                                fs.Seek(-_fileLength, SeekOrigin.Current)
                                 LogText("Data", "Packet [" & partNumber & "] failed to upload.", , False)
                             End If
                         End While

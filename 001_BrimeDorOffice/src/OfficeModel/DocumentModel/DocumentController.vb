@@ -541,8 +541,8 @@ Public Class DocumentController
                     saveAsControl = New SaveAsDocument(uiHelper, saveDocumentParameters)
                     saveAsControl.Message = errorMessage
                     If OfficeUIHelper.ShowFormDialog(saveAsControl, uiHelper.GetMainWindow()) = System.Windows.Forms.DialogResult.OK Then
-                        saveDocumentParameters.Attachments = DocumentHelper.ConvertAttachmentListToFileDetailList(saveAsControl.AttachmentControl.GetSelectedAttachments)
                         saveDocumentParameters = saveAsControl.SaveDocumentParameters
+                        saveDocumentParameters.Attachments = DocumentHelper.ConvertAttachmentListToFileDetailList(saveAsControl.AttachmentControl.GetSelectedAttachments)
                     Else
                         ' Restores the mail fields cleared in Step 4 so the item keeps its mail
                         ' properties after a cancel.

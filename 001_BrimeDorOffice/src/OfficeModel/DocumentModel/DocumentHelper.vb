@@ -1922,13 +1922,13 @@ Namespace OfficeModel.DocumentModel
 
                                 Select Case i
                                     Case 1
-                                        value = bgMatch.Groups(2).Value & bgMatch.Groups(3).Value & bgMatch.Groups(4).Value
+                                        value = bgMatch.Groups(3).Value & bgMatch.Groups(4).Value & bgMatch.Groups(5).Value
                                         Exit Select
                                     Case 2
                                         value = bgMatch.Groups(2).Value & bgMatch.Groups(3).Value & bgMatch.Groups(4).Value
                                         Exit Select
                                     Case 3
-                                        value = bgMatch.Groups(1).Value & bgMatch.Groups(2).Value
+                                        value = bgMatch.Groups(2).Value & bgMatch.Groups(3).Value
                                         Exit Select
                                 End Select
 

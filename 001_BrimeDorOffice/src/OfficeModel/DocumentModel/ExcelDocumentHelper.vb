@@ -573,12 +573,12 @@ Namespace OfficeModel.DocumentModel
         End Function
 
         ''' <summary>
-        ''' On every navigation, the page's form "frm" is inspected. A wzActionMode of "3" closes
+        ''' On every navigation, the page's form "frm", where one is loaded, is inspected. A wzActionMode of "3" closes
         ''' the wizard. The browser is stopped and disposed before the form is closed.
         ''' </summary>
         Private Shared Sub NavigatingAction(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserNavigatingEventArgs)
             If Not IsNothing(AccountImportBrowser) Then
-                If AccountImportBrowser.WebBrowser.Document.Forms("frm").All("wzActionMode").GetAttribute("Value") = "3" Then
+                If AccountImportBrowser.WebBrowser.Document?.Forms("frm")?.All("wzActionMode")?.GetAttribute("Value") = "3" Then
                     AccountImportBrowser.WebBrowser.Stop()
                     AccountImportBrowser.WebBrowser.Dispose()
                     AccountImportBrowser.Close()

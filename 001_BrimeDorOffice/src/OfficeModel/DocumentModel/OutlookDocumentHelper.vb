@@ -808,6 +808,8 @@ Namespace OfficeModel.DocumentModel
                         mailAccount = Left(recipientAdress(1), recipientAdress(1).IndexOf("."))
                     End If
                 Else
+                    ' An Exchange address belongs to the directory's own domain.
+                    mailAccount = domain
                     Try
                         userAccount = _outlookPropertyAccessor.GetProperty(_schemaPR_ACCOUNT)
                     Catch ex As Exception
