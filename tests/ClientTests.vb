@@ -34,6 +34,13 @@ Public Class ClientTests
         Assert.Equal("asmith", profile.User.UserName)
         Assert.Equal("CORP", profile.User.DomainName)
         Assert.True(profile.IsPersist)
+
+        ' A settings file without the roaming folder setting leaves the profiles where they are.
+        Dim settings As String = Path.Combine(ClientDataFolder, "BrimeDor.Office.Settings.xml")
+        Dim withoutRoaming As XDocument = XDocument.Load(settings)
+        withoutRoaming.Root.Elements("sd").Single(Function(sd) sd.@n = "OA_UseRoamingFolder").Remove()
+        withoutRoaming.Save(settings)
+        Assert.True(ApplicationContext.Current.AuthenticateUser(Server.BaseUrl, "jdoe", "secret", True))
     End Sub
 
     <Fact>

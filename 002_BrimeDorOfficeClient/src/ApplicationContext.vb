@@ -79,6 +79,8 @@ Public MustInherit Class ApplicationContext
             ' contacts the server only when that user is no longer authenticated.
             If isSilent Then
                 _user = _serverProfileSetting.User
+                ' A profile stored without a user has nobody to sign in.
+                If _user Is Nothing Then Return False
                 If Not _user.IsAuthenticated Then
                     If Not UserManager.AuthenticateUser(url, _user) Then
                         Return False

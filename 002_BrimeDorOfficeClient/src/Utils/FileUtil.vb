@@ -251,7 +251,8 @@ Namespace Utils
 
           Dim xmlNode As XmlNode = updateRoamingFolderSettings.DocumentElement.SelectSingleNode("sd[@n='OA_UseRoamingFolder']/v")
 
-          Dim xmlNodeText As String = xmlNode.InnerText
+          ' Without the setting, the folder is not used.
+          Dim xmlNodeText As String = If(xmlNode Is Nothing, CStr(useRoamingFolder), xmlNode.InnerText)
           If (Not String.IsNullOrEmpty(xmlNodeText)) AndAlso (Not CType(xmlNodeText, Boolean)) Then
             Return
           End If
