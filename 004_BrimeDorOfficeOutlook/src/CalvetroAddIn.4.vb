@@ -23,13 +23,13 @@ Partial Public NotInheritable Class CalvetroAddIn
         Me._menuMyworkRibbon.Visible = False
 
         ' This is the number of slots filled before trimming. Each recognised code from either
-        ' list takes one slot.
-        Dim reqItercount As Integer = 23
+        ' list takes one slot: fourteen upper and ten lower codes are known.
+        Dim reqItercount As Integer = 24
 
         Dim previousItemCount As Integer = Me._menuMyworkRibbon.Items.Count
         ' Pads the item collection up to reqItercount with blank items, so the writes by index
         ' below have a slot to land in. After an earlier refresh trimmed the menu to, say, 5
-        ' items, this adds 18. When the count is already at or above 23, the loop does not run.
+        ' items, this adds 19. When the count is already at or above 24, the loop does not run.
         For i As Integer = previousItemCount To reqItercount - 1
             Me._menuMyworkRibbon.Items.Add(Globals.Factory.GetRibbonFactory().CreateRibbonDropDownItem())
         Next
@@ -219,8 +219,8 @@ Partial Public NotInheritable Class CalvetroAddIn
 
             If arrcounter < lastitemCount Then
                 ' This removes lastitemCount - arrcounter items, always at index arrcounter,
-                ' because each removal shifts the next unused slot down. For example, with 23
-                ' slots and 5 filled entries, index 5 is removed 18 times, leaving 5 items.
+                ' because each removal shifts the next unused slot down. For example, with 24
+                ' slots and 5 filled entries, index 5 is removed 19 times, leaving 5 items.
                 For i As Integer = arrcounter To lastitemCount - 1
                     Me._menuMyworkRibbon.Items.RemoveAt(arrcounter)
                 Next

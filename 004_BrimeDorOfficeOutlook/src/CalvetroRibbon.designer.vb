@@ -40,6 +40,7 @@ Partial Class CalvetroRibbon
         Dim MyWorkItem20 As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = Me.Factory.CreateRibbonDropDownItem
         Dim MyWorkItem21 As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = Me.Factory.CreateRibbonDropDownItem
         Dim MyWorkItem22 As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = Me.Factory.CreateRibbonDropDownItem
+        Dim MyWorkItem23 As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = Me.Factory.CreateRibbonDropDownItem
         Dim CreateItem0 As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = Me.Factory.CreateRibbonDropDownItem
         Dim CreateItem1 As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = Me.Factory.CreateRibbonDropDownItem
         Dim CreateItem2 As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = Me.Factory.CreateRibbonDropDownItem
@@ -364,6 +365,7 @@ Partial Class CalvetroRibbon
         MyWorkItem20.Label = "Item20"
         MyWorkItem21.Label = "Item21"
         MyWorkItem22.Label = "Item22"
+        MyWorkItem23.Label = "Item23"
         Me.GALNENIXMyWorkRibbon.Items.Add(MyWorkItem0)
         Me.GALNENIXMyWorkRibbon.Items.Add(MyWorkItem1)
         Me.GALNENIXMyWorkRibbon.Items.Add(MyWorkItem2)
@@ -387,6 +389,7 @@ Partial Class CalvetroRibbon
         Me.GALNENIXMyWorkRibbon.Items.Add(MyWorkItem20)
         Me.GALNENIXMyWorkRibbon.Items.Add(MyWorkItem21)
         Me.GALNENIXMyWorkRibbon.Items.Add(MyWorkItem22)
+        Me.GALNENIXMyWorkRibbon.Items.Add(MyWorkItem23)
         Me.GALNENIXMyWorkRibbon.Label = "My work"
         Me.GALNENIXMyWorkRibbon.Name = "GALNENIXMyWorkRibbon"
         Me.GALNENIXMyWorkRibbon.ShowImage = True

@@ -224,8 +224,8 @@ Partial Public Class CalvetroRibbon
         ' The gallery is filled in place. Each recognised code writes into slot j and moves j on
         ' by one, and codes in the first array take slots before codes in the second. Codes with
         ' no matching case are skipped and use no slot. The recognised codes in both arrays
-        ' together must not exceed the slots available (23 from the designer), or Items.Item(j)
-        ' throws.
+        ' together must not exceed the slots available (24 from the designer, one for each code),
+        ' or Items.Item(j) throws.
         Dim lowerPreferences() As String = Globals.CalvetroAddin.GetPreference(True)
         Dim upperPreferences() As String = Globals.CalvetroAddin.GetLowerPreference(True)
         Dim j As Integer
@@ -422,7 +422,7 @@ Partial Public Class CalvetroRibbon
         ' clear the rest of item, in case, in later stage, the preferences value been changed
         If j < totalItemsOnGallery Then
             ' Always removes at index j, because each removal shifts the remaining items down.
-            ' With 23 slots and 5 filled, index 5 is removed eighteen times. Removed slots are not
+            ' With 24 slots and 5 filled, index 5 is removed nineteen times. Removed slots are not
             ' recreated, so a later call can fill at most j slots.
             For i = j To totalItemsOnGallery - 1
                 Me.GALNENIXMyWorkRibbon.Items.RemoveAt(j)
