@@ -46,6 +46,11 @@ Public Class PlugInTests
             Assert.Equal("Acme Corporation", maria.CompanyName)
         Next
         Assert.Equal("Ready", find("lblAnimation").Text)
+
+        ' The assistant's number is taken out of a clone of the agent's phones; the agent keeps both.
+        Dim phones As New VCardPhoneCollection From {New VCardPhone With {.PhoneType = VCardPhoneType.vptVoice}, New VCardPhone With {.PhoneType = VCardPhoneType.vptFax}}
+        Assert.Equal(VCardPhoneType.vptVoice, DirectCast(phones.Clone(), VCardPhoneCollection).ExtractPhone(VCardPhoneType.vptVoice).PhoneType)
+        Assert.Equal({VCardPhoneType.vptVoice, VCardPhoneType.vptFax}, phones.Select(Function(phone) phone.PhoneType).ToArray())
     End Sub
 
     <Fact>

@@ -141,11 +141,13 @@ Public Class VCardPhoneCollection
     End Function
 
     ''' <summary>
-    ''' Shallow copy: the clone refers to the same VCardPhone objects, so changing a phone through
-    ''' it changes it here as well.
+    ''' Shallow copy: the clone has a list of its own, but refers to the same VCardPhone objects, so
+    ''' changing a phone through it changes it here as well.
     ''' </summary>
     Public Function Clone() As Object Implements ICloneable.Clone
-        Return Me.MemberwiseClone()
+        Dim copy As New VCardPhoneCollection()
+        copy.AddRange(Me)
+        Return copy
     End Function
 
 End Class
