@@ -37,6 +37,7 @@ Public Class WordTests
         ' The mail merge group is offered with the HRM or CRM right where the Word merge setting is on
         ' (the server stand-in gives jdoe both rights and every user the setting).
         Assert.True(CBool(host.Callback("GetVisible", "MailMergeGroup")))
+        Assert.True(CBool(host.Callback("GetEnabled", "WordSelectGroup_CRM_RibbonButton")))
     End Sub
 
     <Fact>

@@ -33,6 +33,8 @@ Imports System.Runtime.InteropServices
 
             Dim COMerr As Boolean = False
             Dim ErrCount As Integer = 0
+            ' Only an Excel started here is quit again.
+            Dim startedHere As Boolean = False
 
             Dim ComExc As System.Runtime.InteropServices.COMException
             Dim Excep As Exception
@@ -56,10 +58,12 @@ Imports System.Runtime.InteropServices
                     Catch ex As Exception
                         ' Excel is not running.
                         ThisExcelApp = New Microsoft.Office.Interop.Excel.Application()
+                        startedHere = True
                     End Try
 
                     If TypeName(ThisExcelApp) = "Nothing" Then
                         ThisExcelApp = New Microsoft.Office.Interop.Excel.Application()
+                        startedHere = True
                     End If
 
                     ThisExcelApp.Visible = True
@@ -116,8 +120,10 @@ Imports System.Runtime.InteropServices
                     Next
 
                     If IExcel Is Nothing Then
-                        ThisExcelApp.Visible = False
-                        ThisExcelApp.Quit()
+                        If startedHere Then
+                            ThisExcelApp.Visible = False
+                            ThisExcelApp.Quit()
+                        End If
                     Else
                         IExcel.OpenDocument(documentHID, DomainURL, ID, VersionNumber, attachmentID, autoCheckOut)
                     End If

@@ -138,7 +138,7 @@ Public Class HyperLinkForm
                     Next
                 Else
                     For Each lmatch As Match In Regex.Matches(browser.Document.DomDocument.Body.innerHTML, Reg0.ToString)
-                        curhyperlink = lmatch.Groups(2).Captures(0).ToString
+                        curhyperlink = lmatch.Groups(3).Captures(0).ToString
                     Next
                 End If
                 If Len(curhyperlink) > 0 Then

@@ -380,7 +380,7 @@ Public Class SynergyRibbon
         Select Case control.Id
 
                 ' (Mail merge group)
-            Case "WordMakeMergeDocument_CRM_RibbonButton", "WordMakeMergeDocument_HRM_RibbonButton", _
+            Case "WordMakeMergeDocument_CRM_RibbonButton", "WordMakeMergeDocument_HRM_RibbonButton", "WordSelectGroup_CRM_RibbonButton", _
                 "WordSelectGroup_CRM_Search_RibbonButton", "WordSelectGroup_CRM_Template_RibbonButton", _
             "WordSelectGroup_HRM_RibbonButton", "WordSelectGroup_HRM_Search_RibbonButton", "WordSelectGroup_HRM_Template_RibbonButton", _
             "WordPerformMerge_NewDocument_RibbonButton", "WordPerformMerge_Printer_RibbonButton", "WordPerformMerge_Email_RibbonButton", "WordPerformMerge_Synergy_RibbonButton"

@@ -34,6 +34,8 @@ Public Class WordWIcon
 
         Dim RetryLaunch As Boolean = False
         Dim RetryCount As Integer = 0
+        ' Only a Word started here is quit again.
+        Dim startedHere As Boolean = False
 
 Retry:
         Try
@@ -49,10 +51,12 @@ Retry:
                 ThisWordApp = TryCast(GetObject(, "Word.Application"), Microsoft.Office.Interop.Word.Application)
             Catch ex As Exception
                 ThisWordApp = New Microsoft.Office.Interop.Word.Application
+                startedHere = True
             End Try
 
             If TypeName(ThisWordApp) = "Nothing" Then
                 ThisWordApp = New Microsoft.Office.Interop.Word.Application
+                startedHere = True
             End If
             ThisWordApp.Visible = True
 
@@ -68,10 +72,13 @@ Retry:
             Next
 
 
-            ' Without the add-in, Word is closed again and there is nothing to open the document.
+            ' Without the add-in there is nothing to open the document, and a Word started here is
+            ' closed again.
             If IWord Is Nothing Then
-                ThisWordApp.Visible = False
-                ThisWordApp.Quit()
+                If startedHere Then
+                    ThisWordApp.Visible = False
+                    ThisWordApp.Quit()
+                End If
             Else
                 IWord.OpenDocument(documentHID, DomainURL, ID, VersionNumber, attachmentID, autoCheckOut)
             End If

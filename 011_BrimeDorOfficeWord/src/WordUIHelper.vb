@@ -441,7 +441,8 @@ Public Class WordUIHelper
                     SynergyRibbon.InvalidateControl("WordHomeViewRibbonToggleButton")
 
                     Dim objWordDoc As Microsoft.Office.Interop.Word.Document : objWordDoc = GetActiveItem()
-                    DirectCast(objWordDoc.ActiveWindow, Microsoft.Office.Interop.Word.Window).View.Type = CType(Me.winLayout, Microsoft.Office.Interop.Word.WdViewType)
+                    ' The layout is known from the second look at the active document on.
+                    If Me.winLayout <> 0 Then DirectCast(objWordDoc.ActiveWindow, Microsoft.Office.Interop.Word.Window).View.Type = CType(Me.winLayout, Microsoft.Office.Interop.Word.WdViewType)
 
                     If objWordDoc.MailMerge.Fields.Count > 0 AndAlso SynergyRibbon.mailMergeGroupVisible Then
                         If WordDocumentHelper.MergeFieldsList.Count = 0 Then
