@@ -62,6 +62,7 @@ Public Class CoreTests
         Assert.Equal("P-17", read.ProjectNumber)
         Assert.True(DocumentBusinessLayer.ValidateByDocumentID(read))
         Assert.True(DocumentBusinessLayer.ValidateByDocumentNumber(read))
+        Assert.True(DocumentBusinessLayer.ValidateByDocumentType(read))
         ' What one document changed is not sent for another.
         Assert.DoesNotContain("ProjectNumber", New DocumentData().ToDirtyPropertyNameList())
         ' A retrieve after a new document was opened leaves the next new document new.

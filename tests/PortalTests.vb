@@ -31,10 +31,13 @@ Public Class PortalTests
     <Fact>
     Public Sub FindsAnActiveContactByEmail()
         CoreTests.SignIn()
-        Dim contact As ContactPersonData = New ContactPersonDataLayer().Retrieve("Karel.Bakker@acme.example", Server.BaseUrl)
+        Dim lookup As New ContactPersonDataLayer()
+        Dim contact As ContactPersonData = lookup.Retrieve("Karel.Bakker@acme.example", Server.BaseUrl)
         Assert.Equal("Karel Bakker", contact.FullName)
         Assert.Equal("ACME", contact.AccountCode)
         Assert.Equal("Acme Corporation", contact.AccountName)
+        ' A second lookup asks the same server.
+        Assert.Equal("Maria Vos", lookup.Retrieve("maria.vos@acme.example").FullName)
         ' Lotte Peeters is an inactive contact.
         Assert.Null(New ContactPersonDataLayer().Retrieve("lotte.peeters@globex.example", Server.BaseUrl))
     End Sub

@@ -101,6 +101,14 @@ Public Class WordTests
         Dim merged As WordInterop.Document = Started.Value.Application.ActiveDocument
         Assert.NotSame(letter, merged)
         Assert.Equal("Dear Vos of ACME" & vbFormFeed & "Dear Peeters of GLOBEX", merged.Content.Text)
+
+        ' A search that found no accounts gives a data source with no records: the merge says it failed.
+        ' The letter's fields were inserted through Word's field dialog, which adds a format switch.
+        Dim noAccounts As String = Path.Combine(Home, "NoAccounts.txt")
+        File.WriteAllText(noAccounts, "CRM_ContactPerson_LastName" & vbTab & "CRM_Company_Code")
+        NewDocument("Dear «CRM_ContactPerson_LastName \* MERGEFORMAT» of «CRM_Company_Code \* MERGEFORMAT»").MailMerge.OpenDataSource(noAccounts)
+        Dim messages = AnswerDialogs(Sub() Started.Value.Callback("WordPerformMerge_NewDocument_RibbonButton_Click", "WordPerformMerge_NewDocument_RibbonButton"), DialogResult.OK)
+        Assert.Contains("Calvetro Synergy Enterprise: Unable to merge: The document has no data source.", messages)
     End Sub
 
     <Fact>

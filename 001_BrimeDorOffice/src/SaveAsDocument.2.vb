@@ -400,8 +400,8 @@ Partial Public Class SaveAsDocument
         _saveDocumentParams.Data.CorporateTags = String.Empty
         _corpTagsCount = -1
 
-        ' The text must be numeric; CDbl throws on an empty or non-numeric value.
-        If CDbl(browseFieldDocumentType.Text) = _originalSaveDocumentParams.Data.Type Then
+        ' An empty or non-numeric text reads as 0, which matches no saved type.
+        If Val(browseFieldDocumentType.Text) = _originalSaveDocumentParams.Data.Type Then
             _saveDocumentParams.Data.CorporateTags = _originalSaveDocumentParams.Data.CorporateTags
         End If
 

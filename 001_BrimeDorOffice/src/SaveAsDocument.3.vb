@@ -62,7 +62,7 @@ Partial Public Class SaveAsDocument
                     End If
 
 
-                    If _saveDocumentParams.Data.TypeDefinition IsNot Nothing Then
+                    If _originalSaveDocumentParams.Data.TypeDefinition IsNot Nothing Then
                         textFieldVersionToUse.Visible = _originalSaveDocumentParams.Data.TypeDefinition.VersionType = "U" AndAlso String.IsNullOrEmpty(_originalSaveDocumentParams.Data.ParentDocumentNumber)
                     Else
                         textFieldVersionToUse.Visible = False
@@ -123,7 +123,7 @@ Partial Public Class SaveAsDocument
                     Me.browseFieldParent.Enabled = False
                     EnableDisableOptFieldSaveAs()
 
-                    If _saveDocumentParams.Data.TypeDefinition IsNot Nothing Then
+                    If _originalSaveDocumentParams.Data.TypeDefinition IsNot Nothing Then
                         textFieldVersionToUse.Visible = _originalSaveDocumentParams.Data.TypeDefinition.VersionType = "U" AndAlso String.IsNullOrEmpty(_originalSaveDocumentParams.Data.ParentDocumentNumber)
                     Else
                         textFieldVersionToUse.Visible = False

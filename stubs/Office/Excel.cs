@@ -329,8 +329,9 @@ namespace Microsoft.Office.Interop.Excel
         public Range Cells => new RangeClass(this, 1, 1, 1048576, 16384);
         internal readonly Dictionary<Tuple<int, int>, object> Formats = new Dictionary<Tuple<int, int>, object>();
 
-        /// <summary>From A1 to the last row and column that hold a value.</summary>
-        public Range UsedRange => new RangeClass(this, 1, 1, Values.Keys.Select(k => k.Item1).DefaultIfEmpty(1).Max(), Values.Keys.Select(k => k.Item2).DefaultIfEmpty(1).Max());
+        /// <summary>As in Excel, from the first to the last row and column that hold a value (A1 on an empty sheet).</summary>
+        public Range UsedRange => new RangeClass(this, Values.Keys.Select(k => k.Item1).DefaultIfEmpty(1).Min(), Values.Keys.Select(k => k.Item2).DefaultIfEmpty(1).Min(),
+            Values.Keys.Select(k => k.Item1).DefaultIfEmpty(1).Max(), Values.Keys.Select(k => k.Item2).DefaultIfEmpty(1).Max());
 
         /// <summary>A range by address, "A1" or "A1:C3".</summary>
         public Range get_Range(object Cell1, [Optional] object Cell2)

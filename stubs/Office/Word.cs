@@ -577,6 +577,7 @@ namespace Microsoft.Office.Interop.Word
 
         private string Value(int record, string field)
         {
+            field = field.Split(' ')[0]; // a field's name comes before its switches («Name \* MERGEFORMAT»)
             int column = _columns.FindIndex(c => string.Equals(c, field, StringComparison.OrdinalIgnoreCase));
             var values = _records[record - 1];
             return column < 0 || column >= values.Length ? null : values[column];

@@ -126,15 +126,15 @@ Namespace OfficeModel
         ''' <remarks></remarks>
         Protected Function OnSetDirty(ByVal propertyName As String, ByVal oldValue As Object, ByVal newValue As Object) As Boolean          
             ' Empty means Nothing, "" or Guid.Empty. Going from empty to non-empty marks the
-            ' property dirty. Going from empty to empty, or from a value to an equal one, returns
-            ' False. IsDirty is never cleared here, and IsNothing is updated only in the non-empty
-            ' branch.
+            ' property dirty and not Nothing. Going from empty to empty, or from a value to an
+            ' equal one, returns False. IsDirty is never cleared here.
             If CheckValueIsEmpty(oldValue) Then
                 If Not CheckValueIsEmpty(newValue) Then
                     If Not _metadataProperties.Contains(propertyName) Then
                         _metadataProperties.Add(New PropertyMetadata() With {.Name = propertyName, .IsDirty = True})
                     Else
                         _metadataProperties(propertyName).IsDirty = True
+                        _metadataProperties(propertyName).IsNothing = False
                     End If
                     Return True
                 End If

@@ -51,11 +51,13 @@ Namespace OfficeModel.DocumentModel
                         _xmlURL = _xmlURL.TrimEnd("/")
                     End If
 
-                    _xmlURL &= "/docs/DocXMLWordMerge.aspx?Topic=GETACCOUNTOPPORTUNITY"
-                    _xmlURL &= "&OpportunityId=" & opportunityID
+                    ' The query is built apart from _xmlURL, so a second lookup starts from the same
+                    ' server address.
+                    Dim xmlURL As String = _xmlURL & "/docs/DocXMLWordMerge.aspx?Topic=GETACCOUNTOPPORTUNITY"
+                    xmlURL &= "&OpportunityId=" & opportunityID
 
                     'Load and Retrieve XML Result
-                    _xmlDocument = WebUtil.RetrieveXml(_xmlURL)
+                    _xmlDocument = WebUtil.RetrieveXml(xmlURL)
 
                     If _xmlDocument IsNot Nothing Then
 

@@ -53,21 +53,23 @@ Namespace OfficeModel.DocumentModel
                         _xmlURL = _xmlURL.TrimEnd("/")
                     End If
 
-                    _xmlURL &= "/docs/CRMSearch.aspx?SCAction=1"
+                    ' The query is built apart from _xmlURL, so a second lookup starts from the same
+                    ' server address.
+                    Dim xmlURL As String = _xmlURL & "/docs/CRMSearch.aspx?SCAction=1"
                     ' Only one row is requested, and only the first row is read below.
-                    _xmlURL &= "&XML_PageSize=1"
-                    _xmlURL &= "&XMLOutput=1"
-                    _xmlURL &= "&XML_MaxCols=6"
-                    _xmlURL &= "&XML_Col3=colAccountID"
-                    _xmlURL &= "&XML_Col4=colAccountCode"
-                    _xmlURL &= "&XML_Col5=colContactGuid"
-                    _xmlURL &= "&XML_Col6=colContactFullName"
-                    _xmlURL &= "&Contact_Main=0"
-                    _xmlURL &= "&Contact_Email=" & emailAddress
-                    _xmlURL &= "&Contact_Inactive=0"
+                    xmlURL &= "&XML_PageSize=1"
+                    xmlURL &= "&XMLOutput=1"
+                    xmlURL &= "&XML_MaxCols=6"
+                    xmlURL &= "&XML_Col3=colAccountID"
+                    xmlURL &= "&XML_Col4=colAccountCode"
+                    xmlURL &= "&XML_Col5=colContactGuid"
+                    xmlURL &= "&XML_Col6=colContactFullName"
+                    xmlURL &= "&Contact_Main=0"
+                    xmlURL &= "&Contact_Email=" & emailAddress
+                    xmlURL &= "&Contact_Inactive=0"
 
                     'Load and Retrieve XML Result
-                    _xmlDocument = WebUtil.RetrieveXml(_xmlURL)
+                    _xmlDocument = WebUtil.RetrieveXml(xmlURL)
 
                     If _xmlDocument IsNot Nothing Then
                         ' The root element name is not checked; rows are taken from Rows/Row under

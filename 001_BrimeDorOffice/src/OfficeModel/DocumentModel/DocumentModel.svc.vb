@@ -504,8 +504,9 @@ Namespace OfficeModel.DocumentModel
                 End Try
             End If
 
-            ' When the save ran, the ID comes from the record returned by the service.
-            Return _documentAttachmentData.ID.Value
+            ' When the save ran, the ID comes from the record returned by the service. Without an
+            ' attachment it is empty, not the ID of an earlier call.
+            Return If(uploadAttachment Is Nothing, Guid.Empty, _documentAttachmentData.ID.Value)
 
         End Function
 

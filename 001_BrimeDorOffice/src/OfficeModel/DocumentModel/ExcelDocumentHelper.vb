@@ -501,8 +501,10 @@ Namespace OfficeModel.DocumentModel
                 For sheet As Integer = 1 To noOfWorksheetsCurrentWorkbook
                     currentSheet = uiHelper.GetActiveApplication.Application.Worksheets(sheet)
 
-                    numRows = currentSheet.UsedRange.Rows.Count
-                    numColumns = currentSheet.UsedRange.Columns.Count
+                    ' The used range may start below row 1 or right of column A: the copy runs
+                    ' from A1 to its last row and column.
+                    numRows = currentSheet.UsedRange.Row + currentSheet.UsedRange.Rows.Count - 1
+                    numColumns = currentSheet.UsedRange.Column + currentSheet.UsedRange.Columns.Count - 1
 
                     ' For each row in the current worksheet.
                     For row As Integer = 1 To numRows
@@ -567,6 +569,9 @@ Namespace OfficeModel.DocumentModel
                 If Not IsNothing(inputStream) Then inputStream.Close()
 
                 OfficeUIHelper.ShowMessage(ex.Message, OfficeUIHelper.MessageType.Error, False)
+            Finally
+                ' The Excel started for the copy is quit, whether the wizard ran or failed.
+                If officeApp IsNot Nothing Then officeApp.Quit()
             End Try
 
             Return False

@@ -681,9 +681,8 @@ Namespace OfficeModel.DocumentModel
         ''' <param name="mailMergeDestination"></param>
         ''' <returns></returns>
         Public Shared Function MailMergePerformMailMerge(ByVal uiHelperType As Type, ByVal mailMergeDestination As MailMergeDestination) As Boolean
-            ' Returns False only when the login, licence or merge-field checks fail. Any exception
-            ' inside, including a failed Execute, ends in the empty Catch, and the function then
-            ' returns True.
+            ' Returns False when the login, licence or merge-field checks fail, and when the merge
+            ' fails: that error is shown to the user.
             Dim success As Boolean = False
             Try
                 Dim uiHelper As OfficeUIHelper = Nothing
@@ -779,6 +778,8 @@ Namespace OfficeModel.DocumentModel
                     End If
 
                 Catch ex As Exception
+                    OfficeUIHelper.ShowMessage(ex.Message, OfficeUIHelper.MessageType.Error, False)
+                    Return False
                 End Try
             Finally
 
@@ -918,9 +919,10 @@ Namespace OfficeModel.DocumentModel
             End If
 
             ' " MERGEFIELD " is 12 characters with its leading space, so " MERGEFIELD
-            ' CRM_Company_Name1 " yields "CRM_Company_Name1". The match is case-sensitive; any
-            ' other field code is returned whole, trimmed.
-            Return tag.Substring(12).Trim
+            ' CRM_Company_Name1 \* MERGEFORMAT " yields "CRM_Company_Name1": a switch after the
+            ' name is cut off. The match is case-sensitive; any other field code is returned
+            ' whole, trimmed.
+            Return tag.Substring(12).Trim.Split(" "c)(0)
 
         End Function
 
