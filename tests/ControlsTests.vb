@@ -30,6 +30,9 @@ Public Class ControlsTests
                              dropDown.AddItem(New DropDownFieldDataBoundValues With {.Key = "A", .Description = "Active", .Values = New List(Of Object) From {"A"}})
                              dropDown.ComboBox.SelectedIndex = 2
                              Assert.Null(dropDown.SelectedValue)
+                             ' The choice emptied keeps the last one.
+                             dropDown.ComboBox.SelectedIndex = -1
+                             Assert.Equal("A", dropDown.SelectedKey)
                          End Sub)
     End Sub
 
@@ -76,9 +79,9 @@ Public Class ControlsTests
                        End Sub)
     End Sub
 
-    ''' <summary>Clicks the label as the user does.</summary>
-    Private Shared Sub ClickLabel(ByVal label As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(label, {EventArgs.Empty})
+    ''' <summary>Raises the label's event (Click, MouseHover, MouseLeave) as the user does.</summary>
+    Private Shared Sub ClickLabel(ByVal label As Control, Optional ByVal mouseEvent As String = "Click")
+        GetType(Control).GetMethod("On" & mouseEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(label, {EventArgs.Empty})
     End Sub
 
     <Fact>
@@ -90,9 +93,16 @@ Public Class ControlsTests
         OnForm(corporate, Sub()
                               corporate.AddTags({"Urgent", "Legal"}, {"1", "2", "3"})
                               Assert.Equal("1,2", corporate.GetTagsValueList)
-                              ClickLabel(corporate.Controls.Find("Urgent_delete", True).Single())
+                              Dim remove As Label = corporate.Controls.Find("Urgent_delete", True).OfType(Of Label)().Single()
+                              ' The "(x)" of a remove button in text form stays text under the mouse.
+                              ClickLabel(remove, "MouseHover")
+                              ClickLabel(remove, "MouseLeave")
+                              Assert.Null(remove.Image)
+                              ClickLabel(remove)
                               Assert.Equal({"Urgent"}, removing)
                               Assert.Equal("Legal", corporate.GetTagsList)
+                              ' The labels of the list before are let go.
+                              Assert.True(remove.IsDisposed)
                           End Sub)
         ' The tags to use of the save-as form.
         Dim toUse As New CurveTagListControl()
@@ -116,6 +126,25 @@ Public Class ControlsTests
                            saveAs.GapBetweenControls = 8
                            Assert.Equal(0, saveAs.SelectedValue)
                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AttachmentListShowsEachFileByItsNameAndSize()
+        ' The save-as form's list, as its designer sets it up.
+        Dim attachments As New AttachmentControl() With {.ShowFileNameFullPath = False}
+        Dim offer As String = Path.Combine(Path.GetTempPath(), "Offer.txt")
+        File.WriteAllText(offer, "Offer")
+        OnForm(attachments, Sub()
+                                ' The file is open in a program that reads it.
+                                Using reader As New FileStream(offer, FileMode.Open, FileAccess.Read, FileShare.Read)
+                                    attachments.AddAttachment(offer)
+                                End Using
+                                Dim row As DataGridViewRow = DirectCast(attachments.Controls.Find("_attachment", True).Single(), DataGridView).Rows(0)
+                                Assert.Equal("Offer.txt", row.Cells("FileName").FormattedValue)
+                                Assert.Equal("5 bytes", row.Cells("Size").FormattedValue)
+                                attachments.TotalAvailableSize = 25L * 1024 * 1024 * 1024
+                                Assert.Equal("/ 25 GB", attachments.Controls.Find("_totalSize", True).Single().Text)
+                            End Sub)
     End Sub
 
     <Fact>

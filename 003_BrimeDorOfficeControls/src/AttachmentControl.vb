@@ -368,7 +368,7 @@ Partial Public Class AttachmentControl
     Public Sub AddAttachment(ByVal fileName As String)
 
         If System.IO.File.Exists(fileName) Then
-            Dim _file As New FileStream(fileName, FileMode.Open)
+            Dim _file As New FileStream(fileName, FileMode.Open, FileAccess.Read)
             ' The upper bound is Length - 1, so an empty file gives a zero-length array. That
             ' array is not Nothing, so the file is still added.
             Dim _fileData(_file.Length - 1) As Byte
@@ -537,7 +537,7 @@ Partial Public Class AttachmentControl
         Dim _index As Integer = 0
         ' Stops at the last unit even if the value is still 1024 or more.
         While (_index < _sizes.Length - 1) AndAlso _doubleSize >= 1024.0
-            _doubleSize = CInt(100 * _doubleSize / 1024.0) / 100.0
+            _doubleSize = CLng(100 * _doubleSize / 1024.0) / 100.0
             _index += 1
         End While
         Return String.Format(_sizes(_index), _doubleSize.ToString("###,###,###.##"))
@@ -692,7 +692,7 @@ Partial Public Class AttachmentControl
     End Sub
 
     Private Sub _attachment_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles _attachment.CellFormatting
-        If _ShowFileNameFullPath Then
+        If Not _ShowFileNameFullPath Then
             ' format only the filename
             If _attachment.Columns(e.ColumnIndex).Name = "FileName" AndAlso Not e.Value Is Nothing Then
                 Dim fileName As String = CType(e.Value, String)

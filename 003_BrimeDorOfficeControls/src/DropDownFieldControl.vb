@@ -99,16 +99,20 @@ Public Class DropDownFieldControl
             Exit Sub
         End If
 
-        ' Every combo item is expected to be a DropDownFieldDataBoundValues, as added by AddItem.
-        Me._selectedItem = CType((Me.ComboBox.SelectedItem), DropDownFieldDataBoundValues).Clone()
-        With CType(Me.ComboBox.SelectedItem, DropDownFieldDataBoundValues)
-            ' The text box shows the item's first value, or its Key when the item has no values.
-            If Not .Values Is Nothing AndAlso .Values.Count > 0 Then
-                Me.DropDownTextField.Text = .Values(0).ToString
-            Else
-                Me.DropDownTextField.Text = .Key.ToString
-            End If
-        End With
+        ' No item selected (index -1) keeps the last selection, as ClearItems does; the events
+        ' below are still raised, so handlers see the empty selection.
+        If Me.ComboBox.SelectedItem IsNot Nothing Then
+            ' Every combo item is expected to be a DropDownFieldDataBoundValues, as added by AddItem.
+            Me._selectedItem = CType((Me.ComboBox.SelectedItem), DropDownFieldDataBoundValues).Clone()
+            With CType(Me.ComboBox.SelectedItem, DropDownFieldDataBoundValues)
+                ' The text box shows the item's first value, or its Key when the item has no values.
+                If Not .Values Is Nothing AndAlso .Values.Count > 0 Then
+                    Me.DropDownTextField.Text = .Values(0).ToString
+                Else
+                    Me.DropDownTextField.Text = .Key.ToString
+                End If
+            End With
+        End If
 
         ' Each binding is written back only if one exists under that property name. The indexer
         ' returns Nothing for unbound names.

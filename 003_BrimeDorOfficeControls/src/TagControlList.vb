@@ -296,7 +296,10 @@ Public Class TagControlList
             ' Without docking, the Height assigned at the end is used as is and is not imposed by
             ' the parent.
             Dock = DockStyle.None
-            Controls.Clear()
+            ' The labels of the last refresh are disposed, which also takes them out of Controls.
+            For Each oldLabel As Control In Controls.Cast(Of Control)().ToList()
+                oldLabel.Dispose()
+            Next
 
             If intIndexLastTag = -1 Then
                 ' Before any tag has been measured, _labelHeight is 0. Height then becomes 3 and
@@ -467,7 +470,8 @@ Public Class TagControlList
     Private Sub DeleteButton_MouseHover(ByVal sender As Object, ByVal e As EventArgs)
         If TypeOf sender Is Label Then
             Dim myLabel As Label = DirectCast(sender, Label)
-            myLabel.Image = My.Resources.ResourceShare.DeleteSmallHighlight
+            ' Only the image form of the remove button changes its image.
+            If myLabel.Image IsNot Nothing Then myLabel.Image = My.Resources.ResourceShare.DeleteSmallHighlight
             ' The cursor changes only when ShowHandCursor is set; the highlight image is applied
             ' either way.
             If _showHandCursor Then
@@ -480,7 +484,7 @@ Public Class TagControlList
     Private Sub DeleteButton_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         If TypeOf sender Is Label Then
             Dim myLabel As Label = DirectCast(sender, Label)
-            myLabel.Image = My.Resources.ResourceShare.DeleteSmall
+            If myLabel.Image IsNot Nothing Then myLabel.Image = My.Resources.ResourceShare.DeleteSmall
             If _showHandCursor Then
                 myLabel.Cursor = Cursors.Default
             End If
