@@ -124,6 +124,14 @@ Public Class WrapperTests
         extender.SendEmailtoContacts(application, "Price list", Nothing, "New prices.", Nothing, "[CompanyName] = 'Berg Bouw'", OutlookInterop.OlImportance.olImportanceNormal)
         Dim sent = application.GetDefaultFolder(OutlookInterop.OlDefaultFolders.olFolderSentMail).Items.Cast(Of OutlookInterop.MailItem)().Where(Function(mail) mail.Subject = "Price list").ToList()
         Assert.Equal({"ann@example.org"}, sent.Select(Function(mail) mail.To))
+        ' An attachment that another program holds locked: no mail goes without it, and the user is told.
+        Dim prices As String = Path.Combine(Path.GetTempPath(), "Prices.txt")
+        File.WriteAllText(prices, "Prices")
+        Using holder As New FileStream(prices, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Dim messages = AnswerDialogs(Sub() extender.SendEmailtoContacts(application, "Prices", Nothing, "Attached.", prices, "[CompanyName] = 'Berg Bouw'", OutlookInterop.OlImportance.olImportanceNormal), Windows.Forms.DialogResult.OK)
+            Assert.Contains("The following error occurred", Assert.Single(messages))
+        End Using
+        Assert.DoesNotContain(application.GetDefaultFolder(OutlookInterop.OlDefaultFolders.olFolderSentMail).Items.Cast(Of OutlookInterop.MailItem)(), Function(mail) mail.Subject = "Prices")
         ' The Outlook stand-in is one for the whole run, so what this test made goes again.
         sent.ForEach(Sub(mail) mail.Delete())
         noAddress.Delete()

@@ -251,9 +251,10 @@ namespace BrimeDor.Office
             }
             catch (System.Exception ex)
             {
+                // A failed creation or attachment goes to the caller, so no partly filled item is sent or shown.
+                throw;
             }
 
-            // On failure the partly filled item, or null if creation failed, is still returned.
             return newMail;
         }
 
