@@ -9,8 +9,8 @@ Imports Microsoft.Office.Tools.Ribbon
 
 ''' <summary>
 ''' The start of the Outlook add-in: the host's life cycle, the application and its windows, the
-''' task pane and the ribbons. The pieces CalvetroAddIn.vb and .2 to .6 render and handle the
-''' controls.
+''' task pane and the ribbons. The other CalvetroAddIn pieces render and handle
+''' the controls.
 ''' </summary>
 Partial Public NotInheritable Class CalvetroAddIn
 

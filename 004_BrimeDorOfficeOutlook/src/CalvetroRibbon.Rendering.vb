@@ -2,7 +2,7 @@ Imports Microsoft.Office.Tools.Ribbon
 
 ''' <summary>
 ''' The designer ribbon's construction and the Render steps that hand its Synergy groups to the
-''' add-in, whose refreshers (CalvetroAddIn.4 to .6) then fill them.
+''' add-in, whose ribbon refreshers then fill them.
 ''' </summary>
 Partial Public Class CalvetroRibbon
 
