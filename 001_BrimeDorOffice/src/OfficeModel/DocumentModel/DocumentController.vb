@@ -442,18 +442,14 @@ Public Class DocumentController
                 End If
             End If
 
-            ' Step - 1
             If Not officeHelper.PrepareDocumentData(uiHelper, saveDocumentParameters) Then Return False
 
-            ' Step - 2
             If Not officeHelper.CheckAllowSave(uiHelper, saveDocumentParameters.Data, saveDocumentParameters.SaveMethod) Then Return False
 
             DocumentHelper.GetFileAndFolderPath(uiHelper, saveDocumentParameters.FilePath, saveDocumentParameters.FileName, saveDocumentParameters.FileItemFolderPath)
 
-            ' Step - 3
             If Not officeHelper.GetAttachmentsList(uiHelper, saveDocumentParameters.FileItemFolderPath, saveDocumentParameters) Then Return False
 
-            ' Step - 4
             If Not saveDocumentParameters.Data.ID.Equals(Guid.Empty) OrElse saveDocumentParameters.Data.DocumentNumber > 0 Then
 
                 If saveDocumentParameters.AllowSaveAsExistingDocument = True Then
@@ -514,7 +510,6 @@ Public Class DocumentController
                 saveDocumentParameters.SaveAsMode = SaveAsModes.NewDocument
             End If
 
-            ' Step 4.5
             'Set attachment as saveasbody in case when attachments are disabled for the selected document type and body is allowed as an option.
             If Not saveDocumentParameters.Data.TypeDefinition Is Nothing AndAlso _
             Not saveDocumentParameters.Data.TypeDefinition.AllowAttachment AndAlso _
@@ -523,7 +518,6 @@ Public Class DocumentController
                 saveDocumentParameters.SaveAsDocumentBody = True
             End If
 
-            ' Step 5
             If saveDocumentParameters.SaveMethod = SaveMethod.SaveAs Then 'User does not want to use quick save
                 'The show form dialog will identify the cancel button and cancel the current save and stop further saving
                 Dim bShowDialog As Boolean = False
@@ -544,7 +538,7 @@ Public Class DocumentController
                         saveDocumentParameters = saveAsControl.SaveDocumentParameters
                         saveDocumentParameters.Attachments = DocumentHelper.ConvertAttachmentListToFileDetailList(saveAsControl.AttachmentControl.GetSelectedAttachments)
                     Else
-                        ' Restores the mail fields cleared in Step 4 so the item keeps its mail
+                        ' Restores the mail fields cleared above so the item keeps its mail
                         ' properties after a cancel.
                         If Not mailDocumentData Is Nothing Then
                             'User canceled the save as form. so dont mark this as a Mail.
@@ -828,14 +822,12 @@ Public Class DocumentController
     End Function
 
     Private Function InternalSaveDocumentToServer(ByRef uiHelper As OfficeUIHelper, ByRef officeHelper As IOfficeDocumentHelper, ByRef saveDocumentParameters As DocumentHelper.SaveDocumentParameters) As Boolean
-        ' Step - 2
         If Not officeHelper.PrepareDocumentData(uiHelper, saveDocumentParameters) Then
             ' Preparation failures are raised as OfficeApplicationException so that, on the main
             ' thread, the caller reopens the Save As form showing this message.
             Throw New OfficeApplicationException("Failed to prepare document data")
         End If
 
-        ' Step - 3
         If saveDocumentParameters.SaveAsDocumentBody Then
             If Not DocumentHelper.PrepareDocumentAsBody(uiHelper, officeHelper, saveDocumentParameters) Then
                 Throw New OfficeApplicationException("Failed to prepare document as body")
@@ -866,14 +858,12 @@ Public Class DocumentController
         If Not officeHelper.CheckAttachments(uiHelper, saveDocumentParameters, True, saveDocumentParameters.SaveMethod = SaveMethod.SaveAs) Then Return False
 
         Dim isCheckedOutBefore As Boolean = False
-        ' Step - 4
         If saveDocumentParameters.SaveAsMode <> SaveAsModes.NewDocument Then
             If Not DocumentHelper.CheckOutDocument(saveDocumentParameters.Data, saveDocumentParameters.SaveMethod, saveDocumentParameters.SaveAsMode, isCheckedOutBefore) Then
                 Return False
             End If
         End If
 
-        ' Step - 6
         If Not _initializeSaveDocumentCallBackEvent Then
             AddHandler DocumentBusinessLayer.AfterSaveAttachment, AddressOf OnAfterSaveAttachment
             _initializeSaveDocumentCallBackEvent = True
@@ -914,10 +904,8 @@ Public Class DocumentController
         officeHelper.AfterSave(uiHelper, saveDocumentParameters)
 
         If saveDocumentParameters.SaveAsMode = SaveAsModes.ExistingDocument Then
-            ' Step - 7.1
             DocumentHelper.CheckInDocument(saveDocumentParameters.Data, isCheckedOutBefore)
         Else
-            'Step 7.2.2 - 7.2.6
             'If OutlookApp is online and user chooses to correct for already existing document in the local store then do auto checkout.
             Dim isOn As Integer = 0
             If saveDocumentParameters.Data.DocumentNumber > 0 AndAlso uiHelper("CheckedOutFromOA") IsNot Nothing Then
@@ -952,7 +940,6 @@ Public Class DocumentController
             End If
         End If
 
-        ' Step - 8
         Try
             If saveDocumentParameters.FollowUp Then
                 RequestController.Current.CreateRequest(saveDocumentParameters.Data.ServerURL, CStr(saveDocumentParameters.Data.DocumentNumber), RequestHelper.GetPrefilledDocumentRequestSettingData(saveDocumentParameters.Data))
@@ -960,7 +947,6 @@ Public Class DocumentController
         Catch ex As Exception
         End Try
 
-        ' Step - 9
         officeHelper.UpdateDocumentData(uiHelper, saveDocumentParameters.Data)
 
         Return True
