@@ -148,7 +148,7 @@ Public Class ListBoxImageKeyValue
     ''' </summary>
     ''' <param name="itemKey">The key for the value.</param>
     ''' <remarks></remarks>
-    Default Public ReadOnly Property CalvetroValue(ByVal itemKey As String) As Object
+    Default Public ReadOnly Property Item(ByVal itemKey As String) As Object
         Get
             ' An unknown key returns Nothing rather than throwing.
             Try
