@@ -419,7 +419,7 @@ Partial Public Class SaveAsDocument
     Private Sub btnSaveAsDraft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveAsDraft.Click
         ' Status is set before validation. If ValidateForm fails, the value stays on the data
         ' until Save clears it.
-        _saveDocumentParams.Data.Status = 10
+        _saveDocumentParams.Data.Status = Client.StatusRecord.Draft
         SaveButtonClicked()
     End Sub
 
