@@ -130,8 +130,8 @@ Public Class DropDownFieldControl
         Me.Focus()
         ' ChangeList is raised before ChangeListAfter, so handlers of the second see the work done
         ' by the first.
-        RaiseEvent ChangeList(CType(Me, Object), CType(e, EventArgs))
-        RaiseEvent ChangeListAfter(CType(Me, Object), CType(e, EventArgs))
+        RaiseEvent ChangeList(Me, e)
+        RaiseEvent ChangeListAfter(Me, e)
 
         ' Almost every change of selection of the DDL results in removal of the mandatory color
         Me.ShowFieldMandatory()

@@ -72,74 +72,74 @@ Partial Public NotInheritable Class CalvetroAddIn
                 ' Codes are compared as the strings "1" to "12". Any other entry is skipped
                 ' without using a slot, so the filled slots follow the preference order with no
                 ' gaps.
-                If itm = CStr(1) Then
+                If itm = "1" Then
                     ' The Tag records which module this slot stands for.
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(8550, "Documents") 'Documents
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.Documents
                     reportIndex = reportIndex + 1
                     isvisible = True
-                ElseIf itm = CStr(2) Then
+                ElseIf itm = "2" Then
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(32656, "HRM") '"HRM"
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.HRM
                     reportIndex = reportIndex + 1
                     isvisible = True
-                ElseIf itm = CStr(3) Then
+                ElseIf itm = "3" Then
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(3426, "Financial")
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.Financial
                     reportIndex = reportIndex + 1
                     isvisible = True
-                ElseIf itm = CStr(4) Then
+                ElseIf itm = "4" Then
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(19646, "Logistics")
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.Logistics
                     reportIndex = reportIndex + 1
                     isvisible = True
-                ElseIf itm = CStr(5) Then
+                ElseIf itm = "5" Then
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(61, "Customers")
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.Customers
                     reportIndex = reportIndex + 1
                     isvisible = True
-                ElseIf itm = CStr(6) Then
+                ElseIf itm = "6" Then
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(224, "Workflow")
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.Workflow
                     reportIndex = reportIndex + 1
                     isvisible = True
-                ElseIf itm = CStr(7) Then
+                ElseIf itm = "7" Then
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(8657, "Project")
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.Project
                     reportIndex = reportIndex + 1
                     isvisible = True
-                ElseIf itm = CStr(8) Then
+                ElseIf itm = "8" Then
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(2264, "Assets")
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.Assets
                     reportIndex = reportIndex + 1
                     isvisible = True
-                ElseIf itm = CStr(9) Then
+                ElseIf itm = "9" Then
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(26437, "Cash flow")
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.Cashflow
                     reportIndex = reportIndex + 1
                     isvisible = True
-                ElseIf itm = CStr(10) Then
+                ElseIf itm = "10" Then
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(6358, "System")
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.System
                     reportIndex = reportIndex + 1
                     isvisible = True
-                ElseIf itm = CStr(11) Then
+                ElseIf itm = "11" Then
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(25591, "Suppliers")
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.Suppliers
                     reportIndex = reportIndex + 1
                     isvisible = True
-                ElseIf itm = CStr(12) Then
+                ElseIf itm = "12" Then
                     _reportRibbon.Items(reportIndex).Label = OfficeCore.Term.String(6436, "Marketing")
                     _reportRibbon.Items(reportIndex).Image = OfficeCore.GetResourceBitmap("Blank")
                     _reportRibbon.Items(reportIndex).Tag = MenuModules.Marketing
@@ -186,40 +186,40 @@ Partial Public NotInheritable Class CalvetroAddIn
             For index As Integer = 0 To UBound(_modulesPreference)
                 itm = _modulesPreference(index)
 
-                If itm = CStr(1) Then
+                If itm = "1" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportDocumentsRibbonClick
                     currentIndex += 1
-                ElseIf itm = CStr(2) Then
+                ElseIf itm = "2" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportHRMRibbonClick
                     currentIndex += 1
-                ElseIf itm = CStr(3) Then
+                ElseIf itm = "3" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportFinancialRibbonClick
                     currentIndex += 1
-                ElseIf itm = CStr(4) Then
+                ElseIf itm = "4" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportLogisticsRibbonClick
                     currentIndex += 1
-                ElseIf itm = CStr(5) Then
+                ElseIf itm = "5" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportCustomersRibbonClick
                     currentIndex += 1
-                ElseIf itm = CStr(6) Then
+                ElseIf itm = "6" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportWorkflowRibbonClick
                     currentIndex += 1
-                ElseIf itm = CStr(7) Then
+                ElseIf itm = "7" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportProjectRibbonClick
                     currentIndex += 1
-                ElseIf itm = CStr(8) Then
+                ElseIf itm = "8" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportAssetsRibbonClick
                     currentIndex += 1
-                ElseIf itm = CStr(9) Then
+                ElseIf itm = "9" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportCashflowRibbonClick
                     currentIndex += 1
-                ElseIf itm = CStr(10) Then
+                ElseIf itm = "10" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportSystemRibbonClick
                     currentIndex += 1
-                ElseIf itm = CStr(11) Then
+                ElseIf itm = "11" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportSuppliersRibbonClick
                     currentIndex += 1
-                ElseIf itm = CStr(12) Then
+                ElseIf itm = "12" Then
                     RemoveHandler _reportRibbon.Buttons(currentIndex).Click, AddressOf ReportMarketingRibbonClick
                     currentIndex += 1
                 End If

@@ -89,7 +89,7 @@ Imports System.Runtime.InteropServices
                                 Exit For
                             Else
                                 If OfficeCore.Setting.MaxSleepTime(0) = 0 Then
-                                    OfficeCore.Setting.MaxSleepTime(0) = CStr(500)
+                                    OfficeCore.Setting.MaxSleepTime(0) = "500"
                                     OfficeCore.Setting.Save()
                                 End If
 

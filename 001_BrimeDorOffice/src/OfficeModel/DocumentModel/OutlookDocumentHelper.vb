@@ -507,13 +507,13 @@ Namespace OfficeModel.DocumentModel
                     Dim subject As String = mailItem.Subject
 
                     If String.IsNullOrEmpty(subject) Then
-                        saveDocumentParameters.Data.Subject = CStr("(blank)")
+                        saveDocumentParameters.Data.Subject = "(blank)"
                     Else
                         saveDocumentParameters.Data.Subject = subject
                     End If
                 End If
 
-                If String.Compare(saveDocumentParameters.Data.Subject, CStr("(blank)"), True) = 0 AndAlso Not String.IsNullOrEmpty(mailItem.Subject) Then
+                If String.Compare(saveDocumentParameters.Data.Subject, "(blank)", True) = 0 AndAlso Not String.IsNullOrEmpty(mailItem.Subject) Then
                     saveDocumentParameters.Data.Subject = mailItem.Subject
                 End If
 

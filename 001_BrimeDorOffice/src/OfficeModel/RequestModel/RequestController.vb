@@ -39,7 +39,7 @@ Public Class RequestController
         With requestForm
             .ServerURL = serverURL
             .UrlParameters.Add("DocID", documentHID)
-            .UrlParameters.Add("IsModal", CType(1, String)) 'IsModal Indicates if the call comes from the plugin then we open/redirect using window.open on the server side
+            .UrlParameters.Add("IsModal", "1") 'IsModal Indicates if the call comes from the plugin then we open/redirect using window.open on the server side
 
             ' Each Value is converted with ToString and URL-encoded; names go in as they are. A
             ' Nothing collection or a Nothing Value throws here.
