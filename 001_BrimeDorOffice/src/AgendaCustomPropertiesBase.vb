@@ -35,14 +35,14 @@ Friend MustInherit Class AgendaCustomPropertiesBase
     Set(ByVal value As Object)
 
       Dim propAttr As Object() = CustomPropertiesHelper.ReadCustomPropertyAttributes(CType(Name, RequestCustomProperties))
-      Dim propName2 As String = String.Empty
+      Dim propName As String = String.Empty
       Dim localObject As Object = Nothing
 
       ' A member without the attribute makes the write a silent no-op.
       If (propAttr IsNot Nothing) AndAlso (propAttr.Count > 0) AndAlso (TypeOf (propAttr(0)) Is CustomPropertyAttribute) Then
 
 
-        propName2 = CType(propAttr(0), CustomPropertyAttribute).CustomPropertyName
+        propName = CType(propAttr(0), CustomPropertyAttribute).CustomPropertyName
 
         Dim propType As CustomPropertyType = CType(propAttr(0), CustomPropertyAttribute).CustomPropertyType
         Dim show As Boolean = CType(propAttr(0), CustomPropertyAttribute).CustomPropertyShowColumnInExplorer
@@ -72,7 +72,7 @@ Friend MustInherit Class AgendaCustomPropertiesBase
 
         value = localObject
 
-        _userProperties.SetProperty(PropertyNameSpace & propName2, value)
+        _userProperties.SetProperty(PropertyNameSpace & propName, value)
 
 
       End If

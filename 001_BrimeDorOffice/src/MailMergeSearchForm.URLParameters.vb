@@ -236,9 +236,9 @@ Partial Public Class MailMergeSearchForm
                             ' written as "<^hex^>" using the Unicode code. Otherwise it becomes
                             ' "%" plus the code page value.
                             If (Asc([Char]) <> AscW([Char])) Then
-                                Dim s1 As String
-                                s1 = "<^" & Hex(AscW([Char])) & "^>"
-                                Temp = ReturnStr.Substring(0, Offset - 1) + s1 + Mid$(ReturnStr, Offset + 1)
+                                Dim escapedChar As String
+                                escapedChar = "<^" & Hex(AscW([Char])) & "^>"
+                                Temp = ReturnStr.Substring(0, Offset - 1) + escapedChar + Mid$(ReturnStr, Offset + 1)
                                 ReturnStr = Temp
                             Else
                                 Temp = ReturnStr.Substring(0, Offset - 1) + "%" & Hex(Asc([Char])) + Mid$(ReturnStr, Offset + 1)
@@ -260,11 +260,11 @@ L1:
     ''' StrLen is the length of the list built so far, so a comma goes only between entries and
     ''' never before the first.
     ''' </summary>
-    Private Function AddParam2(Checked As Boolean, ParamName As String, StrLen As Integer) As String
-        AddParam2 = ""
+    Private Function AddCheckedParam(Checked As Boolean, ParamName As String, StrLen As Integer) As String
+        AddCheckedParam = ""
         If Checked = True Then
-            If StrLen > 0 Then AddParam2 = ","
-            AddParam2 = AddParam2 + ParamName
+            If StrLen > 0 Then AddCheckedParam = ","
+            AddCheckedParam = AddCheckedParam + ParamName
         End If
     End Function
 
@@ -276,13 +276,13 @@ L1:
         StrStatParam = ""
         ' The order of these calls fixes the order of the letters. For example, with Act and Ina
         ' checked the result is "&Status=A,E".
-        StatParamStr = StatParamStr + AddParam2(chkStat_Act.Checked, "A", Len(StatParamStr))
-        StatParamStr = StatParamStr + AddParam2(chkStat_Bloc.Checked, "B", Len(StatParamStr))
-        StatParamStr = StatParamStr + AddParam2(chkStat_Ina.Checked, "E", Len(StatParamStr))
-        StatParamStr = StatParamStr + AddParam2(chkStat_NV.Checked, "N", Len(StatParamStr))
-        StatParamStr = StatParamStr + AddParam2(chkStat_Pass.Checked, "S", Len(StatParamStr))
-        StatParamStr = StatParamStr + AddParam2(chkStat_Pil.Checked, "P", Len(StatParamStr))
-        StatParamStr = StatParamStr + AddParam2(chkStat_Ref.Checked, "R", Len(StatParamStr))
+        StatParamStr = StatParamStr + AddCheckedParam(chkStat_Act.Checked, "A", Len(StatParamStr))
+        StatParamStr = StatParamStr + AddCheckedParam(chkStat_Bloc.Checked, "B", Len(StatParamStr))
+        StatParamStr = StatParamStr + AddCheckedParam(chkStat_Ina.Checked, "E", Len(StatParamStr))
+        StatParamStr = StatParamStr + AddCheckedParam(chkStat_NV.Checked, "N", Len(StatParamStr))
+        StatParamStr = StatParamStr + AddCheckedParam(chkStat_Pass.Checked, "S", Len(StatParamStr))
+        StatParamStr = StatParamStr + AddCheckedParam(chkStat_Pil.Checked, "P", Len(StatParamStr))
+        StatParamStr = StatParamStr + AddCheckedParam(chkStat_Ref.Checked, "R", Len(StatParamStr))
 
         ' If no status box is checked, an empty string is returned, not an empty "&Status=".
         If Len(StatParamStr) > 0 Then StrStatParam = "&Status=" + StatParamStr + ""

@@ -39,12 +39,12 @@ Friend MustInherit Class OfficeCustomPropertiesBase
     Set(ByVal value As Object)
       Dim propAttr As Object() = CustomPropertiesHelper.ReadCustomPropertyAttributes(CType(Name, DocumentCustomProperties))
       Dim propAccessor As String
-      Dim propName2 As String = String.Empty
+      Dim propName As String = String.Empty
       Dim localObject As Object = Nothing
       ' A member without the attribute makes the write a silent no-op.
       If (propAttr IsNot Nothing) AndAlso (propAttr.Count > 0) AndAlso (TypeOf (propAttr(0)) Is CustomPropertyAttribute) Then
 
-        propName2 = CType(propAttr(0), CustomPropertyAttribute).CustomPropertyName
+        propName = CType(propAttr(0), CustomPropertyAttribute).CustomPropertyName
         propAccessor = CType(propAttr(0), CustomPropertyAttribute).PropertyAccessorName
         Dim propType As CustomPropertyType = CType(propAttr(0), CustomPropertyAttribute).CustomPropertyType
         Dim show As Boolean = CType(propAttr(0), CustomPropertyAttribute).CustomPropertyShowColumnInExplorer
@@ -75,7 +75,7 @@ Friend MustInherit Class OfficeCustomPropertiesBase
 
         value = localObject
 
-        SetValue(propName2, propType, show, value, propAccessor)
+        SetValue(propName, propType, show, value, propAccessor)
 
       End If
     End Set

@@ -229,36 +229,36 @@ Public Class BrowseControl
                 _value.Description = String.Empty
                 _value.Code = String.Empty
             Else
-                Dim v1 As HtmlElement = document.Forms("ReturnValues")
+                Dim returnValues As HtmlElement = document.Forms("ReturnValues")
                 ' In this branch ID is the fixed marker "SelectedCorpTag" and Values holds, in
                 ' order, SelectedCorpTagID, SelectedCorpTag and Count; Description and Code are
                 ' not set.
-                If v1.All("SelectedCorpTagID") IsNot Nothing Then
+                If returnValues.All("SelectedCorpTagID") IsNot Nothing Then
                     ' We have been using the calvetro navigator control to select an id from an hierarchical table using this control.
                     ' Which is odd.
                     _value.ID = "SelectedCorpTag"
                     _value.Values = New ArrayList
-                    _value.Values.Add(v1.All("SelectedCorpTagID").GetAttribute("Value"))
-                    _value.Values.Add(v1.All("SelectedCorpTag").GetAttribute("Value"))
-                    _value.Values.Add(v1.All("Count").GetAttribute("Value"))
+                    _value.Values.Add(returnValues.All("SelectedCorpTagID").GetAttribute("Value"))
+                    _value.Values.Add(returnValues.All("SelectedCorpTag").GetAttribute("Value"))
+                    _value.Values.Add(returnValues.All("Count").GetAttribute("Value"))
                 Else
-                    _value.ID = v1.All("ID").GetAttribute("Value")
-                    _value.Description = v1.All("Description").GetAttribute("Value")
+                    _value.ID = returnValues.All("ID").GetAttribute("Value")
+                    _value.Description = returnValues.All("Description").GetAttribute("Value")
                     ' Misc is optional; when it is absent Code keeps its earlier value.
-                    If Not IsNothing(v1.All("Misc")) Then
-                        _value.Code = v1.All("Misc").GetAttribute("Value")
+                    If Not IsNothing(returnValues.All("Misc")) Then
+                        _value.Code = returnValues.All("Misc").GetAttribute("Value")
                     End If
                     ' special check: read the ExtraColumnsCount element, to learn if any values were returned
-                    If Not IsNothing(v1.All("ExtraColumnsCount")) Then
+                    If Not IsNothing(returnValues.All("ExtraColumnsCount")) Then
                         ' loop on the ExtraColumn elements to pick up the additional values
-                        Dim count As Integer = Integer.Parse(v1.All("ExtraColumnsCount").GetAttribute("Value"))
+                        Dim count As Integer = Integer.Parse(returnValues.All("ExtraColumnsCount").GetAttribute("Value"))
                         Dim s As Object = Nothing
                         Dim values As New ArrayList
                         ' Checks ExtraColumn0 through ExtraColumn{count} inclusive and skips
                         ' missing ones, so with count 2 it looks for ExtraColumn0, ExtraColumn1
                         ' and ExtraColumn2, and Values may end up with fewer entries.
                         For i As Integer = 0 To count
-                            Dim e As HtmlElement = v1.All("ExtraColumn" & i)
+                            Dim e As HtmlElement = returnValues.All("ExtraColumn" & i)
                             If e IsNot Nothing Then
                                 s = e.GetAttribute("Value")
                                 values.Add(s)
@@ -269,7 +269,7 @@ Public Class BrowseControl
                         _value.Values = values
                     End If
                 End If
-                v1 = Nothing
+                returnValues = Nothing
             End If
         End If
         Cursor.Current = Cursors.Default
@@ -405,29 +405,29 @@ Public Class BrowseControl
                 _value.Description = String.Empty
                 _value.Code = String.Empty
             Else
-                Dim v1 As HtmlElement = document.Forms("ReturnValues")
-                If v1.All("SelectedCorpTagID") IsNot Nothing Then
+                Dim returnValues As HtmlElement = document.Forms("ReturnValues")
+                If returnValues.All("SelectedCorpTagID") IsNot Nothing Then
                     ' We have been using the calvetro navigator control to select an id from an hierarchical table using this control.
                     ' Which is odd.
                     _value.ID = "SelectedCorpTag"
                     _value.Values = New ArrayList
-                    _value.Values.Add(v1.All("SelectedCorpTagID").GetAttribute("Value"))
-                    _value.Values.Add(v1.All("SelectedCorpTag").GetAttribute("Value"))
-                    _value.Values.Add(v1.All("Count").GetAttribute("Value"))
+                    _value.Values.Add(returnValues.All("SelectedCorpTagID").GetAttribute("Value"))
+                    _value.Values.Add(returnValues.All("SelectedCorpTag").GetAttribute("Value"))
+                    _value.Values.Add(returnValues.All("Count").GetAttribute("Value"))
                 Else
-                    _value.ID = v1.All("ID").GetAttribute("Value")
-                    _value.Description = v1.All("Description").GetAttribute("Value")
-                    If Not IsNothing(v1.All("Misc")) Then
-                        _value.Code = v1.All("Misc").GetAttribute("Value")
+                    _value.ID = returnValues.All("ID").GetAttribute("Value")
+                    _value.Description = returnValues.All("Description").GetAttribute("Value")
+                    If Not IsNothing(returnValues.All("Misc")) Then
+                        _value.Code = returnValues.All("Misc").GetAttribute("Value")
                     End If
                     ' special check: read the ExtraColumnsCount element, to learn if any values were returned
-                    If Not IsNothing(v1.All("ExtraColumnsCount")) Then
+                    If Not IsNothing(returnValues.All("ExtraColumnsCount")) Then
                         ' loop on the ExtraColumn elements to pick up the additional values
-                        Dim columnCount As Integer = Integer.Parse(v1.All("ExtraColumnsCount").GetAttribute("Value"))
+                        Dim columnCount As Integer = Integer.Parse(returnValues.All("ExtraColumnsCount").GetAttribute("Value"))
                         Dim s As Object = Nothing
                         Dim values As New ArrayList
                         For i As Integer = 0 To columnCount
-                            Dim e As HtmlElement = v1.All("ExtraColumn" & i)
+                            Dim e As HtmlElement = returnValues.All("ExtraColumn" & i)
                             If e IsNot Nothing Then
                                 s = e.GetAttribute("Value")
                                 values.Add(s)
@@ -436,7 +436,7 @@ Public Class BrowseControl
                         _value.Values = values
                     End If
                 End If
-                v1 = Nothing
+                returnValues = Nothing
             End If
         End If
         Cursor.Current = Cursors.Default

@@ -1037,39 +1037,39 @@ Namespace OfficeModel.DocumentModel
             xCRMXML = WebUtil.RetrieveXml(defaultWebsite)
 
             nodeCRMList = xCRMXML.SelectNodes("/*/Rows/Row")
-            Dim t1 As String
-            Dim t2 As String
-            Dim ts As String
-            Dim td As String
+            Dim accountCodes As String
+            Dim contactIds As String
+            Dim accountCode As String
+            Dim contactId As String
 
-            t1 = ""
-            t2 = ""
+            accountCodes = ""
+            contactIds = ""
 
             ' Rows are de-duplicated on the account code (Col3) wrapped in "~" markers. A row's
             ' contact (Col4) is kept only together with its account, so AccountIDs and ContactIDs
             ' stay index-aligned.
             For n As Integer = 0 To nodeCRMList.Count - 1
-                ts = "~" & nodeCRMList.Item(n).SelectSingleNode("Col3").InnerText & "~"
-                td = "~" & nodeCRMList.Item(n).SelectSingleNode("Col4").InnerText & "~"
-                If InStr(1, t1, ts) = 0 Then
-                    t1 &= ts
-                    t2 &= td
+                accountCode = "~" & nodeCRMList.Item(n).SelectSingleNode("Col3").InnerText & "~"
+                contactId = "~" & nodeCRMList.Item(n).SelectSingleNode("Col4").InnerText & "~"
+                If InStr(1, accountCodes, accountCode) = 0 Then
+                    accountCodes &= accountCode
+                    contactIds &= contactId
                 End If
             Next
 
-            ' Worked example: codes "A1" and "A2" give t1 "~A1~~A2~". "~~" becomes "*" and the
-            ' outer "~" are dropped, so "A1*A2" splits into {"A1","A2"}. With no rows t1 is empty,
+            ' Worked example: codes "A1" and "A2" give accountCodes "~A1~~A2~". "~~" becomes "*" and the
+            ' outer "~" are dropped, so "A1*A2" splits into {"A1","A2"}. With no rows accountCodes is empty,
             ' and Split returns one empty string, not an empty array.
-            t1 = Replace(t1, "~~", "*")
-            t1 = Replace(t1, "~", "")
-            If t1 IsNot Nothing Then
-                result.AccountIDs = Split(t1, "*")
+            accountCodes = Replace(accountCodes, "~~", "*")
+            accountCodes = Replace(accountCodes, "~", "")
+            If accountCodes IsNot Nothing Then
+                result.AccountIDs = Split(accountCodes, "*")
             End If
 
-            t2 = Replace(t2, "~~", "*")
-            t2 = Replace(t2, "~", "")
-            If t2 IsNot Nothing Then
-                result.ContactIDs = Split(t2, "*")
+            contactIds = Replace(contactIds, "~~", "*")
+            contactIds = Replace(contactIds, "~", "")
+            If contactIds IsNot Nothing Then
+                result.ContactIDs = Split(contactIds, "*")
             End If
 
             Return result
