@@ -60,8 +60,7 @@ Public Class CalvetroOfficeSettings
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         Try
 
-            ' After Reset All this compares against the reset value, not the value the dialog
-            ' opened with.
+            ' This compares against the value the dialog opened with, also after Reset All.
             If (_InitialLastUsedUrl = _LastUsedUrl) Then
                 _ServiceLocationChanged = False
             Else
@@ -154,7 +153,9 @@ Public Class CalvetroOfficeSettings
         ' ServiceLocationItemsLoad only fills the list when it is empty, so clearing must come
         ' first or the old addresses and text would stay after the reset.
         cboServiceLocation.Items.Clear()
+        Dim _OpenedUrl As String = _InitialLastUsedUrl
         Call ReadSettings()
+        _InitialLastUsedUrl = _OpenedUrl
     End Sub
 
 #End Region
