@@ -207,6 +207,9 @@ Partial Public Class Home
 		Try
 			If bRedraw = False Then
 				' Without a file or on a failed load, the panel stays empty with height 5.
+				For i As Integer = pnlHome.Controls.Count - 1 To 0 Step -1
+					pnlHome.Controls(i).Dispose()
+				Next
 				pnlHome.Controls.Clear()
 
 				' Haal de Home-configuratie op
@@ -238,6 +241,7 @@ Partial Public Class Home
 							Dim linkGraphics As Graphics
 							linkGraphics = linkItem.CreateGraphics()
 							Dim labelSize As SizeF = linkGraphics.MeasureString(hmItem.LinkDescription, linkItem.Font)
+							linkGraphics.Dispose()
 							' The 20 px above the measured text leaves room for the icon. For
 							' example, text 80.4 px wide gives 100.
 							linkItem.Width = CInt(labelSize.Width + 20)
