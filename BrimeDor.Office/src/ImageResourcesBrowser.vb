@@ -78,6 +78,7 @@ Public Class ImageResourcesBrowser
             Next
             tvImages.Sort()
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(Me, ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Sub
 
