@@ -21,6 +21,7 @@ Public Class LinkLabelAction
         MyBase.New()
         Me.Text = text
         Me.Image = image
+        Me.Name = linkLabelName
 
         _NavigateTo = navigateTo
         ' The list is kept by reference, not copied, so changes the caller makes to it show
