@@ -206,7 +206,9 @@ Public Class ListBoxImageKeyValue
             Else
                 text = Items(e.Index).ToString
             End If
-            e.Graphics.DrawString(text, e.Font, New SolidBrush(e.ForeColor), x + imageSize.Width, y)
+            Using textBrush As New SolidBrush(e.ForeColor)
+                e.Graphics.DrawString(text, e.Font, textBrush, x + imageSize.Width, y)
+            End Using
         End If
 
         MyBase.OnDrawItem(e)
