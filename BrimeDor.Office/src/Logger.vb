@@ -42,7 +42,7 @@ Public Class Logger
             ' Level "4" is Verbose and "0" is Off; with Off every write method here is a no-op,
             ' including exception logging.
             _debugLevel = New TraceSwitch("DefaultSwitch", "The Output level of tracing", "4")
-            _file = New FileStream(LogFilePath, FileMode.OpenOrCreate)
+            _file = New FileStream(LogFilePath, FileMode.Create)
             Dim traceListener As New TextWriterTraceListener(_file)
             Trace.Listeners.Add(traceListener)
             Trace.AutoFlush = AutoFlush
