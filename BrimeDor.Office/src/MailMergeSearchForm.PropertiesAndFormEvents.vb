@@ -199,7 +199,7 @@ Partial Public Class MailMergeSearchForm
         Dim MyXmlDoc As XmlDocument
         Dim bNew As Boolean = True
 
-        ' Any error ends the method without a message. Whatever was added before the error stays:
+        ' Any error ends the method and is shown in a message. Whatever was added before the error stays:
         ' lists filled up to the failing row, later lists empty or only blank.
         On Error GoTo ErrorCatch
 
@@ -317,8 +317,9 @@ Partial Public Class MailMergeSearchForm
 
         Exit Sub
 
-' Reached only on error; the method ends without reporting it.
+' Reached only on error; the method shows the error and ends.
 ErrorCatch:
+        System.Windows.Forms.MessageBox.Show(Err.Description, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
     End Sub
 
 #End Region
