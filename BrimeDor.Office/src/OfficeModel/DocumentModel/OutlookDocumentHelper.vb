@@ -373,6 +373,7 @@ Namespace OfficeModel.DocumentModel
                 Dim isAttachmentFlag As Boolean
 
                 For i = 1 To mailItem.Attachments.Count
+                    isSignatureAttachment = False
 
                     _outlookPropertyAccessor = mailItem.Attachments.Item(i).PropertyAccessor
 
@@ -476,6 +477,7 @@ Namespace OfficeModel.DocumentModel
                     If OfficeUIHelper.ShowFormDialog(attachmentMsgBox) = DialogResult.Cancel Then
                         If attachmentMsgBox IsNot Nothing Then
                             attachmentMsgBox.Close()
+                            attachmentMsgBox.Dispose()
                         End If
 
                         Return False
@@ -487,6 +489,7 @@ Namespace OfficeModel.DocumentModel
 
                     If attachmentMsgBox IsNot Nothing Then
                         attachmentMsgBox.Close()
+                        attachmentMsgBox.Dispose()
                     End If
 
                     Return True
@@ -566,6 +569,7 @@ Namespace OfficeModel.DocumentModel
                 End If
 
             Catch ex As Exception
+                Return False
             End Try
             Return True
         End Function
@@ -587,7 +591,7 @@ Namespace OfficeModel.DocumentModel
                 End If
 
             Catch ex As Exception
-
+                Return False
             End Try
 
             Return True
@@ -797,9 +801,13 @@ Namespace OfficeModel.DocumentModel
                 mailAddress = _outlookPropertyAccessor.GetProperty(_schemaPR_EMAILADDRESS)
                 userAccount = String.Empty
                 mailAccount = String.Empty
-                local = searcher.SearchRoot.Path
-                de = New DirectoryEntry(local)
-                domain = de.Properties("DC").Value
+                Try
+                    local = searcher.SearchRoot.Path
+                    de = New DirectoryEntry(local)
+                    domain = de.Properties("DC").Value
+                Catch ex As Exception
+                    domain = String.Empty
+                End Try
 
                 If mailAddress.Contains("@") Then
                     If StringUtil.CheckEmailAddress(mailAddress) Then
@@ -830,7 +838,7 @@ Namespace OfficeModel.DocumentModel
                     If inquireActiveDirectoryUserList.Contains(userAccount) Then
                         result = inquireActiveDirectoryUserList.Item(userAccount)
                     Else
-                        If mailAccount = domain Then
+                        If Not String.IsNullOrEmpty(domain) AndAlso mailAccount = domain Then
                             With searcher
                                 .Filter = String.Format("(&(objectCategory=person)(sAMAccountName={0}))", EscapeLdapFilterValue(userAccount))
                                 .SearchScope = SearchScope.Subtree
