@@ -62,10 +62,10 @@ Namespace OfficeModel.MailMergeModel.Data
 
         Public Function Add(ByVal fieldTag As String, ByVal fieldCaption As String, ByVal fieldString As String, ByVal lookUpNo As String) As FieldRecord
             Dim fReoord As FieldRecord = New FieldRecord(fieldTag, fieldCaption, fieldString, lookUpNo)
-            _fieldRecords.Add(fReoord)
             ' A duplicate FieldString makes HybridDictionary.Add throw ArgumentException. The
-            ' record has already been appended to the list at that point.
-            _dictionary.Add(fieldString, _fieldRecords.Count - 1)
+            ' record is appended to the list only after the map entry succeeds.
+            _dictionary.Add(fieldString, _fieldRecords.Count)
+            _fieldRecords.Add(fReoord)
             Return fReoord
         End Function
 
