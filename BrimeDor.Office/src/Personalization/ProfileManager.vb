@@ -500,10 +500,13 @@ Namespace Personalization
 
                     Dim writer As StreamWriter = Nothing
                     writer = New StreamWriter(settingFolder)
-                    writer.Write(settingValue)
-                    If writer IsNot Nothing Then
-                        writer.Close()
-                    End If
+                    Try
+                        writer.Write(settingValue)
+                    Finally
+                        If writer IsNot Nothing Then
+                            writer.Close()
+                        End If
+                    End Try
 
                     FileUtil.UpdateRoamingFolder(ApplicationRuntime.ApplicationDataDirectory, USERSETTING_FILENAME)
                 End If
