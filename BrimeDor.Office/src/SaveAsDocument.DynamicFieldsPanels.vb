@@ -54,6 +54,11 @@ Partial Public Class SaveAsDocument
             checkFieldAutoMap.DataBindings.Clear()
             RemoveHandler checkFieldAutoMap.CheckBoxStateChanged, AddressOf checkFieldAutoMap_CheckBoxStateChanged
             checkFieldAutoMap.Dispose()
+        ElseIf checkFieldAutoMap IsNot Nothing Then
+            ' A check box built earlier but never placed on a panel is not found above.
+            checkFieldAutoMap.DataBindings.Clear()
+            RemoveHandler checkFieldAutoMap.CheckBoxStateChanged, AddressOf checkFieldAutoMap_CheckBoxStateChanged
+            checkFieldAutoMap.Dispose()
         End If
 
         ' The auto-map check box is rebuilt on every call. It is placed in the same panel as the
@@ -64,6 +69,11 @@ Partial Public Class SaveAsDocument
         'Try to get a BrowserSearchControl in the Form
         If Me.Controls.Find("AssociatCode", True).Count > 0 Then
             browseFieldAccount = DirectCast(Me.Controls.Find("AssociatCode", True)(0), BrowserFieldControl)
+            browseFieldAccount.DataBindings.Clear()
+            RemoveHandler browseFieldAccount.BrowserField_OnChangeAfter, AddressOf browseFieldAccount_BrowserField_OnChangeAfter
+            browseFieldAccount.Dispose()
+        ElseIf browseFieldAccount IsNot Nothing Then
+            ' An account field built earlier but never placed on a panel is not found above.
             browseFieldAccount.DataBindings.Clear()
             RemoveHandler browseFieldAccount.BrowserField_OnChangeAfter, AddressOf browseFieldAccount_BrowserField_OnChangeAfter
             browseFieldAccount.Dispose()
