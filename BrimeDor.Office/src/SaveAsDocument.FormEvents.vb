@@ -67,8 +67,11 @@ Partial Public Class SaveAsDocument
         End If
 
         Me.Controls.Remove(_freezePictureBox)
+        Dim overlayImage As Image = _freezePictureBox.Image
+        _freezePictureBox.Image = Nothing
         _freezePictureBox.Dispose()
         _freezePictureBox = Nothing
+        If overlayImage IsNot Nothing Then overlayImage.Dispose()
 
         If _freezeCount = 0 Then
             ' ResizeForm returns early while the count is above zero, so the layout changes
