@@ -52,6 +52,16 @@ Public Class PortalTests
     End Sub
 
     <Fact>
+    Public Sub KeepsTheRecentlyUsedTypesOfEverySave()
+        CoreTests.SignIn()
+        ' More saves than the connections that the client keeps open to one server.
+        For typeID As Integer = 1 To 4
+            Tools.SetRecentUsedDocumentType(Tools.OfficeApplicationType.Word, typeID, "Type " & typeID, Server.BaseUrl)
+        Next
+        Assert.Contains("Type 4", File.ReadAllText(Directory.GetFiles(Server.DataFile("recent"), "*DOCUMENTTYPE-MSWord.xml").Single()))
+    End Sub
+
+    <Fact>
     Public Sub ChecksOutAContractOnlyForOneUser()
         CoreTests.SignIn()
         Dim saved As DocumentData = DocumentBusinessLayer.SaveAsNewDocument(New DocumentData With {.Type = 4, .Subject = "Service contract"})
@@ -61,7 +71,10 @@ Public Class PortalTests
         Assert.True(ApplicationContext.Current.AuthenticateUser(Server.BaseUrl, "CORP\asmith", "p@ss", False))
         Dim messages = AnswerDialogs(Sub() Tools.CheckOutDocument(Server.BaseUrl, saved.DocumentNumber), Windows.Forms.DialogResult.OK)
         Assert.False(Tools.IsAllowToCheckOut)
-        Assert.Contains("John Doe", Assert.Single(messages))
+        Dim message As String = Assert.Single(messages)
+        Assert.Contains("John Doe", message)
+        ' "Not allowed!", the check-out date and the user each stand on a line of their own.
+        Assert.Equal(3, message.Split({vbNewLine}, StringSplitOptions.None).Length)
     End Sub
 
 End Class

@@ -271,7 +271,12 @@ Public Class Tools
 				Dim xmlResponse As String = String.Empty
 				xmlDoc = New XmlDocument
 				Dim sr As New StreamReader(webResponse.GetResponseStream)
-				xmlResponse = sr.ReadToEnd
+				Try
+					xmlResponse = sr.ReadToEnd
+				Finally
+					sr.Close()
+					webResponse.Close()
+				End Try
 				If xmlResponse.Length > 0 Then
 					xmlDoc.LoadXml(xmlResponse)
 					Dim description As String
@@ -386,7 +391,12 @@ Public Class Tools
 				Dim xmlResponse As String = String.Empty
 				xmlDoc = New XmlDocument
 				Dim sr As New StreamReader(webResponse.GetResponseStream)
-				xmlResponse = sr.ReadToEnd
+				Try
+					xmlResponse = sr.ReadToEnd
+				Finally
+					sr.Close()
+					webResponse.Close()
+				End Try
 				If xmlResponse.Length > 0 Then
 					xmlDoc.LoadXml(xmlResponse)
 					Dim description As String
@@ -1267,6 +1277,7 @@ Public Class Tools
 										.Append(OfficeCore.Term.String(161, "Not allowed") & "!")
 										.Append(vbNewLine)
 										.Append(OfficeCore.Term.String(315, "Checked out") & ": " & CheckOutDate)
+										.Append(vbNewLine)
 										.Append(OfficeCore.Term.String(52, "By") & ": " & CheckOutBy)
 									End With
 
