@@ -153,9 +153,12 @@ Public NotInheritable Class WebSitesHistory
             Dim reader = New XmlTextReader(WebSiteHistoryFileInclPath)
             reader.XmlResolver = Nothing
             Dim doc As New XmlDocument()
-            doc.Load(reader)
-            ' Closed before Save because Save writes to the same path the reader holds open.
-            reader.Close()
+            Try
+                doc.Load(reader)
+            Finally
+                ' Closed before Save because Save writes to the same path the reader holds open.
+                reader.Close()
+            End Try
 
             If updateMode = UpdateHistoryMode.Recreate Then
                 For i As Integer = 0 To webSitesList.Count - 1
