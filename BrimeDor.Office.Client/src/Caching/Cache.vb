@@ -43,7 +43,9 @@ Namespace Caching
             Set
                 ' Insert replaces any item already stored under the key, with no expiration or
                 ' dependency. Assigning Nothing does not remove the key; use Remove for that.
-                HttpRuntime.Cache.Insert(key, value)
+                If value IsNot Nothing Then
+                    HttpRuntime.Cache.Insert(key, value)
+                End If
             End Set
         End Property
 
