@@ -17,7 +17,7 @@ Public Class BrowseControl
     ' **************************************************************************************************************************
     ' Types and constants used to initialize and review the view while it renders.
     ' --------------------------------------------------------------------------------------------------------------------------
-    Private Const INFINITE          As Integer = &HFFFF&
+    Private Const INFINITE          As Integer = &HFFFFFFFF
     ''' <summary>
     ''' Wait functions return 0x102 when the timeout elapses before the handle is signaled.
     ''' </summary>
@@ -173,12 +173,17 @@ Public Class BrowseControl
         ' --------------------------------------------------------------------------------------------------------------------
         hTimeout = WaitWithEvents(m_hLoaded, BROWSE_TIMEOUT)
         If hTimeout = STATUS_TIMEOUT Then
+            CloseHandle(m_hLoaded)
+            m_hLoaded = 0
+            CloseHandle(m_hComplete)
+            m_hComplete = 0
             Err.Raise(vbObjectError, "BrowserControl::Browse", "Calvetro Synergy Enterprise did not respond.")
         End If
 
         ' Don't need it anymore
         ' --------------------------------------------------------------------------------------------------------------------
         CloseHandle(m_hLoaded)
+        m_hLoaded = 0
 
         ' Nav error?
         ' --------------------------------------------------------------------------------------------------------------------
@@ -355,12 +360,17 @@ Public Class BrowseControl
         ' --------------------------------------------------------------------------------------------------------------------
         hTimeout = WaitWithEvents(m_hLoaded, BROWSE_TIMEOUT)
         If hTimeout = STATUS_TIMEOUT Then
+            CloseHandle(m_hLoaded)
+            m_hLoaded = 0
+            CloseHandle(m_hComplete)
+            m_hComplete = 0
             Err.Raise(vbObjectError, "BrowserControl::Browse", "Calvetro Synergy Enterprise did not respond.")
         End If
 
         ' Don't need it anymore
         ' --------------------------------------------------------------------------------------------------------------------
         CloseHandle(m_hLoaded)
+        m_hLoaded = 0
 
         ' Nav error?
         ' --------------------------------------------------------------------------------------------------------------------
@@ -466,7 +476,7 @@ Public Class BrowseControl
 
             ' The timeout restarts on every pass, so a steady flow of messages can stretch the
             ' total wait well past it.
-            WaitStatus = MsgWaitForMultipleObjects(1, handle, False, timeout, QS_ALLEVENTS)
+            WaitStatus = MsgWaitForMultipleObjects(1, handle, False, BitConverter.ToUInt32(BitConverter.GetBytes(timeout), 0), QS_ALLEVENTS)
             Select Case WaitStatus
                 Case -1
                     Err.Raise(vbObjectError, "WaitWithEvents", "MsgWaitForMultipleObjects Failed")
