@@ -77,6 +77,7 @@ Public Class ListBoxControl
         End Get
         Set(ByVal value As System.Drawing.Color)
             _headerBorderColor = value
+            _headerBorderPen.Dispose()
             _headerBorderPen = New Pen(_headerBorderColor, _headerBorderWidth)
         End Set
     End Property
@@ -93,6 +94,7 @@ Public Class ListBoxControl
             End If
             _headerBorderWidth = value
             ' The pen is rebuilt so the next header paint uses the current color and width.
+            _headerBorderPen.Dispose()
             _headerBorderPen = New Pen(_headerBorderColor, _headerBorderWidth)
         End Set
     End Property
@@ -100,6 +102,10 @@ Public Class ListBoxControl
     Private _headerBorderPen As New Pen(Color.White, 1)
     Private _headerBorderColor As Color = Color.White
     Private _headerBorderWidth As Single = 1
+
+    Private Sub ListBoxControl_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        _headerBorderPen.Dispose()
+    End Sub
 
     <Description("Collapses the control to only show the Header")> _
     Public Sub Collapse()
