@@ -308,6 +308,7 @@ Partial Public NotInheritable Class CalvetroAddIn
   Public Sub ShowWebAddress()
     Dim frmSynergyWebAddress As New SynergyWebAddress()
     frmSynergyWebAddress.ShowDialog()
+    frmSynergyWebAddress.Dispose()
   End Sub
 #End Region
 
