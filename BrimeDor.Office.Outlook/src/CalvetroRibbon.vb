@@ -546,7 +546,7 @@ Partial Public Class CalvetroRibbon
         Dim j, k, itemsCount As Integer
         Dim i As Integer
 
-        j = UBound(modulespreferences)
+        If Not modulespreferences Is Nothing Then j = UBound(modulespreferences)
         itemsCount = Me.GALNENIXReportsRibbon.Items.Count
         If Not modulespreferences Is Nothing Then
             Me.GALNENIXReportsRibbon.Label = OfficeCore.Term.String(211, "Reports")
