@@ -68,6 +68,7 @@ Public Class FolderManager
         Catch ex As Exception
             If Not IsNothing(folder) Then
                 Setting.Enable(folder.EntryID) = False
+                AttachFolderWrapper(folder)
                 Setting.Save(SettingFiles.FolderList)
                 ErrorMessage.Create(Mail, ex)
             End If
