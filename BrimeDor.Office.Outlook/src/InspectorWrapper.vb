@@ -222,7 +222,7 @@ Partial Friend Class InspectorWrapper
 			' A full forced collection on every inspector close. It is costly if windows are
 			' opened and closed often.
 			GC.Collect()
-			GC.WaitForFullGCComplete()
+			GC.WaitForPendingFinalizers()
 		End If
 
 		' Set even on repeat calls, so a second Dispose does nothing.
