@@ -52,7 +52,7 @@ Public Class MailManager
             ' Dispose.
             Marshal.FinalReleaseComObject(Me._mail)
             GC.Collect()
-            GC.WaitForFullGCComplete()
+            GC.WaitForPendingFinalizers()
         End If
         ' Set after the release, so later Dispose calls skip it.
         Me.disposedValue = True
