@@ -108,6 +108,7 @@ Public Class frmFolderSettingOverview
                     End If
                 End If
             End If
+            frmFolderSetting.Dispose()
             frmFolderSetting = Nothing
         End If
 
