@@ -269,11 +269,12 @@ Public Class frmWizard
 
     Private Function GetServerUrl() As String
         ' get last stored server url from the registry
-        Dim regKey As RegistryKey = Registry.CurrentUser.OpenSubKey(REGKEY_WebAddress)
-        If regKey IsNot Nothing Then
-            ' A missing value gives Nothing, which Convert.ToString turns into an empty string.
-            Return Convert.ToString(regKey.GetValue(REGKEY_FullStoredUrl))
-        End If
+        Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey(REGKEY_WebAddress)
+            If regKey IsNot Nothing Then
+                ' A missing value gives Nothing, which Convert.ToString turns into an empty string.
+                Return Convert.ToString(regKey.GetValue(REGKEY_FullStoredUrl))
+            End If
+        End Using
         Return String.Empty
     End Function
 
