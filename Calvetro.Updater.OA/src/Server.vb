@@ -59,9 +59,13 @@ Public Class Server
             End If
             Dim stream As Stream = WebClient.OpenRead(buffer.ToString)
             Dim sr As StreamReader = New StreamReader(stream)
-            Dim result As Object = sr.ReadToEnd
-            stream.Close()
-            v = CStr(result)
+            Try
+                Dim result As Object = sr.ReadToEnd
+                v = CStr(result)
+            Finally
+                sr.Close()
+                stream.Close()
+            End Try
         End If
         Disconnect()
         GetPage = v
