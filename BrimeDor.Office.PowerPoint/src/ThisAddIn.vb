@@ -205,6 +205,8 @@ Public NotInheritable Class CalvetroAddIn
 
     Private Sub ThisAddIn_Shutdown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shutdown
         UIHelper.StopTimer()
+        loginTimer.Stop()
+        loginTimer.Dispose()
 
         ' Errors from the release are ignored. Finally clears the reference even when the release
         ' fails.
