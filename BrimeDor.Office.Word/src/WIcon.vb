@@ -15,13 +15,13 @@ Public Class WordWIcon
         INTERFACESAFE_FOR_UNTRUSTED_DATA = &H2
     End Enum
     Private m_options As ObjectSafetyOptions = ObjectSafetyOptions.INTERFACESAFE_FOR_UNTRUSTED_CALLER Or ObjectSafetyOptions.INTERFACESAFE_FOR_UNTRUSTED_DATA
-    Public Function GetInterfaceSafetyOptions(ByRef iid As Guid, ByRef pdwSupportedOptions As Integer, ByRef pdwEnabledOptions As Integer) As Long Implements IObjectSafety.GetInterfaceSafetyOptions
+    Public Function GetInterfaceSafetyOptions(ByRef iid As Guid, ByRef pdwSupportedOptions As Integer, ByRef pdwEnabledOptions As Integer) As Integer Implements IObjectSafety.GetInterfaceSafetyOptions
         pdwSupportedOptions = CInt(Me.m_options)
         pdwEnabledOptions = CInt(Me.m_options)
         Return 0
     End Function
 
-    Public Function SetInterfaceSafetyOptions(ByRef iid As Guid, ByVal dwOptionSetMask As Integer, ByVal dwEnabledOptions As Integer) As Long Implements IObjectSafety.SetInterfaceSafetyOptions
+    Public Function SetInterfaceSafetyOptions(ByRef iid As Guid, ByVal dwOptionSetMask As Integer, ByVal dwEnabledOptions As Integer) As Integer Implements IObjectSafety.SetInterfaceSafetyOptions
         Return 0
     End Function
 
