@@ -189,6 +189,7 @@ Public Class BrowseControl
         ' --------------------------------------------------------------------------------------------------------------------
         If m_bNavError Then
             CloseHandle(m_hComplete)
+            m_hComplete = 0
             Err.Raise(vbObjectError, "", "Error " & m_lErrorStatus & ": " & m_sErrorURL)
         End If
 
@@ -376,6 +377,7 @@ Public Class BrowseControl
         ' --------------------------------------------------------------------------------------------------------------------
         If m_bNavError Then
             CloseHandle(m_hComplete)
+            m_hComplete = 0
             Err.Raise(vbObjectError, "", "Error " & m_lErrorStatus & ": " & m_sErrorURL)
         End If
 
