@@ -133,6 +133,7 @@ Partial Public Class UrlForm
                 Else
                     MessageBox.Show(TermManager.GetString(848, "Favorites") + " : " + "Unable to add", TermManager.GetString(4467, "Error"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
+                httpResponse.Close()
             Catch ex As Exception
                 PrintErr(ex)
             End Try
