@@ -319,7 +319,7 @@ Partial Public Class MailMergeSearchForm
 
 ' Reached only on error; the method shows the error and ends.
 ErrorCatch:
-        System.Windows.Forms.MessageBox.Show(Err.Description, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+        MessageBox.Show(Err.Description, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 #End Region
