@@ -61,12 +61,12 @@ Namespace OfficeModel.MailMergeModel.Data
         End Property
 
         Public Function Add(ByVal fieldTag As String, ByVal fieldCaption As String, ByVal fieldString As String, ByVal lookUpNo As String) As FieldRecord
-            Dim fReoord As FieldRecord = New FieldRecord(fieldTag, fieldCaption, fieldString, lookUpNo)
+            Dim fRecord As FieldRecord = New FieldRecord(fieldTag, fieldCaption, fieldString, lookUpNo)
             ' A duplicate FieldString makes HybridDictionary.Add throw ArgumentException. The
             ' record is appended to the list only after the map entry succeeds.
             _dictionary.Add(fieldString, _fieldRecords.Count)
-            _fieldRecords.Add(fReoord)
-            Return fReoord
+            _fieldRecords.Add(fRecord)
+            Return fRecord
         End Function
 
         ''' <summary>
@@ -74,14 +74,14 @@ Namespace OfficeModel.MailMergeModel.Data
         ''' Nothing for an unknown FieldString.
         ''' </summary>
         Public Function Update(ByVal fieldTag As String, ByVal fieldCaption As String, ByVal fieldString As String, ByVal lookUpNo As String) As FieldRecord
-            Dim index As Integer, fReoord As FieldRecord
+            Dim index As Integer, fRecord As FieldRecord
             If _dictionary.Contains(fieldString) Then
                 index = _dictionary.Item(fieldString)
-                fReoord = CType(_fieldRecords.Item(index), FieldRecord)
-                fReoord.FieldCaption = fieldCaption
-                fReoord.LookupNo = lookUpNo
-                _fieldRecords.Item(index) = fReoord
-                Return fReoord
+                fRecord = CType(_fieldRecords.Item(index), FieldRecord)
+                fRecord.FieldCaption = fieldCaption
+                fRecord.LookupNo = lookUpNo
+                _fieldRecords.Item(index) = fRecord
+                Return fRecord
             Else
                 Return Nothing
             End If
@@ -91,11 +91,11 @@ Namespace OfficeModel.MailMergeModel.Data
         ''' Returns "" for an unknown FieldString.
         ''' </summary>
         Public Function GetLookUp(ByVal fieldString As String) As String
-            Dim index As Integer, fReoord As FieldRecord
+            Dim index As Integer, fRecord As FieldRecord
             If _dictionary.Contains(fieldString) Then
                 index = _dictionary.Item(fieldString)
-                fReoord = CType(_fieldRecords.Item(index), FieldRecord)
-                Return fReoord.LookupNo
+                fRecord = CType(_fieldRecords.Item(index), FieldRecord)
+                Return fRecord.LookupNo
             Else
                 Return ""
             End If
