@@ -51,11 +51,10 @@ Partial Public Class SaveAsDocument
             ' a new one is built, so a repeated call never leaves two controls with the same name
             ' or a handler on a dead control.
             checkFieldAutoMap = DirectCast(Me.Controls.Find("checkFieldAutoMap", True)(0), CheckFieldControl)
-            checkFieldAutoMap.DataBindings.Clear()
-            RemoveHandler checkFieldAutoMap.CheckBoxStateChanged, AddressOf checkFieldAutoMap_CheckBoxStateChanged
-            checkFieldAutoMap.Dispose()
-        ElseIf checkFieldAutoMap IsNot Nothing Then
-            ' A check box built earlier but never placed on a panel is not found above.
+        End If
+        ' A check box built earlier but never placed on a panel is not found above, yet is
+        ' released all the same.
+        If checkFieldAutoMap IsNot Nothing Then
             checkFieldAutoMap.DataBindings.Clear()
             RemoveHandler checkFieldAutoMap.CheckBoxStateChanged, AddressOf checkFieldAutoMap_CheckBoxStateChanged
             checkFieldAutoMap.Dispose()
@@ -69,11 +68,9 @@ Partial Public Class SaveAsDocument
         'Try to get a BrowserSearchControl in the Form
         If Me.Controls.Find("AssociatCode", True).Count > 0 Then
             browseFieldAccount = DirectCast(Me.Controls.Find("AssociatCode", True)(0), BrowserFieldControl)
-            browseFieldAccount.DataBindings.Clear()
-            RemoveHandler browseFieldAccount.BrowserField_OnChangeAfter, AddressOf browseFieldAccount_BrowserField_OnChangeAfter
-            browseFieldAccount.Dispose()
-        ElseIf browseFieldAccount IsNot Nothing Then
-            ' An account field built earlier but never placed on a panel is not found above.
+        End If
+        ' As with the check box, an account field never placed on a panel is released too.
+        If browseFieldAccount IsNot Nothing Then
             browseFieldAccount.DataBindings.Clear()
             RemoveHandler browseFieldAccount.BrowserField_OnChangeAfter, AddressOf browseFieldAccount_BrowserField_OnChangeAfter
             browseFieldAccount.Dispose()
