@@ -498,15 +498,9 @@ Namespace Personalization
                                    StripSpecialCharactersFromGUID(_initialVector)
                     settingFolder = Path.Combine(settingFolder, USERSETTING_FILENAME)
 
-                    Dim writer As StreamWriter = Nothing
-                    writer = New StreamWriter(settingFolder)
-                    Try
+                    Using writer As New StreamWriter(settingFolder)
                         writer.Write(settingValue)
-                    Finally
-                        If writer IsNot Nothing Then
-                            writer.Close()
-                        End If
-                    End Try
+                    End Using
 
                     FileUtil.UpdateRoamingFolder(ApplicationRuntime.ApplicationDataDirectory, USERSETTING_FILENAME)
                 End If
