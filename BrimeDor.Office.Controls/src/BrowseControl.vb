@@ -17,7 +17,7 @@ Public Class BrowseControl
     ' **************************************************************************************************************************
     ' Types and constants used to initialize and review the view while it renders.
     ' --------------------------------------------------------------------------------------------------------------------------
-    Private Const INFINITE          As Integer = &HFFFFFFFF
+    Private Const INFINITE          As UInteger = &HFFFFFFFFUI
     ''' <summary>
     ''' Wait functions return 0x102 when the timeout elapses before the handle is signaled.
     ''' </summary>
@@ -470,7 +470,7 @@ Public Class BrowseControl
     ''' Waits on handle while pumping messages. Returns STATUS_TIMEOUT on timeout and 0 otherwise; a
     ''' failed wait raises an error.
     ''' </summary>
-    Private Function WaitWithEvents(ByVal handle As Integer, ByVal timeout As Integer) As Integer
+    Private Function WaitWithEvents(ByVal handle As Integer, ByVal timeout As UInteger) As Integer
 
         Dim WaitStatus As Integer
 
@@ -478,7 +478,7 @@ Public Class BrowseControl
 
             ' The timeout restarts on every pass, so a steady flow of messages can stretch the
             ' total wait well past it.
-            WaitStatus = MsgWaitForMultipleObjects(1, handle, False, BitConverter.ToUInt32(BitConverter.GetBytes(timeout), 0), QS_ALLEVENTS)
+            WaitStatus = MsgWaitForMultipleObjects(1, handle, False, timeout, QS_ALLEVENTS)
             Select Case WaitStatus
                 Case -1
                     Err.Raise(vbObjectError, "WaitWithEvents", "MsgWaitForMultipleObjects Failed")
